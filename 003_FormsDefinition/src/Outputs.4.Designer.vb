@@ -1,0 +1,4 @@
+Partial Class Outputs
+    Inherits System.Windows.Forms.Form
+
+End Class

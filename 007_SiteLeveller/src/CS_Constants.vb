@@ -1,0 +1,2 @@
+Partial Module CS_Constants
+End Module
