@@ -9,7 +9,6 @@ namespace Autodesk.AutoCAD.Interop
 	/// <summary>
 	/// DispId 0 makes Item the default member, so a selection set can be indexed like a collection.
 	/// </summary>
-	[TypeIdentifier]
 	[DefaultMember("Item")]
 	[Guid("A1B4F61C-E3AE-4ADA-B0FA-135D7AFFF653")]
 	[ComImport]

@@ -8,7 +8,6 @@ namespace Autodesk.AutoCAD.Interop
 	/// <summary>
 	/// Calls are dispatched by DispId, so these numbers must match the COM interface exactly.
 	/// </summary>
-	[TypeIdentifier]
 	[Guid("E3715A96-30C7-40BB-A011-29EFA53F4A6B")]
 	[ComImport]
 	public interface IAcadUtility

@@ -9,7 +9,6 @@ namespace Autodesk.AECC.Interop.Land
 	/// 5.
 	/// </summary>
 	[Guid("E932023E-0069-4186-8DF9-3D5372B7DC57")]
-	[TypeIdentifier("E932008F-0069-4186-8DF9-3D5372B7DC57", "Autodesk.AECC.Interop.Land.AeccBoundaryType")]
 	public enum AeccBoundaryType
 	{
 		aeccBoundaryShow = 1,

@@ -8,7 +8,6 @@ namespace Autodesk.AECC.Interop.Land
 	/// The values must match the COM library's numbering. The value left implicit here becomes 2.
 	/// </summary>
 	[Guid("E9320240-0069-4186-8DF9-3D5372B7DC57")]
-	[TypeIdentifier("E932008F-0069-4186-8DF9-3D5372B7DC57", "Autodesk.AECC.Interop.Land.AeccDeleteDefinitionFromType")]
 	public enum AeccDeleteDefinitionFromType
 	{
 		/// <summary>

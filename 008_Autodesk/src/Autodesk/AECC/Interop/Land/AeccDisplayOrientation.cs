@@ -8,7 +8,6 @@ namespace Autodesk.AECC.Interop.Land
 	/// Only Plan is set explicitly. Model, Profile and Section follow as 2, 3 and 4.
 	/// </summary>
 	[Guid("E932027F-0069-4186-8DF9-3D5372B7DC57")]
-	[TypeIdentifier("E932008F-0069-4186-8DF9-3D5372B7DC57", "Autodesk.AECC.Interop.Land.AeccDisplayOrientation")]
 	public enum AeccDisplayOrientation
 	{
 		aeccDisplayOrientationPlan = 1,

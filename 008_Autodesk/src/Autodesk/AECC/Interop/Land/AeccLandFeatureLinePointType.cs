@@ -8,10 +8,10 @@ namespace Autodesk.AECC.Interop.Land
 	/// These values are bit flags. OR them together to request both point kinds.
 	/// </summary>
 	[Guid("E932051F-0069-4186-8DF9-3D5372B7DC57")]
-	[TypeIdentifier("E932008F-0069-4186-8DF9-3D5372B7DC57", "Autodesk.AECC.Interop.Land.AeccLandFeatureLinePointType")]
 	public enum AeccLandFeatureLinePointType
 	{
 		aeccLandFeatureLinePointPI = 1,
-		aeccLandFeatureLinePointElevation = 2
+		aeccLandFeatureLinePointElevation = 2,
+		aeccLandFeatureLinePointAll = 3
 	}
 }

@@ -5,10 +5,9 @@ using System.Runtime.InteropServices;
 namespace Autodesk.AECC.Interop.Land
 {
 	/// <summary>
-	/// TypeIdentifier matches this interface to the COM type by its GUID, so the GUID and DispIds
+	/// The GUID and DispIds are those of the COM type, so the GUID and DispIds
 	/// must stay unchanged.
 	/// </summary>
-	[TypeIdentifier]
 	[Guid("E932044F-0069-4186-8DF9-3D5372B7DC57")]
 	[ComImport]
 	public interface IAeccLandFeatureLine : IAeccEntity

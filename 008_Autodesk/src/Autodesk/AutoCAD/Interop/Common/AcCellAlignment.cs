@@ -9,7 +9,6 @@ namespace Autodesk.AutoCAD.Interop.Common
 	/// The alignments count up from 1 in row order, top-left through bottom-right, so acBottomRight
 	/// is 9.
 	/// </summary>
-	[TypeIdentifier("594E795C-1019-46CC-969B-121BE08917B2", "Autodesk.AutoCAD.Interop.Common.AcCellAlignment")]
 	[Guid("FED89035-C89D-4AF2-A380-CBC837A4B4FA")]
 	public enum AcCellAlignment
 	{

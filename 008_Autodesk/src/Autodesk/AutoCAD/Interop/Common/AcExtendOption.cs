@@ -8,7 +8,6 @@ namespace Autodesk.AutoCAD.Interop.Common
 	/// <summary>
 	/// Both is 3, equal to ThisEntity (1) ORed with OtherEntity (2).
 	/// </summary>
-	[TypeIdentifier("594E795C-1019-46CC-969B-121BE08917B2", "Autodesk.AutoCAD.Interop.Common.AcExtendOption")]
 	[Guid("7A4C5154-DCA5-4AB1-9B3E-42866E243789")]
 	public enum AcExtendOption
 	{

@@ -8,7 +8,6 @@ namespace Autodesk.AutoCAD.Interop.Common
 	/// <summary>
 	/// A value of 0 regenerates only the active viewport, while 1 regenerates every viewport.
 	/// </summary>
-	[TypeIdentifier("594E795C-1019-46CC-969B-121BE08917B2", "Autodesk.AutoCAD.Interop.Common.AcRegenType")]
 	[Guid("3C2E8122-5BE4-4A0D-8212-B2AF1A95A7D2")]
 	public enum AcRegenType
 	{

@@ -8,7 +8,6 @@ namespace Autodesk.AutoCAD.Interop.Common
 	/// <summary>
 	/// These are plain values, not flags, so exactly one selection mode goes to Select.
 	/// </summary>
-	[TypeIdentifier("594E795C-1019-46CC-969B-121BE08917B2", "Autodesk.AutoCAD.Interop.Common.AcSelect")]
 	[Guid("3513A33B-6330-4279-B89B-C81C0D9DFB1B")]
 	public enum AcSelect
 	{

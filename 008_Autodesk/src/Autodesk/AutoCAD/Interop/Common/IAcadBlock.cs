@@ -12,7 +12,6 @@ namespace Autodesk.AutoCAD.Interop.Common
 	/// </summary>
 	[DefaultMember("Item")]
 	[Guid("D113FB37-DE17-4644-8540-B2D35F1272FB")]
-	[TypeIdentifier]
 	[ComImport]
 	public interface IAcadBlock : IAcadObject, IEnumerable
 	{

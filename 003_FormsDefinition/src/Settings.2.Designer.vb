@@ -409,7 +409,7 @@ Partial Class Settings
         Me.Button2.Cursor = System.Windows.Forms.Cursors.Default
         Me.Button2.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Button2.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Button2.Image = Global.SiteLeveller.My.Resources.Resources.Equipment
+        Me.Button2.Image = Global.Forms_Definition.My.Resources.Resources.Equipment
         Me.Button2.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.Button2.Location = New System.Drawing.Point(14, 28)
         Me.Button2.Name = "Button2"
@@ -678,7 +678,7 @@ Partial Class Settings
         Me.CommandButton21.BackColor = System.Drawing.SystemColors.Control
         Me.CommandButton21.Cursor = System.Windows.Forms.Cursors.Default
         Me.CommandButton21.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CommandButton21.Image = Global.SiteLeveller.My.Resources.Resources.Calculator
+        Me.CommandButton21.Image = Global.Forms_Definition.My.Resources.Resources.Calculator
         Me.CommandButton21.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.CommandButton21.Location = New System.Drawing.Point(345, 510)
         Me.CommandButton21.Name = "CommandButton21"
@@ -853,7 +853,7 @@ Partial Class Settings
         Me.CommandButton60.Cursor = System.Windows.Forms.Cursors.Default
         Me.CommandButton60.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.CommandButton60.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CommandButton60.Image = Global.SiteLeveller.My.Resources.Resources.Add
+        Me.CommandButton60.Image = Global.Forms_Definition.My.Resources.Resources.Add
         Me.CommandButton60.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.CommandButton60.Location = New System.Drawing.Point(288, 61)
         Me.CommandButton60.Name = "CommandButton60"
@@ -910,7 +910,7 @@ Partial Class Settings
         Me.CommandButton61.Cursor = System.Windows.Forms.Cursors.Default
         Me.CommandButton61.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.CommandButton61.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CommandButton61.Image = Global.SiteLeveller.My.Resources.Resources.Apply
+        Me.CommandButton61.Image = Global.Forms_Definition.My.Resources.Resources.Apply
         Me.CommandButton61.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.CommandButton61.Location = New System.Drawing.Point(10, 184)
         Me.CommandButton61.Name = "CommandButton61"
@@ -926,7 +926,7 @@ Partial Class Settings
         Me.CommandButton62.Cursor = System.Windows.Forms.Cursors.Default
         Me.CommandButton62.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.CommandButton62.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CommandButton62.Image = Global.SiteLeveller.My.Resources.Resources._Erase
+        Me.CommandButton62.Image = Global.Forms_Definition.My.Resources.Resources._Erase
         Me.CommandButton62.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.CommandButton62.Location = New System.Drawing.Point(382, 61)
         Me.CommandButton62.Name = "CommandButton62"
@@ -942,7 +942,7 @@ Partial Class Settings
         Me.CommandButton43.Cursor = System.Windows.Forms.Cursors.Default
         Me.CommandButton43.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.CommandButton43.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CommandButton43.Image = Global.SiteLeveller.My.Resources.Resources.Modify
+        Me.CommandButton43.Image = Global.Forms_Definition.My.Resources.Resources.Modify
         Me.CommandButton43.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.CommandButton43.Location = New System.Drawing.Point(318, 184)
         Me.CommandButton43.Name = "CommandButton43"
@@ -2309,7 +2309,7 @@ Partial Class Settings
         Me.CommandButton5.Cursor = System.Windows.Forms.Cursors.Default
         Me.CommandButton5.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.CommandButton5.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.CommandButton5.Image = Global.SiteLeveller.My.Resources.Resources._Exit
+        Me.CommandButton5.Image = Global.Forms_Definition.My.Resources.Resources._Exit
         Me.CommandButton5.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.CommandButton5.Location = New System.Drawing.Point(8, 593)
         Me.CommandButton5.Name = "CommandButton5"
