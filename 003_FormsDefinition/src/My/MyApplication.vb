@@ -6,14 +6,33 @@ Namespace My
 
     Partial Class MyApplication
         Private _localLicenseProvider As New LocalLicenseProvider()
-        Private _localLicense As AuthenticatedLicense
-        Private _floatingLicense As SLLicenseManagerService.FloatingLicense
+        Friend _localLicense As AuthenticatedLicense
+        Friend _floatingLicense As SLLicenseManagerService.FloatingLicense
         Private _floatingLicenseTimer As Timer
         ''' <summary>
         ''' True only when the user chose Continue in the evaluation dialog.
         ''' </summary>
         Public _evalMode As Boolean = False
         Private _productVersion As String = ""
+        ''' <summary>
+        ''' Set by the licence form (DORMELIA_Licence_Manager.Init) from its shared flag of the same
+        ''' name. While it is True, MyApplication_StartupCheckStatus does not ask the licence server
+        ''' for a floating licence that is not yet held.
+        ''' </summary>
+        Public SuppressNetworkLicCheck As Boolean = False
+        ''' <summary>
+        ''' Cleared by the licence form before it opens LicenseSelectForm and read afterwards; when
+        ''' True the form skips its status check and reload.
+        ''' </summary>
+        Public SuppressNetworkLicCheckChangedServer As Boolean = False
+        ''' <summary>
+        ''' The licence version of the floating licence: the product version the server reported.
+        ''' </summary>
+        ReadOnly Property floatingYear() As String
+            Get
+                Return _productVersion
+            End Get
+        End Property
         ''' <summary>
         ''' A license is installed using this function. USe this function to detetrmine if they want a
         ''' floating license or not, and to install the appropriate library.
@@ -30,7 +49,12 @@ Namespace My
             End If
             Return _floatingLicense IsNot Nothing
         End Function
-        Public Function InstallLocalLicense() As Boolean
+        ''' <summary>
+        ''' returnLicense is True when the licence form's button reads "Return Standalone License",
+        ''' that is, when a licence file is installed and the user wants to give it back. Both cases
+        ''' show the same install form with the current licence.
+        ''' </summary>
+        Public Function InstallLocalLicense(Optional returnLicense As Boolean = False) As Boolean
             Dim installDialog As New AuthenticatedLicenseInstallForm
             _localLicense = installDialog.ShowDialog(_localLicenseProvider, _localLicense)
             If _localLicense IsNot Nothing Then
@@ -74,6 +98,23 @@ Namespace My
                 End If
             Loop
 
+        End Sub
+
+        ''' <summary>
+        ''' The check-only startup that the licence form runs before it reads the licence status:
+        ''' it loads the licence as MyApplication_Startup does, but shows no evaluation dialog,
+        ''' because the licence form shows its own.
+        ''' </summary>
+        Public Sub MyApplication_StartupCheckStatus()
+            If SuppressNetworkLicCheck AndAlso _floatingLicense Is Nothing Then
+                Dim useFloating As Boolean = False
+                Try
+                    useFloating = XMLHelper.Read_XML_Value(LocalLicenseProvider._appDataPath & "\ConfigSettings.xml", "/userSettings/FloatingLicenseApp/UseFloatingLicense", "value")
+                Catch ex As Exception
+                End Try
+                If useFloating Then Exit Sub
+            End If
+            LoadLicense()
         End Sub
 
         Public Sub MyApplication_Shutdown(ByVal sender As Object, ByVal e As EventArgs)
