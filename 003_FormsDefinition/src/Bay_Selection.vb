@@ -1422,8 +1422,8 @@ Partial Public Class Bay_Selection
                         psTempName = Mid(ThisDrawing.Name, 1, Len(ThisDrawing.Name) - 4)
 
 
-                        projFolder = ThisDrawing.Path & "\" & psTempName & "-SL"
-                        newPath = projFolder & "\" & newFirst.Name & ".dat"
+                        projFolder = ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & psTempName & "-SL"
+                        newPath = projFolder & System.IO.Path.DirectorySeparatorChar & newFirst.Name & ".dat"
 
 
                         ' Any data file left under the new bay's name is removed before that bay

@@ -217,7 +217,7 @@ Partial Public Class Create_Edit_Bay
         ' The last four characters of the drawing name are dropped: "Site.dwg" becomes "Site", and
         ' points are read from "<path>\Site-SL".
         Dim sDrawingName As String = Mid(ThisDrawing.Name, 1, Len(ThisDrawing.Name) - 4)
-        Dim sFolder As String = ThisDrawing.Path & "\" & sDrawingName & "-SL"
+        Dim sFolder As String = ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & sDrawingName & "-SL"
         Dim oSurfaceStyle As AeccSurfaceStyle = g_oDocument.SurfaceStyles.Item("Standard")
         Dim oTinSurface As AeccTinSurface
         Dim oTinData As New AeccTinCreationData
@@ -233,7 +233,7 @@ Partial Public Class Create_Edit_Bay
             MsgBox("Error trying to create surface: " & Err.Description, MsgBoxStyle.OkOnly)
         Else
             ' The point file is read as PENZ, space delimited.
-            oTinSurface.PointFiles.Add(sFolder & "\" & oForm.Lowest_Surface_Name.Text & ".xyz", "PENZ (space delimited)", False, False, False)
+            oTinSurface.PointFiles.Add(sFolder & System.IO.Path.DirectorySeparatorChar & oForm.Lowest_Surface_Name.Text & ".xyz", "PENZ (space delimited)", False, False, False)
             oTinSurface.Update()
         End If
     End Function

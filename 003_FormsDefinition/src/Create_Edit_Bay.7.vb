@@ -186,7 +186,7 @@ Partial Class Create_Edit_Bay
         If oForm.OptionButton2.Value = True Then
             Total_Points = 0
             Coord_Index = 0
-            FileOpen(1, ThisDrawing.Path & "\SurfacePoints.xyz", OpenMode.Output)
+            FileOpen(1, ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & "SurfacePoints.xyz", OpenMode.Output)
             For Counter = 0 To oForm.Surface_Extents.ListCount - 1
                 oSurface = Nothing
                 oSurfaces = g_oDocument.Surfaces
@@ -245,7 +245,7 @@ Partial Class Create_Edit_Bay
                 If oForm.OptionButton2.Value = True Then
                     ' Each step rereads the file from the start up to point Counter, so the work
                     ' grows with the square of the point count.
-                    FileOpen(1, ThisDrawing.Path & "\SurfacePoints.xyz", OpenMode.Input)
+                    FileOpen(1, ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & "SurfacePoints.xyz", OpenMode.Input)
                     For Point_No = 1 To Total_Points
                         Input(1, File_X)
                         Input(1, File_Y)
@@ -319,9 +319,9 @@ Partial Class Create_Edit_Bay
         ' The last four characters are cut from the drawing name, so "Site.dwg" gives the folder
         ' "Site-SL". If the folder already exists, the MkDir error is ignored.
         Drawing_Name = Mid(ThisDrawing.Name, 1, Len(ThisDrawing.Name) - 4)
-        Folder = ThisDrawing.Path & "\" & Drawing_Name & "-SL"
-        MkDir(ThisDrawing.Path & "\" & Drawing_Name & "-SL")
-        FileOpen(1, Folder & "\" & oForm.Lowest_Surface_Name.Text & ".xyz", OpenMode.Output)
+        Folder = ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & Drawing_Name & "-SL"
+        MkDir(ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & Drawing_Name & "-SL")
+        FileOpen(1, Folder & System.IO.Path.DirectorySeparatorChar & oForm.Lowest_Surface_Name.Text & ".xyz", OpenMode.Output)
         For Counter = 0 To Bay_Count - 1
             ' Each line holds the index, X, Y and elevation in print zones.
             PrintLine(1, Counter, Module1.Temp_Bay_Points(Counter).X, Module1.Temp_Bay_Points(Counter).Y, Module1.Temp_Bay_Points(Counter).Design_Elevation)

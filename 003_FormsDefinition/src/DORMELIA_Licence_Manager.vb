@@ -78,7 +78,7 @@ Public Class DORMELIA_Licence_Manager
             End If
 
             Dim NetWorkLicence As Boolean = False
-            Dim useFloatingLicense As Boolean = XMLHelper.Read_XML_Value(LocalLicenseProvider._appDataPath & "\ConfigSettings.xml", "/userSettings/FloatingLicenseApp/UseFloatingLicense", "value")
+            Dim useFloatingLicense As Boolean = XMLHelper.Read_XML_Value(LocalLicenseProvider._appDataPath & System.IO.Path.DirectorySeparatorChar & "ConfigSettings.xml", "/userSettings/FloatingLicenseApp/UseFloatingLicense", "value")
             If useFloatingLicense = True Then 'floating
                 isNetwork = True
                 If My.Application._floatingLicense IsNot Nothing Then

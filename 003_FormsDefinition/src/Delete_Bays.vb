@@ -196,9 +196,9 @@ Partial Public Class Delete_Bays
             ' This drops the last four characters, the extension, from the drawing name. For a
             ' drawing "Site.dwg" in folder C:\Jobs, bay "B12" maps to C:\Jobs\Site-SL\B12.dat.
             FileName = Mid$(Me.ThisDrawing.Name, 1, Len(Me.ThisDrawing.Name) - 4)
-            FinalDatPath = Me.ThisDrawing.Path & "\" & FileName & "-SL"
+            FinalDatPath = Me.ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & FileName & "-SL"
 
-            FinalDatPath = FinalDatPath & "\" & aname & ".dat"
+            FinalDatPath = FinalDatPath & System.IO.Path.DirectorySeparatorChar & aname & ".dat"
             ' Kill raises an error when the file does not exist. Nothing here catches it, so the
             ' surface below is then left in place.
             Kill((FinalDatPath))

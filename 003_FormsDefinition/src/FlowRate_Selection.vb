@@ -34,11 +34,11 @@ Public Class FlowRate_Selection
         Batch_Name = Mid(ThisDrawing.Name, 1, Len(ThisDrawing.Name) - 4)
 
         Try
-            foldername = ThisDrawing.Path & "\" & Batch_Name & "-SL"
+            foldername = ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & Batch_Name & "-SL"
             ' MkDir raises when the folder already exists, and the empty Catch absorbs it, so the
             ' line after it does not run then.
-            MkDir(ThisDrawing.Path & "\" & Batch_Name & "-SL")
-            newflag = Dir(foldername & "\Flow_Rate.dat") > ""
+            MkDir(ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & Batch_Name & "-SL")
+            newflag = Dir(foldername & System.IO.Path.DirectorySeparatorChar & "Flow_Rate.dat") > ""
         Catch ex As Exception
 
         End Try
@@ -78,7 +78,7 @@ Public Class FlowRate_Selection
             ' The file holds a count and then name and rate pairs, in the order
             ' CommandButton5_Click writes them. Any read error stops loading quietly, and rows
             ' already updated keep their new rates.
-            FileOpen(1, foldername & "\Flow_Rate.dat", OpenMode.Input)
+            FileOpen(1, foldername & System.IO.Path.DirectorySeparatorChar & "Flow_Rate.dat", OpenMode.Input)
             Input(1, nbays)
             For ibay = 0 To nbays - 1
                 Input(1, bname1(ibay))
@@ -135,10 +135,10 @@ Public Class FlowRate_Selection
         Batch_Name = Mid(ThisDrawing.Name, 1, Len(ThisDrawing.Name) - 4)
 
         Try
-            foldername = ThisDrawing.Path & "\" & Batch_Name & "-SL"
+            foldername = ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & Batch_Name & "-SL"
 
-            MkDir(ThisDrawing.Path & "\" & Batch_Name & "-SL")
-            newflag = Dir(foldername & "\Flow_Rate.dat") > ""
+            MkDir(ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & Batch_Name & "-SL")
+            newflag = Dir(foldername & System.IO.Path.DirectorySeparatorChar & "Flow_Rate.dat") > ""
         Catch ex As Exception
 
         End Try
@@ -148,7 +148,7 @@ Public Class FlowRate_Selection
         Try
             ' Output mode replaces any existing file. WriteLine quotes the strings, which is the
             ' form Input reads back.
-            FileOpen(1, foldername & "\Flow_Rate.dat", OpenMode.Output)
+            FileOpen(1, foldername & System.IO.Path.DirectorySeparatorChar & "Flow_Rate.dat", OpenMode.Output)
             WriteLine(1, Flow_Rate_List.Items.Count)
             For i = 0 To Flow_Rate_List.Items.Count - 1
                 WriteLine(1, Flow_Rate_List.Items(i).Text)
@@ -183,13 +183,13 @@ Public Class FlowRate_Selection
 
         Try
             Batch_Name = Mid(ThisDrawing.Name, 1, Len(ThisDrawing.Name) - 4)
-            foldername = ThisDrawing.Path & "\" & Batch_Name & "-SL"
-            MkDir(ThisDrawing.Path & "\" & Batch_Name & "-SL")
+            foldername = ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & Batch_Name & "-SL"
+            MkDir(ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & Batch_Name & "-SL")
         Catch ex As Exception
 
         End Try
 
-        FileOpen(1, foldername & "\Flow_Rate.dat", OpenMode.Input)
+        FileOpen(1, foldername & System.IO.Path.DirectorySeparatorChar & "Flow_Rate.dat", OpenMode.Input)
         Input(1, nbays)
         For i = 0 To nbays - 1
             Input(1, bname(i))

@@ -195,7 +195,7 @@ Public Class GettingStarted
             Dim X As String = MsgBox("Site Leveller default styles have not been found. Would you like to insert the standard Site Leveller Blocks and Styles into the current DWG?", MsgBoxStyle.YesNo)
             If X = vbYes Then
 
-                lmddStyles = Settings_Path & "\Blocks\DefaultBlocks.dwg"
+                lmddStyles = Settings_Path & System.IO.Path.DirectorySeparatorChar & "Blocks" & System.IO.Path.DirectorySeparatorChar & "DefaultBlocks.dwg"
 
                 TextBox1.Text = TextBox1.Text & vbNewLine & vbNewLine & "Default Blocks added to current DWG."
 

@@ -19,13 +19,13 @@ Partial Public Class Grade_Feature_Line
         ' a "<project>-SL" folder next to the drawing. For example "Site.dwg" gives "Site", so bay
         ' "B-01" is read from "<drawing folder>\Site-SL\B-01.txt".
         Project = Mid(ThisDrawing.Name, 1, Len(ThisDrawing.Name) - 4)
-        BaySettings_Path = ThisDrawing.Path & "\" & Project & "-SL"
+        BaySettings_Path = ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & Project & "-SL"
 
         ' File number 1 is also used by Save_Current_Bay_Information, so it must be closed before
         ' that method runs. The 26 Input calls read comma-delimited fields in the order WriteLine
         ' writes them there. A file with fewer fields makes Input throw, and this method has no
         ' handler.
-        FileOpen(1, BaySettings_Path & "\" & Bay_Name & ".txt", OpenMode.Input)
+        FileOpen(1, BaySettings_Path & System.IO.Path.DirectorySeparatorChar & Bay_Name & ".txt", OpenMode.Input)
         Dim aBay1_Design_Surface As String
         Dim aBay1_Max_Elevation As String
         Dim aBay1_Min_Elevation As String
@@ -131,9 +131,9 @@ Partial Public Class Grade_Feature_Line
 
         Try
             Project = Mid(ThisDrawing.Name, 1, Len(ThisDrawing.Name) - 4)
-            BaySettings_Path = ThisDrawing.Path & "\" & Project & "-SL"
+            BaySettings_Path = ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & Project & "-SL"
 
-            FileOpen(1, BaySettings_Path & "\" & Feature_Line.Text & ".txt", OpenMode.Output)
+            FileOpen(1, BaySettings_Path & System.IO.Path.DirectorySeparatorChar & Feature_Line.Text & ".txt", OpenMode.Output)
 
             ' The argument order is the file layout that Read_Bay_Information reads back.
             WriteLine(1, Bays(1).Design_Surface,
@@ -280,8 +280,8 @@ Partial Public Class Grade_Feature_Line
         Dim G_Dif As Double = 1000
         Dim Alt_Grade As Double
         Dim StrmRd1 As System.IO.StreamReader
-        If System.IO.File.Exists(Settings_Path & "\" & "AlternateGrades.txt") Then
-            Dim textFilePath As String = Settings_Path & "\" & "AlternateGrades.txt"
+        If System.IO.File.Exists(Settings_Path & System.IO.Path.DirectorySeparatorChar & "AlternateGrades.txt") Then
+            Dim textFilePath As String = Settings_Path & System.IO.Path.DirectorySeparatorChar & "AlternateGrades.txt"
             StrmRd1 = New System.IO.StreamReader(textFilePath)
 
             Do

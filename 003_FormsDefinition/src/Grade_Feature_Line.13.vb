@@ -626,7 +626,7 @@ Partial Public Class Grade_Feature_Line
             Dwg_Name = Mid(ThisDrawing.Name, 1, Len(ThisDrawing.Name) - 4)
             ' The file sits in a folder named after the drawing with "-SL" added, next to the
             ' drawing.
-            PathString = ThisDrawing.Path & "\" & Dwg_Name & "-SL\Outputs.dat"
+            PathString = ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & Dwg_Name & "-SL" & System.IO.Path.DirectorySeparatorChar & "Outputs.dat"
 
             Input_Data = New StreamReader(PathString)
 

@@ -433,17 +433,17 @@ Partial Public Class Grade_Feature_Line
         ' beside the drawing.
         FileName = Mid(ThisDrawing.Name, 1, Len(ThisDrawing.Name) - 4)
 
-        myFolder = ThisDrawing.Path & "\" & FileName & "-SL"
+        myFolder = ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & FileName & "-SL"
 
         If PathExists(myFolder, True) = False Then
-            MkDir(ThisDrawing.Path & "\" & FileName & "-SL")
+            MkDir(ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & FileName & "-SL")
         End If
 
-        Kill(myFolder & "\" & Feature_Line.Text & ".dat")
+        Kill(myFolder & System.IO.Path.DirectorySeparatorChar & Feature_Line.Text & ".dat")
 
         ' The field order in WriteLine is the file's layout. Adding or moving a field changes what
         ' each position means.
-        FileOpen(1, myFolder & "\" & Feature_Line.Text & ".dat", OpenMode.Output)
+        FileOpen(1, myFolder & System.IO.Path.DirectorySeparatorChar & Feature_Line.Text & ".dat", OpenMode.Output)
 
         'Now write the file away
         WriteLine(1, _
@@ -512,11 +512,11 @@ Partial Public Class Grade_Feature_Line
         End If
 
         FileName = Mid(ThisDrawing.Name, 1, Len(ThisDrawing.Name) - 4)
-        myFolder = ThisDrawing.Path & "\" & FileName & "-SL"
+        myFolder = ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & FileName & "-SL"
         ' MkDir fails when the folder exists, and On Error Resume Next skips that failure.
-        MkDir(ThisDrawing.Path & "\" & FileName & "-SL")
+        MkDir(ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & FileName & "-SL")
 
-        FileOpen(1, myFolder & "\Bay_Backup.dat", OpenMode.Output)
+        FileOpen(1, myFolder & System.IO.Path.DirectorySeparatorChar & "Bay_Backup.dat", OpenMode.Output)
 
         'Now write the file away
         WriteLine(1, _

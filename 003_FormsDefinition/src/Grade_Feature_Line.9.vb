@@ -38,13 +38,13 @@ Partial Public Class Grade_Feature_Line
         ' folder "Site-SL".
         JOB_NAME = Mid(ThisDrawing.Name, 1, Len(ThisDrawing.Name) - 4)
 
-        FULL_PATH = ThisDrawing.Path & "\" & JOB_NAME & "-SL"
+        FULL_PATH = ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & JOB_NAME & "-SL"
 
-        FULL_NAME = FULL_PATH & "\" & Feature_Line1 & ".dat"
+        FULL_NAME = FULL_PATH & System.IO.Path.DirectorySeparatorChar & Feature_Line1 & ".dat"
 
         If PathExists(FULL_PATH, True) = True Then
         Else
-            MkDir(ThisDrawing.Path & "\" & JOB_NAME & "-SL")
+            MkDir(ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & JOB_NAME & "-SL")
         End If
 
 
@@ -98,7 +98,7 @@ Partial Public Class Grade_Feature_Line
 
         '-------------------------------------------------
 
-        FileOpen(1, FULL_PATH & "\" & Feature_Line1 & ".dat", OpenMode.Input)
+        FileOpen(1, FULL_PATH & System.IO.Path.DirectorySeparatorChar & Feature_Line1 & ".dat", OpenMode.Input)
 
         Input(1, Store_First_Line)              '1
         Input(1, Store_Hinge_Point)             '2
@@ -256,10 +256,10 @@ Partial Public Class Grade_Feature_Line
 
 
         JOB_NAME = Mid(ThisDrawing.Name, 1, Len(ThisDrawing.Name) - 4)
-        FULL_PATH = ThisDrawing.Path & "\" & JOB_NAME & "-SL"
+        FULL_PATH = ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & JOB_NAME & "-SL"
         ' MkDir runs every time. When the folder exists, the error is passed over by On Error
         ' Resume Next.
-        MkDir(ThisDrawing.Path & "\" & JOB_NAME & "-SL")
+        MkDir(ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & JOB_NAME & "-SL")
 
 
         '-------------------------------------------------
@@ -304,7 +304,7 @@ Partial Public Class Grade_Feature_Line
         Dim Store_No_lable As String
         '-------------------------------------------------
 
-        FileOpen(1, FULL_PATH & "\" & "Bay_Backup.dat", OpenMode.Input)
+        FileOpen(1, FULL_PATH & System.IO.Path.DirectorySeparatorChar & "Bay_Backup.dat", OpenMode.Input)
 
         Input(1, Store_Hinge_Point_Ch)          '1
         Input(1, Store_Hinge_Point)             '2

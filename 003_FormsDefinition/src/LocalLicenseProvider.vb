@@ -11,12 +11,12 @@ Friend Class LocalLicenseProvider
     Public Shared _programName As String = "Site Leveller"
     Public Shared _evalPassword As String = "EVAL_PASSWORD_PLACEHOLDER"
     Public Shared _programsYearVersion As Integer = 2021
-    Public Shared _appDataPath As String = "C:\ProgramData\DORMELIA\Site Leveller\Settings"
+    Public Shared _appDataPath As String = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "DORMELIA", "Site Leveller", "Settings")
     ''' <summary>
     ''' Built from _appDataPath when the class initialises, so _appDataPath must stay declared above
     ''' it.
     ''' </summary>
-    Public Shared _licenseFile As String = _appDataPath & "\DORMELIAStandalone.lic"
+    Public Shared _licenseFile As String = _appDataPath & System.IO.Path.DirectorySeparatorChar & "DORMELIAStandalone.lic"
 
 
     'Overrides and AuthenticateKey made to check for a number in license key

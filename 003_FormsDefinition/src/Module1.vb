@@ -312,11 +312,11 @@ Module Module1
         MyShell = CreateObject("WScript.Shell")
         ' Settings_Path is set only when it is empty, so a value set earlier is kept.
         If Settings_Path = "" Then
-            Settings_Path = "C:\ProgramData\DORMELIA\Site Leveller\Settings"
-            If (System.IO.File.Exists(Settings_Path & "\Colours.dat")) Then
+            Settings_Path = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "DORMELIA", "Site Leveller", "Settings")
+            If (System.IO.File.Exists(Settings_Path & System.IO.Path.DirectorySeparatorChar & "Colours.dat")) Then
             Else
-                Settings_Path = "C:\ProgramData\DORMELIA\Site Leveller\Settings"
-                If (System.IO.File.Exists(Settings_Path & "\Colours.dat")) Then
+                Settings_Path = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "DORMELIA", "Site Leveller", "Settings")
+                If (System.IO.File.Exists(Settings_Path & System.IO.Path.DirectorySeparatorChar & "Colours.dat")) Then
                 Else
                 End If
             End If
@@ -337,14 +337,14 @@ Module Module1
         ' becomes "Site A", and the settings go to "<drawing folder>\Site A-SL".
         aReducedFileName1 = Mid$(ThisDrawing.Name, 1, Len(ThisDrawing.Name) - 4)
 
-        asFile = ThisDrawing.Path & "\" & aReducedFileName1 & "-SL"
+        asFile = ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & aReducedFileName1 & "-SL"
 
         ' MkDir raises an error when the folder already exists. On Error Resume Next lets the save
         ' go on into the existing folder.
-        MkDir(ThisDrawing.Path & "\" & aReducedFileName1 & "-SL")
+        MkDir(ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & aReducedFileName1 & "-SL")
         'Check Calc_Settings File
 
-        Path_Ex = Dir$(asFile & "\Calc_Settings.dat") > ""
+        Path_Ex = Dir$(asFile & System.IO.Path.DirectorySeparatorChar & "Calc_Settings.dat") > ""
         ' Dir$ returns "" when nothing matches, so Path_Ex is True only if the file exists.
         ' Defaults apply only when the drawing has no calc settings file yet; otherwise the
         ' current in-memory values are written out unchanged.
@@ -371,7 +371,7 @@ Module Module1
 
         'Calc_Settings Load End
 
-        FileOpen(1, asFile & "\Calc_Settings.dat", OpenMode.Output)
+        FileOpen(1, asFile & System.IO.Path.DirectorySeparatorChar & "Calc_Settings.dat", OpenMode.Output)
 
         ' This writes one line of 18 comma-separated values. Open_Settings_File reads them back
         ' purely by position, so this order is the file format and both must change together.
@@ -430,17 +430,17 @@ Module Module1
         On Error Resume Next
 
         aReducedFileName1 = Mid$(ThisDrawing.Name, 1, Len(ThisDrawing.Name) - 4)
-        asFile = ThisDrawing.Path & "\" & aReducedFileName1 & "-SL"
+        asFile = ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & aReducedFileName1 & "-SL"
 
-        MkDir(ThisDrawing.Path & "\" & aReducedFileName1 & "-SL")
+        MkDir(ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & aReducedFileName1 & "-SL")
         'Check Calc_Settings File
 
-        Path_Ex = Dir$(asFile & "\Calc_Settings.dat") > ""
+        Path_Ex = Dir$(asFile & System.IO.Path.DirectorySeparatorChar & "Calc_Settings.dat") > ""
 
 
         If Path_Ex = True Then
 
-            FileOpen(1, asFile & "\Calc_Settings.dat", OpenMode.Input)
+            FileOpen(1, asFile & System.IO.Path.DirectorySeparatorChar & "Calc_Settings.dat", OpenMode.Input)
             ' The 18 values are read in the order Save_Settings_File wrote them. The local names
             ' differ from the fields they end up in (Cut_Factor goes to ETD, CF_Ratio to CFC,
             ' CF_Buffer to CFF); only the position counts.
@@ -518,7 +518,7 @@ Module Module1
         Dim asFile, Setting_File As String
 
         asFile = Settings_Path
-        Setting_File = asFile & "\Colours.dat"
+        Setting_File = asFile & System.IO.Path.DirectorySeparatorChar & "Colours.dat"
         ' All of these readers and writers use file number 1, so none may run while another has
         ' that number open.
         FileOpen(1, Setting_File, OpenMode.Output)
@@ -539,7 +539,7 @@ Module Module1
         Dim asFile, Setting_File As String
 
         asFile = Settings_Path
-        Setting_File = asFile & "\Colours.dat"
+        Setting_File = asFile & System.IO.Path.DirectorySeparatorChar & "Colours.dat"
         FileOpen(1, Setting_File, OpenMode.Input)
         ' This reads 23 lines in Blue, Green, Red order. Nothing here catches an error, so the
         ' file must exist and hold all 23.
@@ -571,7 +571,7 @@ Module Module1
         Dim asFile, Setting_File As String
         Dim i, aC As Integer
         asFile = Settings_Path
-        Setting_File = asFile & "\Label_Styles.dat"
+        Setting_File = asFile & System.IO.Path.DirectorySeparatorChar & "Label_Styles.dat"
         Try
             FileOpen(1, Setting_File, OpenMode.Output)
             ' Only styles 0–122 of the 1001 slots are stored. Each style is one 12-value header
@@ -598,7 +598,7 @@ Module Module1
         Dim asFile, aSettings As String
         Dim aC As Integer
         asFile = Settings_Path
-        aSettings = asFile & "\Label_Styles.dat"
+        aSettings = asFile & System.IO.Path.DirectorySeparatorChar & "Label_Styles.dat"
 
         Try
             FileOpen(1, aSettings, OpenMode.Input)
@@ -647,7 +647,7 @@ Module Module1
         Dim i, asCOL_COUNT As Integer
         Dim asFile, Setting_File As String
         asFile = Settings_Path
-        Setting_File = asFile & "\Table_Styles.dat"
+        Setting_File = asFile & System.IO.Path.DirectorySeparatorChar & "Table_Styles.dat"
         FileOpen(1, Setting_File, OpenMode.Output)
         ' The file holds 123 styles, each one header line plus 41 column lines (0–40), giving
         ' 5,166 lines. Prefix is written last in each column line, after Extra_Row, unlike the
@@ -666,7 +666,7 @@ Module Module1
         Dim asFile, aTable_Settings As String
 
         asFile = Settings_Path
-        aTable_Settings = asFile & "\Table_Styles.dat"
+        aTable_Settings = asFile & System.IO.Path.DirectorySeparatorChar & "Table_Styles.dat"
         Try
 
             FileOpen(1, aTable_Settings, OpenMode.Input)
@@ -701,7 +701,7 @@ Module Module1
         Dim i, ac As Integer
         Dim asFile, Setting_File As String
         asFile = Settings_Path
-        Setting_File = asFile & "\Bay_Arrow_Styles.dat"
+        Setting_File = asFile & System.IO.Path.DirectorySeparatorChar & "Bay_Arrow_Styles.dat"
         FileOpen(1, Setting_File, OpenMode.Output)
         ' There are 123 styles, each a 5-value header line plus 41 attribute lines. The 51-slot
         ' Attribute_Entries array is filled only up to 40.
@@ -718,7 +718,7 @@ Module Module1
         Dim i, ac As Integer
         Dim asFile, Setting_File As String
         asFile = Settings_Path
-        Setting_File = asFile & "\Bay_Arrow_Styles.dat"
+        Setting_File = asFile & System.IO.Path.DirectorySeparatorChar & "Bay_Arrow_Styles.dat"
         FileOpen(1, Setting_File, OpenMode.Input)
         For i = 0 To 122  'Arrow Styles
             Input(1, LForm_Bay_Arrow_Styles(i).Bay_Arrow_Name)
@@ -744,7 +744,7 @@ Module Module1
         Dim aC, aD As Integer
         Dim asFile, aSetting_Path As String
         asFile = Settings_Path
-        aSetting_Path = asFile & "\Global_Settings.dat"
+        aSetting_Path = asFile & System.IO.Path.DirectorySeparatorChar & "Global_Settings.dat"
         FileOpen(1, aSetting_Path, OpenMode.Output)
         ' All 58 values go on one line. MaxMin_Block2–4 come after STR_8 here, not after
         ' MaxMin_Block as in the structure. Open_Global_Settings reads this file order, so a new
@@ -799,7 +799,7 @@ Module Module1
         frm_Settings.Bay_Z_Layers.Items.Clear() 'Bay_Z_Layers
         frm_Settings.Cut_Fill_Layers.Items.Clear() 'Cut_Fill_Layers
         asFile = Settings_Path
-        aSetting_Path = asFile & "\Global_Settings.dat"
+        aSetting_Path = asFile & System.IO.Path.DirectorySeparatorChar & "Global_Settings.dat"
         frm_Settings.aGrade_List.Items.Clear()
         frm_Settings.Alternate_Grades_List.Items.Clear()
 

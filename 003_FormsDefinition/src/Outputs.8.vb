@@ -409,7 +409,7 @@ Partial Public Class Outputs
             ' The last four characters of the drawing name are dropped, so "Site.dwg" gives a
             ' settings file "Site-SL\Outputs.dat" in the drawing's folder.
             xName = Mid(ThisDrawing.Name, 1, Len(ThisDrawing.Name) - 4)
-            LocationSL = ThisDrawing.Path & "\" & xName & "-SL\Outputs.dat"
+            LocationSL = ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & xName & "-SL" & System.IO.Path.DirectorySeparatorChar & "Outputs.dat"
 
             sr = New StreamReader(LocationSL)
 
@@ -491,7 +491,7 @@ Partial Public Class Outputs
         Dim LocOffsetTXT As String 'location and name of file Outputs.dat
         Dim xname As String
         xname = Mid(ThisDrawing.Name, 1, Len(ThisDrawing.Name) - 4)
-        LocOffsetTXT = ThisDrawing.Path & "\" & xname & "-SL\Outputs.dat"
+        LocOffsetTXT = ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & xname & "-SL" & System.IO.Path.DirectorySeparatorChar & "Outputs.dat"
 
         Dim sw As StreamWriter = New StreamWriter(LocOffsetTXT)
 

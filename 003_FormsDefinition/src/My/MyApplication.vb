@@ -24,9 +24,9 @@ Namespace My
                 StartFloatingLicenseTimer()
                 ' The settings are only saved once a licence was obtained. UseFloatingLicense
                 ' decides which path LoadLicense takes at the next startup.
-                XMLHelper.Write_XML_Value(LocalLicenseProvider._appDataPath & "\ConfigSettings.xml", "/userSettings/FloatingLicenseApp/UseFloatingLicense", "value", True)
-                XMLHelper.Write_XML_Value(LocalLicenseProvider._appDataPath & "\ConfigSettings.xml", "/userSettings/FloatingLicenseApp/LicenseServerAddress", "value", serverAddress)
-                XMLHelper.Write_XML_Value(LocalLicenseProvider._appDataPath & "\ConfigSettings.xml", "/userSettings/FloatingLicenseApp/LicenseServerPort", "value", serverPort)
+                XMLHelper.Write_XML_Value(LocalLicenseProvider._appDataPath & System.IO.Path.DirectorySeparatorChar & "ConfigSettings.xml", "/userSettings/FloatingLicenseApp/UseFloatingLicense", "value", True)
+                XMLHelper.Write_XML_Value(LocalLicenseProvider._appDataPath & System.IO.Path.DirectorySeparatorChar & "ConfigSettings.xml", "/userSettings/FloatingLicenseApp/LicenseServerAddress", "value", serverAddress)
+                XMLHelper.Write_XML_Value(LocalLicenseProvider._appDataPath & System.IO.Path.DirectorySeparatorChar & "ConfigSettings.xml", "/userSettings/FloatingLicenseApp/LicenseServerPort", "value", serverPort)
             End If
             Return _floatingLicense IsNot Nothing
         End Function
@@ -36,7 +36,7 @@ Namespace My
             If _localLicense IsNot Nothing Then
                 ' Choosing a local licence clears the floating flag. The saved server address and
                 ' port are left in place.
-                XMLHelper.Write_XML_Value(LocalLicenseProvider._appDataPath & "\ConfigSettings.xml", "/userSettings/FloatingLicenseApp/UseFloatingLicense", "value", False)
+                XMLHelper.Write_XML_Value(LocalLicenseProvider._appDataPath & System.IO.Path.DirectorySeparatorChar & "ConfigSettings.xml", "/userSettings/FloatingLicenseApp/UseFloatingLicense", "value", False)
             End If
             Return _localLicense IsNot Nothing
         End Function
@@ -178,8 +178,8 @@ Namespace My
 
         End Function
         Public Function LoadFloatingLicense() As Boolean
-            If _floatingLicense Is Nothing AndAlso Not String.IsNullOrEmpty(XMLHelper.Read_XML_Value(LocalLicenseProvider._appDataPath & "\ConfigSettings.xml", "/userSettings/FloatingLicenseApp/LicenseServerAddress", "value")) Then
-                _floatingLicense = GetFloatingLicense(XMLHelper.Read_XML_Value(LocalLicenseProvider._appDataPath & "\ConfigSettings.xml", "/userSettings/FloatingLicenseApp/LicenseServerAddress", "value"), XMLHelper.Read_XML_Value(LocalLicenseProvider._appDataPath & "\ConfigSettings.xml", "/userSettings/FloatingLicenseApp/LicenseServerPort", "value"))
+            If _floatingLicense Is Nothing AndAlso Not String.IsNullOrEmpty(XMLHelper.Read_XML_Value(LocalLicenseProvider._appDataPath & System.IO.Path.DirectorySeparatorChar & "ConfigSettings.xml", "/userSettings/FloatingLicenseApp/LicenseServerAddress", "value")) Then
+                _floatingLicense = GetFloatingLicense(XMLHelper.Read_XML_Value(LocalLicenseProvider._appDataPath & System.IO.Path.DirectorySeparatorChar & "ConfigSettings.xml", "/userSettings/FloatingLicenseApp/LicenseServerAddress", "value"), XMLHelper.Read_XML_Value(LocalLicenseProvider._appDataPath & System.IO.Path.DirectorySeparatorChar & "ConfigSettings.xml", "/userSettings/FloatingLicenseApp/LicenseServerPort", "value"))
                 If _floatingLicense IsNot Nothing Then
                     Dim year As Integer = 0
                     Try
@@ -213,7 +213,7 @@ Namespace My
         Public Function LoadFloatingLicenseRenew() As Boolean
             ' Unlike LoadFloatingLicense, this always requests a licence from the server, even
             ' while one is held, and replaces the stored one with the result.
-            _floatingLicense = GetFloatingLicense(XMLHelper.Read_XML_Value(LocalLicenseProvider._appDataPath & "\ConfigSettings.xml", "/userSettings/FloatingLicenseApp/LicenseServerAddress", "value"), XMLHelper.Read_XML_Value(LocalLicenseProvider._appDataPath & "\ConfigSettings.xml", "/userSettings/FloatingLicenseApp/LicenseServerPort", "value"))
+            _floatingLicense = GetFloatingLicense(XMLHelper.Read_XML_Value(LocalLicenseProvider._appDataPath & System.IO.Path.DirectorySeparatorChar & "ConfigSettings.xml", "/userSettings/FloatingLicenseApp/LicenseServerAddress", "value"), XMLHelper.Read_XML_Value(LocalLicenseProvider._appDataPath & System.IO.Path.DirectorySeparatorChar & "ConfigSettings.xml", "/userSettings/FloatingLicenseApp/LicenseServerPort", "value"))
             If _floatingLicense IsNot Nothing Then
                 Dim year As Integer = 0
                 Try
@@ -243,7 +243,7 @@ Namespace My
                 ' The stored setting is converted to Boolean. A missing file or an unreadable
                 ' value lands in the empty Catch, and the function then returns its default of
                 ' False, which leads to the evaluation dialog.
-                Dim _uselicenseFloating As Boolean = XMLHelper.Read_XML_Value(LocalLicenseProvider._appDataPath & "\ConfigSettings.xml", "/userSettings/FloatingLicenseApp/UseFloatingLicense", "value")
+                Dim _uselicenseFloating As Boolean = XMLHelper.Read_XML_Value(LocalLicenseProvider._appDataPath & System.IO.Path.DirectorySeparatorChar & "ConfigSettings.xml", "/userSettings/FloatingLicenseApp/UseFloatingLicense", "value")
                 If _uselicenseFloating Then
                     Return LoadFloatingLicense()
                 Else
