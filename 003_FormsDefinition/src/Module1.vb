@@ -2,7 +2,7 @@ Imports Autodesk.AutoCAD.ApplicationServices
 Imports Autodesk.AutoCAD.DatabaseServices
 Imports Autodesk.AutoCAD.Interop
 
-Module Module1
+Public Module Module1
 
     Public dormeliaForm As New DORMELIA_Licence_Manager
     'Control_Variables

@@ -238,20 +238,6 @@ Partial Public Class Outputs
         BR_List.Items.Remove(BR_List.SelectedItems(0))
     End Sub
 
-    Sub Add_All_Bays_For_Arrows()
-        Dim n As Integer
-        Dim item As ListViewItem
-
-        BA_List.Items.Clear()
-
-        ' Replaces the whole list, giving every bay the arrow style currently shown.
-        For n = 0 To BA_Bay_List.Items.Count - 1
-            item = BA_List.Items.Add(BA_Bay_List.Items(n))
-            item.SubItems.Add(Bay_Arrow_List.Text)
-        Next
-
-    End Sub
-
     Private Sub CommandButton51_Click(sender As Object, e As EventArgs) Handles CommandButton51.Click
         Add_All_Bays_For_Arrows()
     End Sub
