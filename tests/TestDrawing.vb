@@ -1,0 +1,28 @@
+Imports Autodesk.AutoCAD.ApplicationServices
+Imports Autodesk.AutoCAD.Interop
+
+''' <summary>
+''' Opens a drawing on the host stand-in, in a folder of its own with its own copy of the shipped
+''' settings as Settings_Path, as the program finds them after installation.
+''' </summary>
+Public Module TestDrawing
+    Public Function Open(Optional lines As String = "") As AcadDocument
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "sl-test-" & Guid.NewGuid().ToString("N"))
+        Dim settings = IO.Path.Combine(folder, "Settings")
+        IO.Directory.CreateDirectory(settings)
+        For Each f In IO.Directory.GetFiles(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Settings"))
+            IO.File.Copy(f, IO.Path.Combine(settings, IO.Path.GetFileName(f)))
+        Next
+        Module1.Settings_Path = settings
+        Dim file = IO.Path.Combine(folder, "Test.dwg")
+        IO.File.WriteAllText(file, lines)
+        Dim doc = New AcadDocument With {.Name = "Test.dwg", .Path = folder}
+        Application.DocumentManager.MdiActiveDocument = New Document(doc)
+        Return doc
+    End Function
+
+    ''' <summary>The drawing's per-drawing folder, where the program keeps its files.</summary>
+    Public Function SL(doc As AcadDocument, file As String) As String
+        Return IO.Path.Combine(doc.Path, "Test-SL", file)
+    End Function
+End Module
