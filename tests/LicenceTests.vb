@@ -1,0 +1,21 @@
+Public Class LicenceTests
+
+    ''' <summary>J1: a licensed command opens the licence manager and, closed, stays shut.</summary>
+    <Test>
+    Public Sub Licensed_command_stays_shut()
+        Dim doc = TestDrawing.Open()
+        Dialogs.Reset()
+        Dialogs.Answer(Sub(f)
+                           Assert.That(f, [Is].InstanceOf(GetType(DORMELIA_Licence_Manager)))
+                           Assert.That(CType(f, DORMELIA_Licence_Manager).ButtonEval.Visible, [Is].False)
+                           Dialogs.FindButton(f, "Close").PerformClick()
+                       End Sub)
+        Call New Module1.SL_Commands().BayVolumes()
+        Assert.That(Dialogs.Seen.Count, [Is].EqualTo(1))
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
+        Assert.That(IO.File.Exists(TestDrawing.SL(doc, "Calc_Settings.dat")), [Is].False)
+        Assert.That(Forms_Definition.Forms_Definition.frm_Bay_Selection.Visible, [Is].False)
+        Assert.That(IO.File.Exists(LocalLicenseProvider._licenseFile), [Is].False)
+    End Sub
+
+End Class
