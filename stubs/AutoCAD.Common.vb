@@ -124,7 +124,16 @@ Namespace Autodesk.AutoCAD.Interop.Common
 
     Public Class AcadPoint
         Inherits AcadObject
-        Public Property Coordinates As Double() = {0, 0, 0}
+        Private _Coordinates As Double() = {0, 0, 0}
+        ''' <summary>Handed out as a copy, as COM hands out a variant.</summary>
+        Public Property Coordinates As Double()
+            Get
+                Return _Coordinates.Clone()
+            End Get
+            Set(value As Double())
+                _Coordinates = Geometry.Point3(value)
+            End Set
+        End Property
         Friend Overrides Sub Transform(map As Func(Of Double(), Double()))
             Coordinates = map(Coordinates)
         End Sub
@@ -132,7 +141,16 @@ Namespace Autodesk.AutoCAD.Interop.Common
 
     Public Class AcadText
         Inherits AcadObject
-        Public Property InsertionPoint As Object = New Double() {0, 0, 0}
+        Private _InsertionPoint As Double() = {0, 0, 0}
+        ''' <summary>Handed out as a copy, as COM hands out a variant.</summary>
+        Public Property InsertionPoint As Object
+            Get
+                Return _InsertionPoint.Clone()
+            End Get
+            Set(value As Object)
+                _InsertionPoint = Geometry.Point3(value)
+            End Set
+        End Property
         Public Property TextString As String = ""
         Public Property Height As Double = 1
         Friend Overrides Sub Transform(map As Func(Of Double(), Double()))
@@ -142,7 +160,16 @@ Namespace Autodesk.AutoCAD.Interop.Common
 
     Public Class AcadMText
         Inherits AcadObject
-        Public Property InsertionPoint As Object = New Double() {0, 0, 0}
+        Private _InsertionPoint As Double() = {0, 0, 0}
+        ''' <summary>Handed out as a copy, as COM hands out a variant.</summary>
+        Public Property InsertionPoint As Object
+            Get
+                Return _InsertionPoint.Clone()
+            End Get
+            Set(value As Object)
+                _InsertionPoint = Geometry.Point3(value)
+            End Set
+        End Property
         Public Property TextString As String = ""
         Public Property Width As Double
         Public Property Height As Double = 1
@@ -159,8 +186,26 @@ Namespace Autodesk.AutoCAD.Interop.Common
 
     Public Class AcadLine
         Inherits AcadObject
-        Public Property StartPoint As Object = New Double() {0, 0, 0}
-        Public Property EndPoint As Object = New Double() {0, 0, 0}
+        Private _StartPoint As Double() = {0, 0, 0}
+        ''' <summary>Handed out as a copy, as COM hands out a variant.</summary>
+        Public Property StartPoint As Object
+            Get
+                Return _StartPoint.Clone()
+            End Get
+            Set(value As Object)
+                _StartPoint = Geometry.Point3(value)
+            End Set
+        End Property
+        Private _EndPoint As Double() = {0, 0, 0}
+        ''' <summary>Handed out as a copy, as COM hands out a variant.</summary>
+        Public Property EndPoint As Object
+            Get
+                Return _EndPoint.Clone()
+            End Get
+            Set(value As Object)
+                _EndPoint = Geometry.Point3(value)
+            End Set
+        End Property
         Public ReadOnly Property Angle As Double
             Get
                 Dim a = Math.Atan2(EndPoint(1) - StartPoint(1), EndPoint(0) - StartPoint(0))
@@ -297,7 +342,16 @@ Namespace Autodesk.AutoCAD.Interop.Common
     Public Class AcadBlockReference
         Inherits AcadObject
         Public Property Name As String = ""
-        Public Property InsertionPoint As Object = New Double() {0, 0, 0}
+        Private _InsertionPoint As Double() = {0, 0, 0}
+        ''' <summary>Handed out as a copy, as COM hands out a variant.</summary>
+        Public Property InsertionPoint As Object
+            Get
+                Return _InsertionPoint.Clone()
+            End Get
+            Set(value As Object)
+                _InsertionPoint = Geometry.Point3(value)
+            End Set
+        End Property
         Public Property XScaleFactor As Double = 1
         Public Property YScaleFactor As Double = 1
         Public Property ZScaleFactor As Double = 1
@@ -320,7 +374,16 @@ Namespace Autodesk.AutoCAD.Interop.Common
     ''' <summary>A table: cells of text, column widths, a table style.</summary>
     Public Class AcadTable
         Inherits AcadObject
-        Public Property InsertionPoint As Object = New Double() {0, 0, 0}
+        Private _InsertionPoint As Double() = {0, 0, 0}
+        ''' <summary>Handed out as a copy, as COM hands out a variant.</summary>
+        Public Property InsertionPoint As Object
+            Get
+                Return _InsertionPoint.Clone()
+            End Get
+            Set(value As Object)
+                _InsertionPoint = Geometry.Point3(value)
+            End Set
+        End Property
         Public Property StyleName As String = "Standard"
         Public Property RegenerateTableSuppressed As Boolean
         Public Property Rows As Integer
@@ -569,6 +632,10 @@ Namespace Autodesk.AutoCAD.Interop.Common
 
     ''' <summary>Plane geometry shared by the entities and the Civil stand-in.</summary>
     Public Module Geometry
+        Public Function Point3(p As Object) As Double()
+            Return New Double() {CDbl(p(0)), CDbl(p(1)), If(UBound(p) >= 2, CDbl(p(2)), 0)}
+        End Function
+
         Public Function SignedArea(points As IList(Of Double())) As Double
             Dim a = 0.0
             For i = 0 To points.Count - 1

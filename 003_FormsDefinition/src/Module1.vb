@@ -1445,15 +1445,15 @@ Public Module Module1
             MyShell = CreateObject("WScript.Shell")
 
             Dim Settings As String
-            Dim asFile As String = "C:\ProgramData\DORMELIA\Site Leveller\Settings"
+            Dim asFile As String = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "DORMELIA", "Site Leveller", "Settings")
 
-            If (System.IO.File.Exists(asFile & "\Colours.dat")) Then
-                Settings = "C:\ProgramData\DORMELIA\Site Leveller\Tutorial Files"
+            If (System.IO.File.Exists(asFile & System.IO.Path.DirectorySeparatorChar & "Colours.dat")) Then
+                Settings = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "DORMELIA", "Site Leveller", "Tutorial Files")
             Else
-                Settings = "C:\ProgramData\DORMELIA\Site Leveller\Tutorial Files"
+                Settings = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "DORMELIA", "Site Leveller", "Tutorial Files")
 
             End If
-            Call System.Diagnostics.Process.Start("explorer.exe", Settings)
+            Call System.Diagnostics.Process.Start(Settings)
         End Sub
 
         <Autodesk.AutoCAD.Runtime.CommandMethod("SITELEVELLERVERSIONDETAILS")>
