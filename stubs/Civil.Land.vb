@@ -308,7 +308,12 @@ Namespace Autodesk.AECC.Interop.Land
             Dim own = Triangles()
             SourcePoints.Clear()
             For Each p In CivilGeometry.Vertices(own)
-                If Double.IsNaN(CivilGeometry.ElevationAt(other, p(0), p(1))) OrElse CivilGeometry.OnBorder(other, p) Then SourcePoints.Add(p)
+                Dim z = CivilGeometry.ElevationAt(other, p(0), p(1))
+                If Double.IsNaN(z) Then
+                    SourcePoints.Add(p)
+                ElseIf CivilGeometry.OnBorder(other, p) Then
+                    SourcePoints.Add(New Double() {p(0), p(1), z})
+                End If
             Next
             SourcePoints.AddRange(CivilGeometry.Vertices(other))
             Breaklines.Items.Clear()
