@@ -10,7 +10,7 @@ Imports System.Math
 Partial Public Class Outputs
 	Inherits System.Windows.Forms.Form
 	
-	Private Sub CommandButton51_Click() Handles CommandButton51.Click 'Sign off all levels
+	Private Sub CommandButton51_Click() 'Sign off all levels
 		Dim Row As Integer
 		Dim Level_A, Levels_Output, Value As Object
 		Levels_Output.ListItems.Clear()
@@ -171,7 +171,7 @@ exit_command:
 		
 	End Sub
 	
-	Private Sub CommandButton54_Click() Handles CommandButton54.Click
+	Private Sub CommandButton54_Click()
 		
 		
 	End Sub
@@ -180,7 +180,7 @@ exit_command:
 		
 	End Sub
 	
-	Private Sub CommandButton57_Click() Handles CommandButton57.Click ' add Levels to ALL Bays
+	Private Sub CommandButton57_Click() ' add Levels to ALL Bays
 		
 		Dim Row As Integer
 		Dim Level_Let_A, Bays As Object
@@ -195,7 +195,7 @@ exit_command:
 		
 	End Sub
 	
-	Private Sub CommandButton58_Click() Handles CommandButton58.Click ' remove level from SELECTED Bay
+	Private Sub CommandButton58_Click() ' remove level from SELECTED Bay
 		' With no row selected, the failed removal is ignored.
 		On Error Resume Next
 		
@@ -231,7 +231,7 @@ exit_command:
 		'Does not do anything!
 	End Sub
 	
-	Private Sub CommandButton62_Click() Handles CommandButton62.Click 'Make label list box using combo box as reference
+	Private Sub CommandButton62_Click() 'Make label list box using combo box as reference
 		Dim Site_List, Style_List, Output_List As Object
 		Dim TheAppxui, doc, tempdatabase, oSite As Object
 		TheAppxui = ThisDrawing.Application.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3")

@@ -68,7 +68,7 @@ Partial Public Class Outputs
         End If
     End Sub
 
-    Private Sub CommandButton65_Click() Handles CommandButton65.Click
+    Private Sub CommandButton65_Click()
 
         Dim Site_Name_List As Object
         Dim Feature_Output_List As Object

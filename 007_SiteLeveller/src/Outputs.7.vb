@@ -46,12 +46,6 @@ Partial Public Class Outputs
     Private Sub CommandButton49_Click() Handles CommandButton49.Click
     End Sub
 
-    Private Sub CommandButton5_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CommandButton5.Click
-        ' The settings are saved before the form is hidden, so any values entered on it are kept.
-        Call Save_Outputs_Form()
-        Me.Hide()
-    End Sub
-
     Private Sub CommandButton51_Click() Handles CommandButton51.Click
         Dim A As Object
         Dim B As Object
