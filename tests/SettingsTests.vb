@@ -2,7 +2,7 @@ Public Class SettingsTests
 
     <Test>
     Public Sub Calculation_settings_round_trip_and_defaults()
-        Dim doc = TestDrawing.Open()
+        Dim doc = TestDrawing.OpenSample()
         Module1.Open_Settings_File()
         Assert.That(IO.File.Exists(TestDrawing.SL(doc, "Calc_Settings.dat")), "defaults written")
         Assert.That(Module1.Calc_Settings.CF_Ratio, [Is].EqualTo(1.3))

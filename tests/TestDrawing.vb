@@ -6,6 +6,7 @@ Imports Autodesk.AutoCAD.Interop
 ''' settings as Settings_Path, as the program finds them after installation.
 ''' </summary>
 Public Module TestDrawing
+    ''' <summary>Writes the drawing file (the host's format, see README) and opens it as the active drawing.</summary>
     Public Function Open(Optional lines As String = "") As AcadDocument
         Dim folder = IO.Path.Combine(IO.Path.GetTempPath(), "sl-test-" & Guid.NewGuid().ToString("N"))
         Dim settings = IO.Path.Combine(folder, "Settings")
@@ -16,9 +17,15 @@ Public Module TestDrawing
         Module1.Settings_Path = settings
         Dim file = IO.Path.Combine(folder, "Test.dwg")
         IO.File.WriteAllText(file, lines)
-        Dim doc = New AcadDocument With {.Name = "Test.dwg", .Path = folder}
+        CivilHost.Picks.Clear()
+        Dim doc = CivilHost.DrawingFile.Read(file)
         Application.DocumentManager.MdiActiveDocument = New Document(doc)
         Return doc
+    End Function
+
+    ''' <summary>The sample drawing that ships beside the host, opened as Open does.</summary>
+    Public Function OpenSample() As AcadDocument
+        Return Open(IO.File.ReadAllText(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Sample.dwg")))
     End Function
 
     ''' <summary>The drawing's per-drawing folder, where the program keeps its files.</summary>

@@ -26,6 +26,12 @@ Public Module Host
         Next
 
         Dim plugin = Assembly.LoadFrom(Path.GetFullPath(args(0)))
+        ' As AutoCAD does, the plug-in's own folder serves the assemblies it references, whatever their version.
+        AddHandler AppDomain.CurrentDomain.AssemblyResolve,
+            Function(sender, e)
+                Dim file = Path.Combine(Path.GetDirectoryName(plugin.Location), New AssemblyName(e.Name).Name & ".dll")
+                Return If(IO.File.Exists(file), Assembly.LoadFrom(file), Nothing)
+            End Function
         Dim types As Type()
         Try
             types = plugin.GetTypes()
