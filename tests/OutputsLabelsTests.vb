@@ -1,0 +1,70 @@
+Imports Autodesk.AutoCAD.Interop
+Imports Forms_Definition.Forms_Definition
+
+''' <summary>Issue 10: the Outputs window, label styles and labels (J22..J25).</summary>
+Public Class OutputsLabelsTests
+
+    ' Natural ground: a plane z = 100 + 0.01 x + 0.02 y over 0..100; two bays B1 and B2 in Site 1.
+    Private Shared ReadOnly Drawing As String = String.Join(vbLf,
+        "LAYER" & vbTab & "name=0", "LAYER" & vbTab & "name=LABELS", "TEXTSTYLE" & vbTab & "name=Standard",
+        "TEXTSTYLE" & vbTab & "name=Romans", "TABLESTYLE" & vbTab & "name=Standard", "LINETYPE" & vbTab & "name=Continuous", "SURFACESTYLE" & vbTab & "name=Standard", "BLOCK" & vbTab & "name=Bay_Elevation",
+        "SITE" & vbTab & "handle=100" & vbTab & "name=Site 1" & vbTab & "layer=0",
+        "TINSURFACE" & vbTab & "handle=101" & vbTab & "name=Natural" & vbTab & "layer=0" & vbTab & "description=N-" & vbTab & "style=Standard" & vbTab &
+            "points=0,0,100;100,0,101;0,100,102;100,100,103;50,50,101.5",
+        "FEATURELINE" & vbTab & "handle=102" & vbTab & "name=B1" & vbTab & "layer=0" & vbTab & "site=Site 1" & vbTab & "vertices=20,20,0;40,20,0;40,40,0;20,40,0;20,20,0",
+        "FEATURELINE" & vbTab & "handle=103" & vbTab & "name=B2" & vbTab & "layer=0" & vbTab & "site=Site 1" & vbTab & "vertices=60,60,0;80,60,0;80,80,0;60,80,0;60,60,0",
+        "TINSURFACE" & vbTab & "handle=104" & vbTab & "name=B1" & vbTab & "layer=0" & vbTab & "description=b-" & vbTab & "style=Standard" & vbTab & "points=20,20,101;40,20,101;40,40,101;20,40,101",
+        "TINSURFACE" & vbTab & "handle=105" & vbTab & "name=B2" & vbTab & "layer=0" & vbTab & "description=b-" & vbTab & "style=Standard" & vbTab & "points=60,60,102;80,60,102;80,80,102;60,80,102")
+
+    ''' <summary>BayOutputs from the first line after its CheckLic(), shown modeless.</summary>
+    Private Shared Sub BayOutputs()
+        Module1.Set_Paths_Registry()
+        Module1.Open_Global_Settings()
+        Module1.Open_Settings_File()
+        Module1.Save_Settings_File()
+        Module1.Open_Label_Styles()
+        Module1.Open_Table_Styles()
+        Module1.Open_Bay_Arrow_Styles()
+        Module1.Open_Settings_File()
+        Module1.Check_NS()
+        If frm_Outputs.IsDisposed Then frm_Outputs = New Outputs()
+        If frm_Grade_Feature_Line.IsDisposed Then frm_Grade_Feature_Line = New Grade_Feature_Line()
+        Try
+            frm_Outputs.Open_Outputs_Form()
+        Catch ex As Exception
+        End Try
+        frm_Outputs.Load_Output_Form()
+        Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Outputs)
+    End Sub
+
+    <Test>
+    Public Sub J22_Outputs_window_lists_come_back_after_Close()
+        Dim doc = TestDrawing.Open(Drawing)
+        Dialogs.Reset()
+        BayOutputs()
+        Dim f = frm_Outputs
+        Assert.That(f.Bay_List.Items.Cast(Of Object).Select(Function(o) o.ToString()), [Is].EqualTo({"B1", "B2"}))
+        Assert.That(f.Text_Style.Items.Cast(Of Object).Select(Function(o) o.ToString()), Does.Contain("Romans"))
+        Assert.That(f.Text_Layer.Items.Cast(Of Object).Select(Function(o) o.ToString()), Does.Contain("LABELS"))
+        Assert.That(f.ACAD_Styles.Items.Cast(Of Object).Select(Function(o) o.ToString()), Does.Contain("Standard"))
+        f.Button9.PerformClick()
+        Assert.That(f.Label_Output.Items.Count, [Is].EqualTo(2))
+        Assert.That(f.TableOutput.Items.Count, [Is].EqualTo(2))
+        Assert.That(f.BA_List.Items.Count, [Is].EqualTo(2))
+        f.CommandButton5.PerformClick()
+        Assert.That(f.Visible, [Is].False)
+        Dim dat = IO.File.ReadAllLines(TestDrawing.SL(doc, "Outputs.dat"))
+        Assert.That(dat(0), [Is].EqualTo("2"))
+        Assert.That(dat(1), [Is].EqualTo("B1"))
+        f.Label_Output.Items.Clear()
+        BayOutputs()
+        Assert.That(f.Label_Output.Items.Cast(Of ListViewItem).Select(Function(i) i.Text), [Is].EqualTo({"B1", "B2"}))
+        Assert.That(f.TableOutput.Items.Count, [Is].EqualTo(2))
+        Assert.That(f.BA_List.Items.Count, [Is].EqualTo(2))
+        f.Button10.PerformClick()
+        Assert.That(f.Label_Output.Items.Count + f.TableOutput.Items.Count + f.BA_List.Items.Count, [Is].EqualTo(0))
+        f.Hide()
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
+    End Sub
+
+End Class
