@@ -67,4 +67,79 @@ Public Class OutputsLabelsTests
         Assert.That(Dialogs.Unanswered, [Is].Empty)
     End Sub
 
+    <Test>
+    Public Sub J23_Label_style_saved_renamed_and_deleted()
+        Dim doc = TestDrawing.Open(Drawing)
+        Dialogs.Reset()
+        BayOutputs()
+        Dim f = frm_Outputs
+        f.TabControl1.SelectedTab = f.TabPage1
+        f.TabControl2.SelectedTab = f.TabPage6
+        f.Object_List.Text = "Grid"
+        f.Text_Style.Text = "Romans"
+        f.Text_Height.Text = "1.5"
+        f.Text_Layer.Text = "LABELS"
+        f.lColour.Text = "Custom"
+        Dialogs.Answer(Sub(p)
+                           Dim cp = CType(p, Colour_Picker)
+                           cp.xR.Text = "255" : cp.xG.Text = "128" : cp.xB.Text = "0"
+                           cp.CommandButton4.PerformClick()
+                       End Sub)
+        f.C1.PerformClick()
+        Assert.That(f.COL_1R.Text & "," & f.COL_1G.Text & "," & f.COL_1B.Text, [Is].EqualTo("255,128,0"))
+        Assert.That(IO.File.ReadAllLines(IO.Path.Combine(Module1.Settings_Path, "Colours.dat"))(0), [Is].EqualTo("""0"",""128"",""255"""))
+        f.DV.Checked = True
+        f.Entry_Text_Layer.Text = "LABELS"
+        For Each v In {"Design Elevation", "Natural Elevation", "Cut (Design - Natural)"}
+            f.Prefix.Text = v.Substring(0, 1) & "=" : f.Value.Text = v : f.DP.Text = "2" : f.Factor.Text = "1"
+            f.Condition.Text = "Display always"
+            f.CommandButton10.PerformClick()
+        Next
+        f.Entry_List.Items(1).Selected = True
+        f.CommandButton9.PerformClick()
+        Assert.That(f.Entry_List.Items.Count, [Is].EqualTo(2))
+        f.CommandButton7.PerformClick()
+        Dim lines = IO.File.ReadAllLines(IO.Path.Combine(Module1.Settings_Path, "Label_Styles.dat"))
+        Dim head = Array.FindIndex(lines, Function(l) l.Contains("""Grid"""))
+        Assert.That(lines(head), [Is].EqualTo("""0"",""128"",""255"",""0"",""0"",""0"",#FALSE#,""0"",""LABELS"",""Grid"",""1.5"",""Romans"""))
+        Assert.That(lines(head + 1), [Is].EqualTo("""Display always"",""2"",""1"",""D="","""",""Design Elevation"",#TRUE#,255,128,0,""LABELS"""))
+        Assert.That(lines(head + 2), Does.Contain("""Cut (Design - Natural)"""))
+        Assert.That(lines(head + 3), Does.StartWith(""""","""""))
+        f.Object_List.Text = "Grid"
+        Assert.That(f.Entry_List.Items.Count, [Is].EqualTo(2))
+        Dialogs.Answer(Dialogs.Type("Grid 2"))
+        f.CommandButton14.PerformClick()
+        Assert.That(f.Object_List.Items.Cast(Of Object).Select(Function(o) o.ToString()), [Is].EqualTo({"Default", "Grid 2"}))
+        f.Object_List.Text = "Grid 2"
+        Dialogs.Answer(Dialogs.Click("Yes"))
+        f.CommandButton22.PerformClick()
+        Assert.That(f.Object_List.Items.Cast(Of Object).Select(Function(o) o.ToString()), [Is].EqualTo({"Default"}))
+        Assert.That(IO.File.ReadAllText(IO.Path.Combine(Module1.Settings_Path, "Label_Styles.dat")), Does.Not.Contain("Grid"))
+        Assert.That(Dialogs.Seen.Count, [Is].EqualTo(3), String.Join("|", Dialogs.Seen))
+        f.Hide()
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
+    End Sub
+
+    ''' <summary>A style saved with no name goes, unasked, into the first free slot, which stays unnamed and unlisted.</summary>
+    <Test>
+    Public Sub J23_Style_saved_with_no_name_is_not_listed()
+        TestDrawing.Open(Drawing)
+        Dialogs.Reset()
+        BayOutputs()
+        Dim f = frm_Outputs
+        f.TabControl1.SelectedTab = f.TabPage1
+        f.TabControl2.SelectedTab = f.TabPage6
+        f.Object_List.Text = ""
+        f.Value.Text = "Design Elevation"
+        f.CommandButton10.PerformClick()
+        f.CommandButton7.PerformClick()
+        Assert.That(f.Entry_List.Items.Count, [Is].EqualTo(0))
+        Assert.That(f.Object_List.Items.Cast(Of Object).Select(Function(o) o.ToString()), [Is].EqualTo({"Default"}))
+        Dim lines = IO.File.ReadAllLines(IO.Path.Combine(Module1.Settings_Path, "Label_Styles.dat"))
+        Assert.That(lines(22).Split(","c)(9), [Is].EqualTo(""""""), "slot 1 header: no name")
+        Assert.That(lines(23), Does.Contain("""Design Elevation"""), "slot 1 entry kept")
+        f.Hide()
+        Assert.That(Dialogs.Seen, [Is].Empty)
+    End Sub
+
 End Class

@@ -197,7 +197,7 @@ Partial Class Outputs
         frm_Create_Edit_Bay.Show()
     End Sub
 
-    Private Sub CommandButton22_Click() Handles CommandButton22.Click
+    Private Sub CommandButton22_Click()
         Dim LX As Integer
         Dim LZ2 As String
         Dim TFIND As Boolean = True
