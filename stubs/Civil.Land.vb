@@ -427,8 +427,10 @@ Namespace Autodesk.AECC.Interop.Land
             End Get
         End Property
 
+        ''' <summary>The PI points: a closed line's last point (its first again) is not one of them.</summary>
         Public ReadOnly Property PIPointsCount As Integer Implements IAeccLandFeatureLine.PIPointsCount
             Get
+                If Vertices.Count > 1 AndAlso Vertices(0)(0) = Vertices(Vertices.Count - 1)(0) AndAlso Vertices(0)(1) = Vertices(Vertices.Count - 1)(1) Then Return Vertices.Count - 1
                 Return Vertices.Count
             End Get
         End Property

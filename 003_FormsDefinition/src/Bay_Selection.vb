@@ -992,6 +992,9 @@ Partial Public Class Bay_Selection
                 acSur = Nothing
                 acSur = acSurs.Item(k)
 
+                If frm_Grade_Feature_Line.IsDisposed() Then
+                    frm_Grade_Feature_Line = New Grade_Feature_Line
+                End If
                 frm_Grade_Feature_Line.Feature_Line.Text = acSur.Name
                 frm_Grade_Feature_Line.Temp3.Text = acSur.Name
                 frm_Grade_Feature_Line.Design_Surface.Text = acSur.Name
@@ -1005,9 +1008,6 @@ Partial Public Class Bay_Selection
 
                 FL_Name2 = Open_Settings_File()
 
-                If frm_Grade_Feature_Line.IsDisposed() Then
-                    frm_Grade_Feature_Line = New Grade_Feature_Line
-                End If
                 ShowModelessDialog(frm_Grade_Feature_Line)
             End If
             Me.Close()

@@ -191,6 +191,8 @@ Partial Public Class Grade_Feature_Line
 
         Loaded_Feature_Line = Store_Feature_Line
 
+        ' Field 36 is where Save_Grade_Form writes aCenter_X.
+        aCenter_X.Text = Store_Feature_Line
         aCenter_Y.Text = Store_aCenter_Y
 
         Defined_BDY.Text = Store_Defined_BDY
