@@ -117,7 +117,8 @@ Namespace Autodesk.AutoCAD.Interop
             Next
         End Sub
 
-        ''' <summary>Loads the blocks of a drawing file into this drawing; returns the file's own name.</summary>
+        ''' <summary>Loads the blocks and surface styles of a drawing file into this drawing, with a block
+        ''' of the file's own name (its model space); returns that name.</summary>
         Friend Function ImportBlocks(file As String) As String
             Dim source = CivilHost.DrawingFile.Read(file.Replace("\"c, IO.Path.DirectorySeparatorChar))
             For Each b In source.Blocks.Items
@@ -126,7 +127,17 @@ Namespace Autodesk.AutoCAD.Interop
                     Blocks.Items.Add(b)
                 End If
             Next
-            Return IO.Path.GetFileNameWithoutExtension(file.Replace("\"c, "/"c))
+            For Each st In source.SurfaceStyles.Items
+                If SurfaceStyles.Find(st.Name) Is Nothing Then Register(SurfaceStyles.Add(st.Name))
+            Next
+            Dim own = IO.Path.GetFileNameWithoutExtension(file.Replace("\"c, "/"c))
+            If Blocks.Find(own) Is Nothing Then
+                Dim b = New AcadBlock With {.Name = own}
+                b.Entities.AddRange(source.ModelSpace.Entities)
+                Register(b)
+                Blocks.Items.Add(b)
+            End If
+            Return own
         End Function
     End Class
 
