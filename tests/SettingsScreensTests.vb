@@ -39,4 +39,65 @@ Public Class SettingsScreensTests
         Assert.That(frm_Settings.Design_Surface_Styles.Items, Does.Contain("No Display"))
     End Sub
 
+    ''' <summary>J3: Check_NS finds no "N-" surface, Define_NS lists the untagged ones, Define tags the choice.</summary>
+    <Test>
+    Public Sub J3_Define_natural_surface()
+        Dim doc = TestDrawing.Open(Tables &
+            "TINSURFACE	name=EG	layer=0	description=Existing	style=Standard	points=0,0,10;50,0,11;50,50,12" & vbLf &
+            "TINSURFACE	name=B1	layer=0	description=B-	style=Standard	points=0,0,10;50,0,10;50,50,10" & vbLf)
+        Dialogs.Reset()
+        Dialogs.Answer(Dialogs.Click("OK"))
+        Module1.Check_NS()
+        Assert.That(Dialogs.Seen, [Is].EqualTo({"Site Leveller"}))
+        Assert.That(frm_Define_NS.Visible, [Is].True)
+        Assert.That(frm_Define_NS.Surface_List.Items, [Is].EqualTo({"EG"}))
+        frm_Define_NS.Surface_List.Text = "EG"
+        frm_Define_NS.CommandButton5.PerformClick()
+        Assert.That(frm_Define_NS.Visible, [Is].False)
+        Assert.That(doc.Surfaces.Item("EG").Description, [Is].EqualTo("n-"))
+        Assert.That(doc.Surfaces.Item("B1").Description, [Is].EqualTo("B-"))
+    End Sub
+
+    ''' <summary>J4: BaySettings (after its licence check) shows the drawing's lists; grade lists and Close write Global_Settings.dat.</summary>
+    <Test>
+    Public Sub J4_Global_settings_edit_and_close()
+        TestDrawing.Open(Tables)
+        Dialogs.Reset()
+        Module1.Open_Settings_File()
+        Module1.Save_Settings_File()
+        Module1.Set_Paths_Registry()
+        If frm_Settings.IsDisposed Then frm_Settings = New Settings()
+        Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Settings)
+        Dim f = frm_Settings
+        Assert.That(f.GD_Layer.Items, Does.Contain("BAYS"))
+        Assert.That(f.BL_Style.Items, Does.Contain("Default"))
+        Assert.That(f.ESR.Text, [Is].EqualTo("4"))
+        ' A grade list "Steep" of 0.5 (1.5 added and removed again), then renamed "Gentle".
+        ' The user opens the tab that holds the grade lists (a hidden button does not click).
+        Dim page As Control = f.CommandButton60
+        Do Until TypeOf page Is TabPage
+            page = page.Parent
+        Loop
+        f.TabControl1.SelectedTab = CType(page, TabPage)
+        f.aGrade_List.Text = "Steep"
+        For Each g In {"0.5", "1.5"}
+            f.Alternate_Grade.Text = g
+            f.CommandButton60.PerformClick()
+        Next
+        f.Alternate_Grades_List.SelectedItem = "1.5"
+        f.CommandButton62.PerformClick()
+        f.CommandButton61.PerformClick()
+        Dialogs.Answer(Dialogs.Click("Yes"), Dialogs.Type("Gentle"))
+        f.CommandButton43.PerformClick()
+        f.ESR.Text = "5"
+        f.GD_Layer.Text = "BAYS"
+        f.CommandButton5.PerformClick()
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
+        Assert.That(f.IsDisposed, [Is].True)
+        Dim saved = IO.File.ReadAllLines(IO.Path.Combine(Module1.Settings_Path, "Global_Settings.dat"))
+        Assert.That(saved(0), Does.StartWith("5,4,50,").And.Contain("""BAYS"",""Continuous"""))
+        Assert.That(saved.Skip(1).Take(3), [Is].EqualTo({"""Gentle""", """0.5""", """"""}))
+        Assert.That(Module1.Global_Settings.DG_Layer, [Is].EqualTo("BAYS"))
+    End Sub
+
 End Class
