@@ -100,4 +100,29 @@ Public Class SettingsScreensTests
         Assert.That(Module1.Global_Settings.DG_Layer, [Is].EqualTo("BAYS"))
     End Sub
 
+    ''' <summary>J5: Calculation Settings from the bay form's button shows Calc_Settings.dat; Close writes the edits back.</summary>
+    <Test>
+    Public Sub J5_Calculation_settings_edit_and_close()
+        Dim doc = TestDrawing.Open(Tables)
+        Dialogs.Reset()
+        Module1.Open_Settings_File()
+        Module1.Save_Settings_File()
+        If frm_Grade_Feature_Line.IsDisposed Then frm_Grade_Feature_Line = New Grade_Feature_Line()
+        Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Grade_Feature_Line)
+        frm_Grade_Feature_Line.CommandButton21.PerformClick()
+        frm_Grade_Feature_Line.Hide()
+        Dim f = frm_Create_Edit_Bay
+        Assert.That(f.Visible And f.Text = "Calculation Settings")
+        Assert.That({f.GS_X.Text, f.Cut_Trigger.Text, f.CF_Ratio.Text, f.Label_Y.Text}, [Is].EqualTo({"10", "-0.07", "1.3", "0"}))
+        f.GS_X.Text = "5"
+        f.Cut_Factor.Text = "1.2"
+        f.Label_Y.Text = "-2"
+        f.CommandButton4.PerformClick()
+        Assert.That(f.Visible, [Is].False)
+        Assert.That(IO.File.ReadAllText(TestDrawing.SL(doc, "Calc_Settings.dat")).Trim(),
+                    [Is].EqualTo("5,10,10,10,0,0,-0.07,0.1,0.07,0.07,1.2,1,1.2,1,1.3,0.05,0,-2"))
+        Assert.That(Module1.Calc_Settings.CFT, [Is].EqualTo(1.2))
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
+    End Sub
+
 End Class
