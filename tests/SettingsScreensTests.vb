@@ -125,4 +125,22 @@ Public Class SettingsScreensTests
         Assert.That(Dialogs.Unanswered, [Is].Empty)
     End Sub
 
+    ''' <summary>J5: an empty field takes the code's path: CDbl throws, nothing is saved, the form stays open.</summary>
+    <Test>
+    Public Sub J5_Empty_field_is_not_saved()
+        Dim doc = TestDrawing.Open(Tables)
+        Module1.Open_Settings_File()
+        Module1.Save_Settings_File()
+        Module1.Open_Settings_File()
+        Dim file = TestDrawing.SL(doc, "Calc_Settings.dat")
+        Dim before = IO.File.ReadAllText(file)
+        If frm_Create_Edit_Bay.IsDisposed Then frm_Create_Edit_Bay = New Create_Edit_Bay()
+        Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Create_Edit_Bay)
+        frm_Create_Edit_Bay.DGSY.Text = ""
+        Assert.Throws(Of InvalidCastException)(Sub() frm_Create_Edit_Bay.CommandButton4.PerformClick())
+        Assert.That(frm_Create_Edit_Bay.Visible, [Is].True)
+        Assert.That(IO.File.ReadAllText(file), [Is].EqualTo(before))
+        frm_Create_Edit_Bay.Hide()
+    End Sub
+
 End Class

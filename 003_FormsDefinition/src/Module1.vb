@@ -784,6 +784,8 @@ Public Module Module1
         Dim aName As String
         Dim aGrade As String
 
+        ' The lists below live on the settings form; once closed it is disposed, so a new one is made.
+        If frm_Settings.IsDisposed Then frm_Settings = New Settings()
         frm_Settings.BL_Style.Items.Clear() 'Label Style
         frm_Settings.BA_Arrow.Items.Clear() 'Bay Arrow
         frm_Settings.BE_Style.Items.Clear() 'Z Style
