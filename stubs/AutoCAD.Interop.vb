@@ -110,6 +110,7 @@ Namespace Autodesk.AutoCAD.Interop
             Surfaces.Items.Remove(TryCast(obj, AeccSurface))
             Sites.Items.Remove(TryCast(obj, AeccSite))
             PointGroups.Items.Remove(TryCast(obj, AeccPointGroup))
+            SelectionSets.Drop(obj)
             For Each s In Sites.Items
                 s.FeatureLines.Items.Remove(TryCast(obj, AeccLandFeatureLine))
                 s.Alignments.Items.Remove(TryCast(obj, AeccAlignment))
@@ -160,6 +161,13 @@ Namespace Autodesk.AutoCAD.Interop
 
         Friend Sub Remove(name As String)
             _sets.Remove(name)
+        End Sub
+
+        ''' <summary>An erased entity leaves every selection set, so the later items move down.</summary>
+        Friend Sub Drop(obj As AcadObject)
+            For Each s In _sets.Values
+                s.Items.Remove(obj)
+            Next
         End Sub
     End Class
 

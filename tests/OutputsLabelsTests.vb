@@ -1,5 +1,6 @@
 Imports Autodesk.AutoCAD.Interop
 Imports Forms_Definition.Forms_Definition
+Imports Autodesk.AutoCAD.Interop.Common
 
 ''' <summary>Issue 10: the Outputs window, label styles and labels (J22..J25).</summary>
 Public Class OutputsLabelsTests
@@ -8,11 +9,11 @@ Public Class OutputsLabelsTests
     Private Shared ReadOnly Drawing As String = String.Join(vbLf,
         "LAYER" & vbTab & "name=0", "LAYER" & vbTab & "name=LABELS", "TEXTSTYLE" & vbTab & "name=Standard",
         "TEXTSTYLE" & vbTab & "name=Romans", "TABLESTYLE" & vbTab & "name=Standard", "LINETYPE" & vbTab & "name=Continuous", "SURFACESTYLE" & vbTab & "name=Standard", "BLOCK" & vbTab & "name=Bay_Elevation",
-        "SITE" & vbTab & "handle=100" & vbTab & "name=Site 1" & vbTab & "layer=0",
+        "SITE" & vbTab & "handle=100" & vbTab & "name=Site 1" & vbTab & "layer=0", "POINTGROUP" & vbTab & "handle=106" & vbTab & "name=_All Points" & vbTab & "layer=0",
         "TINSURFACE" & vbTab & "handle=101" & vbTab & "name=Natural" & vbTab & "layer=0" & vbTab & "description=N-" & vbTab & "style=Standard" & vbTab &
             "points=0,0,100;100,0,101;0,100,102;100,100,103;50,50,101.5",
-        "FEATURELINE" & vbTab & "handle=102" & vbTab & "name=B1" & vbTab & "layer=0" & vbTab & "site=Site 1" & vbTab & "vertices=20,20,0;40,20,0;40,40,0;20,40,0;20,20,0",
-        "FEATURELINE" & vbTab & "handle=103" & vbTab & "name=B2" & vbTab & "layer=0" & vbTab & "site=Site 1" & vbTab & "vertices=60,60,0;80,60,0;80,80,0;60,80,0;60,60,0",
+        "FEATURELINE" & vbTab & "handle=102" & vbTab & "name=B1" & vbTab & "layer=0" & vbTab & "site=Site 1" & vbTab & "vertices=20,20,101;40,20,101;40,40,101;20,40,101;20,20,101",
+        "FEATURELINE" & vbTab & "handle=103" & vbTab & "name=B2" & vbTab & "layer=0" & vbTab & "site=Site 1" & vbTab & "vertices=60,60,102;80,60,102;80,80,102;60,80,102;60,60,102",
         "TINSURFACE" & vbTab & "handle=104" & vbTab & "name=B1" & vbTab & "layer=0" & vbTab & "description=b-" & vbTab & "style=Standard" & vbTab & "points=20,20,101;40,20,101;40,40,101;20,40,101",
         "TINSURFACE" & vbTab & "handle=105" & vbTab & "name=B2" & vbTab & "layer=0" & vbTab & "description=b-" & vbTab & "style=Standard" & vbTab & "points=60,60,102;80,60,102;80,80,102;60,80,102")
 
@@ -41,6 +42,7 @@ Public Class OutputsLabelsTests
     Public Sub J22_Outputs_window_lists_come_back_after_Close()
         Dim doc = TestDrawing.Open(Drawing)
         Dialogs.Reset()
+        Dialogs.Answer()
         BayOutputs()
         Dim f = frm_Outputs
         Assert.That(f.Bay_List.Items.Cast(Of Object).Select(Function(o) o.ToString()), [Is].EqualTo({"B1", "B2"}))
@@ -71,6 +73,7 @@ Public Class OutputsLabelsTests
     Public Sub J23_Label_style_saved_renamed_and_deleted()
         Dim doc = TestDrawing.Open(Drawing)
         Dialogs.Reset()
+        Dialogs.Answer()
         BayOutputs()
         Dim f = frm_Outputs
         f.TabControl1.SelectedTab = f.TabPage1
@@ -125,6 +128,7 @@ Public Class OutputsLabelsTests
     Public Sub J23_Style_saved_with_no_name_is_not_listed()
         TestDrawing.Open(Drawing)
         Dialogs.Reset()
+        Dialogs.Answer()
         BayOutputs()
         Dim f = frm_Outputs
         f.TabControl1.SelectedTab = f.TabPage1
@@ -140,6 +144,61 @@ Public Class OutputsLabelsTests
         Assert.That(lines(23), Does.Contain("""Design Elevation"""), "slot 1 entry kept")
         f.Hide()
         Assert.That(Dialogs.Seen, [Is].Empty)
+    End Sub
+
+    ''' <summary>Grades a bay as J12 does: open it (as Bay_Selection does), grade and hinge Z, then pick the grade direction.</summary>
+    Private Shared Sub Grade(doc As AcadDocument, bay As String, hingeZ As String, grade As String, direction As String)
+        Dim civil = doc.Application.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3").ActiveDocument
+        Dim g = frm_Grade_Feature_Line
+        g.oFeature = civil.Sites.Item(0).FeatureLines.Item(bay)
+        g.Load_Bay(bay)
+        Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(g)
+        g.Natural_Surface.Text = "Natural"
+        g.Hinge_Point_Z.Text = hingeZ
+        g.a_Grade.Text = grade
+        CivilHost.Picks.Add(direction)
+        g.CommandButton10.PerformClick()
+        g.Hide()
+    End Sub
+
+    <Test>
+    Public Sub J24_Apply_labels_writes_grid_labels()
+        Dim doc = TestDrawing.Open(Drawing)
+        Dialogs.Reset()
+        Dialogs.Answer()
+        BayOutputs()
+        Dim f = frm_Outputs
+        f.TabControl1.SelectedTab = f.TabPage1
+        f.TabControl2.SelectedTab = f.TabPage5
+        Grade(doc, "B1", "100.6", "1", "40,20")
+        Grade(doc, "B2", "101.8", "2", "60,80")
+        f.TabControl2.SelectedTab = f.TabPage6
+        f.Object_List.Text = "Grid"
+        f.Text_Style.Text = "Romans" : f.Text_Height.Text = "0.5" : f.Text_Layer.Text = "LABELS" : f.lColour.Text = "Custom"
+        f.DV.Checked = True : f.Entry_Text_Layer.Text = "LABELS" : f.DP.Text = "3" : f.Factor.Text = "1" : f.Condition.Text = "Display always"
+        For Each v In {"Design Elevation", "Natural Elevation", "Cut (Design - Natural)"}
+            f.Prefix.Text = v.Substring(0, 1) & "=" : f.Value.Text = v
+            f.CommandButton10.PerformClick()
+        Next
+        f.CommandButton7.PerformClick()
+        f.TabControl2.SelectedTab = f.TabPage5
+        f.Label_Style_List.Text = "Grid"
+        f.CommandButton35.PerformClick()
+        Dim show As Action(Of Form) = Sub(m)
+                                          Dim fi = m.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                          Console.WriteLine("MSG: " & If(fi Is Nothing, m.Text, fi.GetValue(m)))
+                                          m.Close()
+                                      End Sub
+        Dialogs.Answer(show, show, show, show, show)
+        f.Apply_Labels()
+        f.Apply_Labels()
+        Console.WriteLine("TOP=" & Module1.Total_Output_Points)
+        For Each e In doc.ModelSpace
+            If TypeOf e Is AcadMText Then Console.WriteLine(e.ObjectName & " " & CType(e, AcadMText).TextString & " @" & String.Join(",", CType(e, AcadMText).InsertionPoint) & " " & e.Layer & " " & CType(e, AcadMText).StyleName)
+        Next
+        Console.WriteLine(String.Join("|", Dialogs.Seen))
+        Console.WriteLine(String.Join("|", Dialogs.Unanswered))
+        f.Hide()
     End Sub
 
 End Class

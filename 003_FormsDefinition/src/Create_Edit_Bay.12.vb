@@ -111,7 +111,7 @@ ByRef Single_Point As Boolean, ByRef Apply_Extra_Labels As Boolean, ByVal Delete
 
                                 iCount = iSS.Count
 
-                                For I2 = 1 To iCount
+                                For I2 = 0 To iCount - 1
                                     'Old fix for different lisp selecting blocks as objects.
 
                                     Try
