@@ -190,8 +190,8 @@ Public Class OutputsLabelsTests
                                           m.Close()
                                       End Sub
         Dialogs.Answer(show, show, show, show, show)
-        f.Apply_Labels()
-        f.Apply_Labels()
+        f.CommandButton17.PerformClick()
+        f.CommandButton17.PerformClick()
         Console.WriteLine("TOP=" & Module1.Total_Output_Points)
         For Each e In doc.ModelSpace
             If TypeOf e Is AcadMText Then Console.WriteLine(e.ObjectName & " " & CType(e, AcadMText).TextString & " @" & String.Join(",", CType(e, AcadMText).InsertionPoint) & " " & e.Layer & " " & CType(e, AcadMText).StyleName)

@@ -160,7 +160,7 @@ Partial Class Outputs
 
     End Sub
 
-    Private Sub CommandButton17_Click() Handles CommandButton17.Click
+    Private Sub CommandButton17_Click()
         On Error Resume Next
         Dim LZ3 As String
         Dim LY As Integer
