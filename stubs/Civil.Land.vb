@@ -134,7 +134,7 @@ Namespace Autodesk.AECC.Interop.Land
             End Get
         End Property
 
-        ''' <summary>Adds the entities' vertices (with their elevations) as a breakline.</summary>
+        ''' <summary>Adds the entities' vertices (with their elevations) as a breakline; returns the (first) breakline.</summary>
         Public Function AddStandardBreakline(Entities As Object, Description As String, MidOrdinate As Double) As Object
             Dim added As New List(Of AeccSurfaceBreakline)
             For Each e In Entities
@@ -144,7 +144,7 @@ Namespace Autodesk.AECC.Interop.Land
                 added.Add(b)
             Next
             Surface.Invalidate()
-            Return added.ToArray()
+            Return If(added.Count > 0, added(0), Nothing)
         End Function
 
         Public Sub Remove(Index As Object)
@@ -427,8 +427,10 @@ Namespace Autodesk.AECC.Interop.Land
             End Get
         End Property
 
+        ''' <summary>The PIs: a closed line's last point repeats its first and is no PI of its own.</summary>
         Public ReadOnly Property PIPointsCount As Integer Implements IAeccLandFeatureLine.PIPointsCount
             Get
+                If Vertices.Count > 1 AndAlso Vertices(0)(0) = Vertices(Vertices.Count - 1)(0) AndAlso Vertices(0)(1) = Vertices(Vertices.Count - 1)(1) Then Return Vertices.Count - 1
                 Return Vertices.Count
             End Get
         End Property
