@@ -6,14 +6,17 @@ Imports Autodesk.AutoCAD.Interop.Common
 Public Class OutputsLabelsTests
 
     ' Natural ground: a plane z = 100 + 0.01 x + 0.02 y over 0..100; two bays B1 and B2 in Site 1.
-    Private Shared ReadOnly Drawing As String = String.Join(vbLf,
+    Private Shared ReadOnly Ground As String = String.Join(vbLf,
         "LAYER" & vbTab & "name=0", "LAYER" & vbTab & "name=LABELS", "TEXTSTYLE" & vbTab & "name=Standard",
         "TEXTSTYLE" & vbTab & "name=Romans", "TABLESTYLE" & vbTab & "name=Standard", "LINETYPE" & vbTab & "name=Continuous", "SURFACESTYLE" & vbTab & "name=Standard", "BLOCK" & vbTab & "name=Bay_Elevation",
         "SITE" & vbTab & "handle=100" & vbTab & "name=Site 1" & vbTab & "layer=0", "POINTGROUP" & vbTab & "handle=106" & vbTab & "name=_All Points" & vbTab & "layer=0",
         "TINSURFACE" & vbTab & "handle=101" & vbTab & "name=Natural" & vbTab & "layer=0" & vbTab & "description=N-" & vbTab & "style=Standard" & vbTab &
             "points=0,0,100;100,0,101;0,100,102;100,100,103;50,50,101.5",
         "FEATURELINE" & vbTab & "handle=102" & vbTab & "name=B1" & vbTab & "layer=0" & vbTab & "site=Site 1" & vbTab & "vertices=20,20,101;40,20,101;40,40,101;20,40,101;20,20,101",
-        "FEATURELINE" & vbTab & "handle=103" & vbTab & "name=B2" & vbTab & "layer=0" & vbTab & "site=Site 1" & vbTab & "vertices=60,60,102;80,60,102;80,80,102;60,80,102;60,60,102",
+        "FEATURELINE" & vbTab & "handle=103" & vbTab & "name=B2" & vbTab & "layer=0" & vbTab & "site=Site 1" & vbTab & "vertices=60,60,102;80,60,102;80,80,102;60,80,102;60,60,102")
+
+    ' The same with B1 and B2 as bay surfaces (description "b-"), not graded.
+    Private Shared ReadOnly Drawing As String = String.Join(vbLf, Ground,
         "TINSURFACE" & vbTab & "handle=104" & vbTab & "name=B1" & vbTab & "layer=0" & vbTab & "description=b-" & vbTab & "style=Standard" & vbTab & "points=20,20,101;40,20,101;40,40,101;20,40,101",
         "TINSURFACE" & vbTab & "handle=105" & vbTab & "name=B2" & vbTab & "layer=0" & vbTab & "description=b-" & vbTab & "style=Standard" & vbTab & "points=60,60,102;80,60,102;80,80,102;60,80,102")
 
@@ -162,16 +165,16 @@ Public Class OutputsLabelsTests
     End Sub
 
     <Test>
-    Public Sub J24_Apply_labels_writes_grid_labels()
-        Dim doc = TestDrawing.Open(Drawing)
+    Public Sub J24_Apply_labels_writes_grid_labels_from_the_bay_surfaces()
+        Dim doc = TestDrawing.Open(Ground)
         Dialogs.Reset()
         Dialogs.Answer()
         BayOutputs()
-        Dim f = frm_Outputs
-        f.TabControl1.SelectedTab = f.TabPage1
-        f.TabControl2.SelectedTab = f.TabPage5
         Grade(doc, "B1", "100.6", "1", "40,20")
         Grade(doc, "B2", "101.8", "2", "60,80")
+        BayOutputs()
+        Dim f = frm_Outputs
+        f.TabControl1.SelectedTab = f.TabPage1
         f.TabControl2.SelectedTab = f.TabPage6
         f.Object_List.Text = "Grid"
         f.Text_Style.Text = "Romans" : f.Text_Height.Text = "0.5" : f.Text_Layer.Text = "LABELS" : f.lColour.Text = "Custom"
@@ -184,21 +187,32 @@ Public Class OutputsLabelsTests
         f.TabControl2.SelectedTab = f.TabPage5
         f.Label_Style_List.Text = "Grid"
         f.CommandButton35.PerformClick()
-        Dim show As Action(Of Form) = Sub(m)
-                                          Dim fi = m.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                                          Console.WriteLine("MSG: " & If(fi Is Nothing, m.Text, fi.GetValue(m)))
-                                          m.Close()
-                                      End Sub
-        Dialogs.Answer(show, show, show, show, show)
         f.CommandButton17.PerformClick()
         f.CommandButton17.PerformClick()
-        Console.WriteLine("TOP=" & Module1.Total_Output_Points)
-        For Each e In doc.ModelSpace
-            If TypeOf e Is AcadMText Then Console.WriteLine(e.ObjectName & " " & CType(e, AcadMText).TextString & " @" & String.Join(",", CType(e, AcadMText).InsertionPoint) & " " & e.Layer & " " & CType(e, AcadMText).StyleName)
-        Next
-        Console.WriteLine(String.Join("|", Dialogs.Seen))
-        Console.WriteLine(String.Join("|", Dialogs.Unanswered))
         f.Hide()
+        Dim file = IO.Path.Combine(doc.Path, "Out.dwg")
+        CivilHost.DrawingFile.Write(doc, file)
+        Dim back = CivilHost.DrawingFile.Read(file)
+        Dim labels = back.ModelSpace.Cast(Of Object).OfType(Of AcadMText)().ToList()
+        Assert.That(labels.Count, [Is].EqualTo(30), "2 bays x 5 grid points x 3 lines; the first run's labels are gone")
+        Dim natural = back.Surfaces.Cast(Of Object).First(Function(o) o.Name = "Natural")
+        For i = 0 To labels.Count - 1 Step 3
+            Dim at = CType(labels(i).InsertionPoint, Double())
+            Dim x = at(0), y = at(1) + 0.25
+            Dim bay = If(x < 50, "B1", "B2")
+            Dim design = back.Surfaces.Cast(Of Object).First(Function(o) o.Name = bay)
+            Dim d = CDbl(labels(i).TextString.Substring(2)), n = CDbl(labels(i + 1).TextString.Substring(2))
+            Assert.That(d, [Is].EqualTo(design.FindElevationAtXY(x, y)).Within(0.0015), labels(i).TextString & " at " & x & "," & y)
+            Assert.That(n, [Is].EqualTo(100 + 0.01 * x + 0.02 * y).Within(0.0005), labels(i + 1).TextString)
+            Assert.That(CDbl(labels(i + 2).TextString.Substring(2)), [Is].EqualTo(Math.Abs(d - n)).Within(0.0011), labels(i + 2).TextString)
+            Assert.That(labels(i).Layer & "|" & labels(i).StyleName & "|" & labels(i).Height, [Is].EqualTo("LABELS|Romans|0.5"))
+            Dim t As Object = Nothing, v As Object = Nothing
+            labels(i).GetXData("", t, v)
+            Assert.That(v(1), [Is].EqualTo(bay))
+        Next
+        ' B1 by hand: hinge (20,20) at 100.6, 1 % falling towards (40,20): at (30,20) design 100.5, natural 100.7.
+        Assert.That(labels.Select(Function(l) l.TextString).Take(6), [Is].EqualTo({"D=100.6", "N=100.603", "C=0.003", "D=100.5", "N=100.7", "C=0.2"}))
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
     End Sub
 
 End Class
