@@ -164,15 +164,8 @@ Public Class OutputsLabelsTests
         g.Hide()
     End Sub
 
-    <Test>
-    Public Sub J24_Apply_labels_writes_grid_labels_from_the_bay_surfaces()
-        Dim doc = TestDrawing.Open(Ground)
-        Dialogs.Reset()
-        Dialogs.Answer()
-        BayOutputs()
-        Grade(doc, "B1", "100.6", "1", "40,20")
-        Grade(doc, "B2", "101.8", "2", "60,80")
-        BayOutputs()
+    ''' <summary>Label style "Grid" made on the Styles tab: design, natural and cut lines, 3 DP; leaves the Output tab shown.</summary>
+    Private Shared Sub GridStyle()
         Dim f = frm_Outputs
         f.TabControl1.SelectedTab = f.TabPage1
         f.TabControl2.SelectedTab = f.TabPage6
@@ -185,6 +178,19 @@ Public Class OutputsLabelsTests
         Next
         f.CommandButton7.PerformClick()
         f.TabControl2.SelectedTab = f.TabPage5
+    End Sub
+
+    <Test>
+    Public Sub J24_Apply_labels_writes_grid_labels_from_the_bay_surfaces()
+        Dim doc = TestDrawing.Open(Ground)
+        Dialogs.Reset()
+        Dialogs.Answer()
+        BayOutputs()
+        Grade(doc, "B1", "100.6", "1", "40,20")
+        Grade(doc, "B2", "101.8", "2", "60,80")
+        BayOutputs()
+        Dim f = frm_Outputs
+        GridStyle()
         f.Label_Style_List.Text = "Grid"
         f.CommandButton35.PerformClick()
         f.CommandButton17.PerformClick()
@@ -212,6 +218,45 @@ Public Class OutputsLabelsTests
         Next
         ' B1 by hand: hinge (20,20) at 100.6, 1 % falling towards (40,20): at (30,20) design 100.5, natural 100.7.
         Assert.That(labels.Select(Function(l) l.TextString).Take(6), [Is].EqualTo({"D=100.6", "N=100.603", "C=0.003", "D=100.5", "N=100.7", "C=0.2"}))
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
+    End Sub
+
+    <Test>
+    Public Sub J25_Labels_at_picked_points()
+        Dim doc = TestDrawing.Open(Ground)
+        Dialogs.Reset()
+        Dialogs.Answer()
+        BayOutputs()
+        Grade(doc, "B1", "100.6", "1", "40,20")
+        Grade(doc, "B2", "101.8", "2", "60,80")
+        BayOutputs()
+        GridStyle()
+        ' The default label style (Settings > Outputs) is the one these labels take.
+        Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Settings)
+        frm_Settings.BL_Style.Text = "Grid"
+        frm_Settings.CommandButton5.PerformClick()
+        If frm_Settings.IsDisposed Then frm_Settings = New Settings()
+        Dim before = doc.ModelSpace.Count
+        For Each pick In {"25,35", "70,75", "50,50", "ESC"}
+            CivilHost.Picks.Add(pick)
+        Next
+        frm_Outputs.CommandButton53.PerformClick()
+        Dim file = IO.Path.Combine(doc.Path, "Out.dwg")
+        CivilHost.DrawingFile.Write(doc, file)
+        Dim labels = CivilHost.DrawingFile.Read(file).ModelSpace.Cast(Of Object).OfType(Of AcadMText)().ToList()
+        ' B1 at (25,35): design 100.6 - 0.01 x 5 = 100.55, natural 100 + 0.25 + 0.7 = 100.95; (50,50) is in no bay.
+        Assert.That(labels.Select(Function(l) l.TextString).Take(3), [Is].EqualTo({"D=100.55", "N=100.95", "C=0.4"}))
+        Assert.That(labels.Count, [Is].EqualTo(6))
+        Dim at = CType(labels(0).InsertionPoint, Double())
+        Assert.That(at(0) & "," & at(1), [Is].EqualTo("25,34.75"))
+        Dim b2 = doc.Surfaces.Cast(Of Object).First(Function(o) o.Name = "B2")
+        Assert.That(CDbl(labels(3).TextString.Substring(2)), [Is].EqualTo(b2.FindElevationAtXY(70, 75)).Within(0.0005))
+        Assert.That(CDbl(labels(4).TextString.Substring(2)), [Is].EqualTo(102.2).Within(0.0005))
+        For Each l In labels
+            Dim t As Object = Nothing, v As Object = Nothing
+            l.GetXData("", t, v)
+            Assert.That(v(0), [Is].EqualTo("Single Point"))
+        Next
         Assert.That(Dialogs.Unanswered, [Is].Empty)
     End Sub
 

@@ -139,6 +139,8 @@ Partial Public Class Outputs
 							' Natural, subgrade and volume values are read from Calculated_Point
 							' after Calculate_Point has run, not from Sel_Point.
 							Sel_Point.Natural_Elevation = Calculated_Point.Natural_Elevation
+							' A single-point Generate_Labels reads slot 1, so the point is written there.
+							Total_Output_Points = 1
 							Temp_Bay_Points_Balance(Total_Output_Points).X = Sel_Point.X
 							Temp_Bay_Points_Balance(Total_Output_Points).Y = Sel_Point.Y
 							Temp_Bay_Points_Balance(Total_Output_Points).Natural_Elevation = Sel_Point.Natural_Elevation
