@@ -151,14 +151,20 @@ Public Class OutputsLabelsTests
 
     ''' <summary>Grades a bay as J12 does: open it (as Bay_Selection does), grade and hinge Z, then pick the grade direction.</summary>
     Private Shared Sub Grade(doc As AcadDocument, bay As String, hingeZ As String, grade As String, direction As String)
-        Dim civil = doc.Application.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3").ActiveDocument
+        ' New Bay (Feature Line) in the bay manager, as BayVolumes opens it (J10).
+        If frm_Bay_Selection.IsDisposed Then frm_Bay_Selection = New Bay_Selection()
+        frm_Bay_Selection.Init_Bay_Selection()
+        Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Bay_Selection)
+        frm_Bay_Selection.CommandButton8.PerformClick()
+        frm_Select_Object.Object_List.Text = bay
+        frm_Select_Object.CommandButton5.PerformClick()
         Dim g = frm_Grade_Feature_Line
-        g.oFeature = civil.Sites.Item(0).FeatureLines.Item(bay)
-        g.Load_Bay(bay)
-        Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(g)
         g.Natural_Surface.Text = "Natural"
+        g.Hinge_Point_Ch.SelectedIndex = 0
         g.Hinge_Point_Z.Text = hingeZ
         g.a_Grade.Text = grade
+        ' A bay opened from the batch report (J31) leaves this button disabled in the shared form.
+        g.CommandButton10.Enabled = True
         CivilHost.Picks.Add(direction)
         g.CommandButton10.PerformClick()
         g.Hide()
