@@ -5,13 +5,16 @@ Imports Autodesk.AutoCAD.Interop.Common
 ''' <summary>Issue 10: the Outputs window, label styles and labels (J22..J25).</summary>
 Public Class OutputsLabelsTests
 
-    ' Natural ground: a plane z = 100 + 0.01 x + 0.02 y over 0..100; two bays B1 and B2 in Site 1.
+    ' Natural ground: a plane z = 100 + 0.01 x + 0.02 y over 0..100; two bays B1 and B2 in Site 1, feature lines
+    ' made from the polylines before them.
     Private Shared ReadOnly Ground As String = String.Join(vbLf,
         "LAYER" & vbTab & "name=0", "LAYER" & vbTab & "name=LABELS", "TEXTSTYLE" & vbTab & "name=Standard",
         "TEXTSTYLE" & vbTab & "name=Romans", "TABLESTYLE" & vbTab & "name=Standard", "LINETYPE" & vbTab & "name=Continuous", "SURFACESTYLE" & vbTab & "name=Standard", "BLOCK" & vbTab & "name=Bay_Elevation",
         "SITE" & vbTab & "handle=100" & vbTab & "name=Site 1" & vbTab & "layer=0", "POINTGROUP" & vbTab & "handle=106" & vbTab & "name=_All Points" & vbTab & "layer=0",
         "TINSURFACE" & vbTab & "handle=101" & vbTab & "name=Natural" & vbTab & "layer=0" & vbTab & "description=N-" & vbTab & "style=Standard" & vbTab &
             "points=0,0,100;100,0,101;0,100,102;100,100,103;50,50,101.5",
+        "LWPOLYLINE" & vbTab & "layer=0" & vbTab & "closed=1" & vbTab & "vertices=20,20,0;40,20,0;40,40,0;20,40,0",
+        "LWPOLYLINE" & vbTab & "layer=0" & vbTab & "closed=1" & vbTab & "vertices=60,60,0;80,60,0;80,80,0;60,80,0",
         "FEATURELINE" & vbTab & "handle=102" & vbTab & "name=B1" & vbTab & "layer=0" & vbTab & "site=Site 1" & vbTab & "vertices=20,20,101;40,20,101;40,40,101;20,40,101;20,20,101",
         "FEATURELINE" & vbTab & "handle=103" & vbTab & "name=B2" & vbTab & "layer=0" & vbTab & "site=Site 1" & vbTab & "vertices=60,60,102;80,60,102;80,80,102;60,80,102;60,60,102")
 
