@@ -15,6 +15,11 @@ Public Module TestDrawing
             IO.File.Copy(f, IO.Path.Combine(settings, IO.Path.GetFileName(f)))
         Next
         Module1.Settings_Path = settings
+        ' Each test starts with the program's forms as a new session of the host has them.
+        For Each field In GetType(Forms_Definition.Forms_Definition).GetFields()
+            CType(field.GetValue(Nothing), Form).Dispose()
+            field.SetValue(Nothing, Activator.CreateInstance(field.FieldType))
+        Next
         Dim file = IO.Path.Combine(folder, "Test.dwg")
         IO.File.WriteAllText(file, lines)
         CivilHost.Picks.Clear()
