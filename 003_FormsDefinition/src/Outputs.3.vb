@@ -153,7 +153,7 @@ Partial Public Class Outputs
 		End If
 	End Sub
 
-	Private Sub CommandButton28_Click() Handles CommandButton28.Click
+	Private Sub CommandButton28_Click()
 		'Renames a table style
 		Dim i As Integer
 		Dim Checked As Boolean = True

@@ -1,0 +1,102 @@
+Imports FD = Forms_Definition.Forms_Definition
+Imports Autodesk.AutoCAD.Interop
+Imports Autodesk.AutoCAD.Interop.Common
+
+''' <summary>Issue 11: table styles (J26), bay tables (J27), flow rates (J28), bay arrows (J29).</summary>
+Public Class TablesArrowsTests
+
+    ''' <summary>Two bay surfaces over a natural surface, for the lists (no grading needed).</summary>
+    Private Const Bays As String =
+        "LAYER" & vbTab & "name=0" & vbLf &
+        "LINETYPE" & vbTab & "name=Continuous" & vbLf &
+        "TEXTSTYLE" & vbTab & "name=Standard" & vbLf &
+        "TABLESTYLE" & vbTab & "name=Standard" & vbLf &
+        "TABLESTYLE" & vbTab & "name=Bays" & vbLf &
+        "SURFACESTYLE" & vbTab & "name=Standard" & vbLf &
+        "BLOCK" & vbTab & "name=Bay_Elevation" & vbLf &
+        "SITE" & vbTab & "name=S" & vbLf &
+        "TINSURFACE" & vbTab & "name=NS" & vbTab & "description=N-" & vbTab & "style=Standard" & vbTab & "points=0,0,10;100,0,10;100,100,10;0,100,10" & vbLf &
+        "TINSURFACE" & vbTab & "name=B1" & vbTab & "description=B-1" & vbTab & "style=Standard" & vbTab & "points=10,10,10;30,10,10;30,30,10;10,30,10" & vbLf &
+        "TINSURFACE" & vbTab & "name=B2" & vbTab & "description=B-2" & vbTab & "style=Standard" & vbTab & "points=50,10,10;70,10,10;70,30,10;50,30,10" & vbLf
+
+    ''' <summary>What BayOutputs runs after its licence check, without showing the form.</summary>
+    Private Shared Sub OpenOutputs()
+        Module1.Set_Paths_Registry()
+        Module1.Open_Global_Settings()
+        Module1.Open_Settings_File()
+        Module1.Save_Settings_File()
+        Module1.Open_Label_Styles()
+        Module1.Open_Table_Styles()
+        Module1.Open_Bay_Arrow_Styles()
+        Module1.Open_Settings_File()
+        Module1.Check_NS()
+        If FD.frm_Outputs.IsDisposed Then FD.frm_Outputs = New Outputs()
+        If FD.frm_Grade_Feature_Line.IsDisposed Then FD.frm_Grade_Feature_Line = New Grade_Feature_Line()
+        Try
+            FD.frm_Outputs.Open_Outputs_Form()
+        Catch ex As Exception
+        End Try
+        FD.frm_Outputs.Load_Output_Form()
+        FD.frm_Outputs.Show()
+    End Sub
+
+    ''' <summary>Brings the button's tab pages to the front, as a user does, and clicks it.</summary>
+    Private Shared Sub Click(b As Button)
+        Dim c As Control = b
+        While c IsNot Nothing
+            If TypeOf c Is TabPage Then CType(c.Parent, TabControl).SelectedTab = CType(c, TabPage)
+            c = c.Parent
+        End While
+        b.PerformClick()
+    End Sub
+
+    Private Shared Sub AddColumn(f As Outputs, variable As String, heading As String, extra As RadioButton)
+        f.COL_List.Text = variable
+        f.aHeading.Text = heading
+        f.COL_Width.Text = "30"
+        f.aSuffix.Text = "m3"
+        f.aDP.Text = "1"
+        f.aPrefix.Text = ""
+        extra.Checked = True
+        Click(f.CommandButton23)
+    End Sub
+
+    <Test>
+    Public Sub J26_table_style_add_move_save_rename_delete()
+        Dim doc = TestDrawing.Open(Bays)
+        Dialogs.Reset()
+        OpenOutputs()
+        Dim f = FD.frm_Outputs
+        f.Table_List.Text = "Summary"
+        f.Table_Title.Text = "Bay summary"
+        f.ACAD_Styles.Text = "Bays"
+        AddColumn(f, "Total Cut (VOL)", "Cut", f.Extra_Total)
+        AddColumn(f, "Bay Name", "Bay", f.Extra_None)
+        AddColumn(f, "Grade %", "Grade", f.Extra_Average)
+        f.Cols_List.Items(1).Selected = True
+        Click(f.CommandButton31)            ' Bay up to the top
+        f.Cols_List.SelectedItems.Clear()
+        f.Cols_List.Items(2).Selected = True
+        Click(f.CommandButton24)            ' Grade removed
+        Click(f.CommandButton27)            ' Save Style
+        Dim file = IO.Path.Combine(Module1.Settings_Path, "Table_Styles.dat")
+        Dim text = IO.File.ReadAllText(file)
+        Assert.That(text.Contains("""Bays"",""Summary"",""Bay summary""" & vbCrLf & """Bay Name"",""Bay"",""30"",""m3"",""1"",""None"",""""" & vbCrLf &
+                                  """Total Cut (VOL)"",""Cut"",""30"",""m3"",""1"",""Total"",""""" & vbCrLf & """"","""",""0"""), "style saved")
+        Assert.That(text.Contains("Grade %"), [Is].False)
+        f.Table_List.Text = "Summary"                ' choosing the style loads its columns
+        Assert.That(f.Cols_List.Items.Count, [Is].EqualTo(2))
+        Assert.That(f.Cols_List.Items(1).SubItems(5).Text, [Is].EqualTo("Total"))
+
+        Dialogs.Answer(Dialogs.Type("Totals"))
+        Click(f.CommandButton28)            ' Rename
+        Assert.That(IO.File.ReadAllText(file).Contains("""Bays"",""Totals"",""Bay summary"""), "renamed")
+        f.Table_List.Text = "Totals"
+        Dialogs.Answer(Dialogs.Click("Yes"))
+        Click(f.CommandButton29)            ' Delete
+        Assert.That(IO.File.ReadAllText(file).Contains("""Totals"""), [Is].False, "deleted")
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
+        Assert.That(Dialogs.Seen.Count, [Is].EqualTo(2))
+    End Sub
+
+End Class
