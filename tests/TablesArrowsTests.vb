@@ -99,4 +99,26 @@ Public Class TablesArrowsTests
         Assert.That(Dialogs.Seen.Count, [Is].EqualTo(2))
     End Sub
 
+    <Test>
+    Public Sub J28_flow_rates_apply_close_and_reopen()
+        Dim doc = TestDrawing.Open(Bays)
+        Dialogs.Reset()
+        OpenOutputs()
+        Click(FD.frm_Outputs.Button11)              ' Flow Rate Settings
+        Dim fr = FD.frm_FlowRate
+        Assert.That(fr.Flow_Rate_List.Items.Cast(Of ListViewItem).Select(Function(r) r.Text & "=" & r.SubItems(1).Text), [Is].EqualTo({"B1=10", "B2=10"}))
+        fr.Flow_Rate_List.Items(1).Selected = True
+        fr.txt_FlowRate.Text = "12.5"
+        fr.Button8.PerformClick()                   ' Apply
+        fr.CommandButton5.PerformClick()            ' Close writes the file
+        Dim file = TestDrawing.SL(doc, "Flow_Rate.dat")
+        Assert.That(IO.File.ReadAllLines(file), [Is].EqualTo({"2", """B1""", """10""", """B2""", """12.5"""}))
+        Click(FD.frm_Outputs.Button11)              ' reopened: the rates come from the file
+        Assert.That(FD.frm_FlowRate.Flow_Rate_List.Items.Cast(Of ListViewItem).Select(Function(r) r.Text & "=" & r.SubItems(1).Text), [Is].EqualTo({"B1=10", "B2=12.5"}))
+        Assert.That(FD.frm_FlowRate.Get_Flow_Rate("B2"), [Is].EqualTo("12.5"))
+        FD.frm_FlowRate.Hide()
+        FD.frm_Outputs.Hide()
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
+    End Sub
+
 End Class
