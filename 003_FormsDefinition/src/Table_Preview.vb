@@ -31,10 +31,10 @@ Public Class Table_Preview
         ' loop.
         Forms_Definition.frm_Outputs.Current_TABLEObj.RegenerateTableSuppressed = True
         For r = 0 To Rowcount
-            For c = 1 To Colcount
+            For c = 0 To Colcount
                 Try
-                    ' Grid cell (c, r) goes to table row r + 2, column c; grid column 0 is never
-                    ' written, and a failing write is skipped.
+                    ' Grid cell (c, r) goes to table row r + 2, column c; a failing write is
+                    ' skipped.
                     Forms_Definition.frm_Outputs.Current_TABLEObj.SetText(r + 2, c, CStr(DataGridView1.Item(c, r).Value))
                 Catch ex As Exception
 
