@@ -65,6 +65,7 @@ Public Class TablesArrowsTests
     Public Sub J26_table_style_add_move_save_rename_delete()
         Dim doc = TestDrawing.Open(Bays)
         Dialogs.Reset()
+        Dialogs.Answer()
         OpenOutputs()
         Dim f = FD.frm_Outputs
         f.Table_List.Text = "Summary"
@@ -103,6 +104,7 @@ Public Class TablesArrowsTests
     Public Sub J28_flow_rates_apply_close_and_reopen()
         Dim doc = TestDrawing.Open(Bays)
         Dialogs.Reset()
+        Dialogs.Answer()
         OpenOutputs()
         Click(FD.frm_Outputs.Button11)              ' Flow Rate Settings
         Dim fr = FD.frm_FlowRate
@@ -119,6 +121,93 @@ Public Class TablesArrowsTests
         FD.frm_FlowRate.Hide()
         FD.frm_Outputs.Hide()
         Assert.That(Dialogs.Unanswered, [Is].Empty)
+    End Sub
+
+    <Test>
+    Public Sub Flow_rate_typed_as_text_goes_into_the_table_as_typed()
+        Dim doc = TestDrawing.Open(Bays)
+        Dialogs.Reset()
+        Dialogs.Answer()
+        OpenOutputs()
+        Dim f = FD.frm_Outputs
+        Click(f.Button11)
+        FD.frm_FlowRate.Flow_Rate_List.Items(1).Selected = True
+        FD.frm_FlowRate.txt_FlowRate.Text = "fast"
+        FD.frm_FlowRate.Button8.PerformClick()
+        FD.frm_FlowRate.CommandButton5.PerformClick()
+        f.Table_List.Text = "Flows"
+        f.COL_List.Text = "Flow Rate (Ml/d)" : f.aHeading.Text = "Q" : f.COL_Width.Text = "20" : f.aSuffix.Text = "" : f.aDP.Text = "1" : f.aPrefix.Text = ""
+        f.Extra_None.Checked = True
+        Click(f.CommandButton23)
+        Click(f.CommandButton27)
+        f.TStyle1.Text = "Flows"
+        Click(f.Button4)                            ' Add All
+        f.Preview_Table.Checked = False
+        CivilHost.Picks.Add("200,100")
+        Click(f.Button1)                            ' Insert Table
+        Dim t = doc.ModelSpace.Cast(Of AcadObject).OfType(Of AcadTable).Single()
+        Assert.That({t.GetText(2, 0), t.GetText(3, 0)}, [Is].EqualTo({"10.0", "fast"}))
+        f.Hide()
+    End Sub
+
+    <Test>
+    Public Sub Scratch_arrows()
+        Dim doc = TestDrawing.Open(Bays & "BLOCK" & vbTab & "name=ARROW" & vbTab & "attdef=GRADE" & vbTab & "attdef=BAY" & vbLf)
+        Dialogs.Reset()
+        Dialogs.Answer()
+        OpenOutputs()
+        Dim f = FD.frm_Outputs
+        f.Bay_Arrows_List.Text = "Slope"
+        f.Block_List.Text = "ARROW"
+        Console.WriteLine("attrs: " & String.Join(",", f.aAttributes.Items.Cast(Of String)))
+        f.aAttributes.Text = "GRADE" : f.aaPrefix.Text = "" : f.aVariables.Text = "Grade %" : f.aaSuffix.Text = "%" : f.aaDP.Text = "2"
+        Click(f.CommandButton46)
+        f.aAttributes.Text = "BAY" : f.aaPrefix.Text = "Bay " : f.aVariables.Text = "Bay Name" : f.aaSuffix.Text = "" : f.aaDP.Text = "0"
+        Click(f.CommandButton46)
+        Click(f.CommandButton42)
+        Console.WriteLine(String.Join(vbLf, IO.File.ReadAllLines(IO.Path.Combine(Module1.Settings_Path, "Bay_Arrow_Styles.dat")).Where(Function(l) l.Contains("Slope") Or l.Contains("GRADE") Or l.Contains("BAY"))))
+        f.Bay_Arrow_List.Text = "Slope"
+        f.BA_Bay_List.Text = "B1" : Click(f.CommandButton47)
+        f.BA_Bay_List.Text = "B2" : Click(f.CommandButton47)
+        Console.WriteLine("BA: " & String.Join(",", f.BA_List.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "/" & i.SubItems(1).Text)))
+        Click(f.CommandButton49)
+        For Each b In doc.ModelSpace.Cast(Of AcadObject).OfType(Of AcadBlockReference)
+            Console.WriteLine(b.Name & " " & String.Join(",", CType(b.InsertionPoint, Double())) & " rot " & b.Rotation & " " & String.Join(",", CType(b.GetAttributes(), Object()).Select(Function(a) a.TagString & "=" & a.TextString)))
+        Next
+        Console.WriteLine(String.Join(",", Dialogs.Seen) & " / " & String.Join(",", Dialogs.Unanswered))
+    End Sub
+
+    Private Const Graded As String =
+        "LAYER" & vbTab & "name=0" & vbLf &
+        "LINETYPE" & vbTab & "name=Continuous" & vbLf &
+        "TEXTSTYLE" & vbTab & "name=Standard" & vbLf &
+        "TABLESTYLE" & vbTab & "name=Standard" & vbLf &
+        "SURFACESTYLE" & vbTab & "name=Standard" & vbLf &
+        "BLOCK" & vbTab & "name=Bay_Elevation" & vbLf &
+        "SITE" & vbTab & "name=S" & vbLf &
+        "TINSURFACE" & vbTab & "name=NS" & vbTab & "description=N-" & vbTab & "style=Standard" & vbTab & "points=0,0,100;100,0,101;100,100,101;0,100,100" & vbLf &
+        "FEATURELINE" & vbTab & "name=B1" & vbTab & "site=S" & vbTab & "vertices=10,10,0;30,10,0;30,30,0;10,30,0;10,10,0" & vbLf &
+        "FEATURELINE" & vbTab & "name=B2" & vbTab & "site=S" & vbTab & "vertices=50,10,0;70,10,0;70,30,0;50,30,0;50,10,0" & vbLf
+
+    <Test>
+    Public Sub Scratch_grade()
+        Dim doc = TestDrawing.Open(Graded)
+        Dialogs.Reset()
+        Dialogs.Answer()
+        OpenOutputs()
+        Dim g = FD.frm_Grade_Feature_Line
+        For Each b In {"B1", "B2"}
+            g.Load_Bay(b)
+            g.Show()
+            g.Hinge_Point_Z.Text = "100.5"
+            g.a_Grade.Text = "1"
+            CivilHost.Picks.Add(If(b = "B1", "30,10", "70,10"))
+            g.CommandButton10.PerformClick()
+            Console.WriteLine(b & " txt " & IO.File.Exists(TestDrawing.SL(doc, b & ".txt")) & " GA " & g.GA_X.Text & "," & g.GA_Y.Text)
+            If IO.File.Exists(TestDrawing.SL(doc, b & ".txt")) Then Console.WriteLine(IO.File.ReadAllText(TestDrawing.SL(doc, b & ".txt")))
+        Next
+        Console.WriteLine(String.Join(",", doc.Surfaces.Cast(Of Object).Select(Function(x) x.Name & ":" & x.Description)))
+        Console.WriteLine(String.Join(",", Dialogs.Seen) & " / " & String.Join(",", Dialogs.Unanswered))
     End Sub
 
 End Class
