@@ -52,14 +52,19 @@ Namespace Autodesk.AutoCAD.Interop.Common
         Public Property Linetype As String = "ByLayer"
         Public Property TrueColor As AcadAcCmColor
 
+        ''' <summary>Set by Delete: an erased object stays in the selection sets that held it, as in AutoCAD.</summary>
+        Friend Erased As Boolean
+
         Public Overridable Sub Delete() Implements IAcadObject.Delete
             Document.Remove(Me)
+            Erased = True
         End Sub
 
         Public Sub Update() Implements IAcadObject.Update
         End Sub
 
         Public Sub GetXData(AppName As String, ByRef XDataType As Object, ByRef XDataValue As Object) Implements IAcadObject.GetXData
+            If Erased Then Throw New System.Runtime.InteropServices.COMException("Object was erased")
             XDataType = Nothing
             XDataValue = Nothing
             If XTypes Is Nothing Then Return

@@ -150,64 +150,110 @@ Public Class TablesArrowsTests
         f.Hide()
     End Sub
 
+    ''' <summary>
+    ''' Two graded bays as the grading form leaves them: B1 (10..30, hinge 10,10, grade towards 30,30) and
+    ''' B2 (50..70, hinge 50,10, grade towards 70,10), each with its SL/<bay>.dat (Save_Grade_Form) and
+    ''' SL/<bay>.txt (Save_Current_Bay_Information: cut -4 / -6, fill 5 / 7, 0.04 ha, grade -0.5 / -1).
+    ''' </summary>
+    Private Shared Function OpenGraded() As AcadDocument
+        Dim doc = TestDrawing.Open(String.Join(vbLf, {
+            "LAYER	name=0", "LINETYPE	name=Continuous", "TEXTSTYLE	name=Standard", "TABLESTYLE	name=Standard", "TABLESTYLE	name=Bays", "SURFACESTYLE	name=Standard",
+            "BLOCK	name=ARROW	attdef=GRADE	attdef=BAY",
+            "SITE	handle=100	name=Site 1	layer=0",
+            "TINSURFACE	handle=101	name=Natural	layer=0	description=N-	style=Standard	points=0,0,100;100,0,101;100,100,103;0,100,102",
+            "TINSURFACE	handle=102	name=B1	layer=0	description=B-	style=Standard	points=10,10,100.5;30,10,100.5;30,30,100.5;10,30,100.5",
+            "TINSURFACE	handle=103	name=B2	layer=0	description=b-	style=Standard	points=50,10,101;70,10,101;70,30,101;50,30,101",
+            "FEATURELINE	handle=104	name=B1	layer=0	site=Site 1	vertices=10,10,100.5;30,10,100.5;30,30,100.5;10,30,100.5;10,10,100.5",
+            "FEATURELINE	handle=105	name=B2	layer=0	site=Site 1	vertices=50,10,101;70,10,101;70,30,101;50,30,101;50,10,101"}))
+        IO.Directory.CreateDirectory(TestDrawing.SL(doc, ""))
+        For Each b In {"B1", "B2"}
+            Dim two = b = "B2"
+            IO.File.WriteAllText(TestDrawing.SL(doc, b & ".dat"), String.Join(",", {b, "0.000", "101.200", "1.5", "Set", b, "Natural",
+                "-", "-", "-", "-", "-", "-", "-", "-", "-", If(two, "70", "30"), If(two, "10", "30"), "True", "400", "-", "0", "0", "0", "0", "-", "-", "0", "0", "0", "0", "0",
+                "130", "100", "C", If(two, "60", "20"), "20", "0", "0", "False"}.Select(Function(x) """" & x & """")) & vbCrLf)
+            IO.File.WriteAllText(TestDrawing.SL(doc, b & ".txt"), String.Join(",", {b, "101", "100", "Natural", "4", "100", "50", "0.04", "10", "2", "3", "1", "1", "0", "0", "0",
+                If(two, "-6", "-4"), If(two, "7", "5"), If(two, "-1", "-0.5"), "1", "20", "0", "0", If(two, "60", "20"), "20", "False"}.Select(Function(x) """" & x & """")) & vbCrLf)
+        Next
+        Return doc
+    End Function
+
+    ''' <summary>The drawing as the host writes it back and reads it again.</summary>
+    Private Shared Function WrittenBack(doc As AcadDocument) As AcadDocument
+        Dim file = IO.Path.Combine(doc.Path, "Back.dwg")
+        CivilHost.DrawingFile.Write(doc, file)
+        Return CivilHost.DrawingFile.Read(file)
+    End Function
+
     <Test>
-    Public Sub Scratch_arrows()
-        Dim doc = TestDrawing.Open(Bays & "BLOCK" & vbTab & "name=ARROW" & vbTab & "attdef=GRADE" & vbTab & "attdef=BAY" & vbLf)
+    Public Sub J27_bay_table_with_total_row_preview_and_override()
+        Dim doc = OpenGraded()
+        Dialogs.Reset()
+        Dialogs.Answer()
+        OpenOutputs()
+        Dim f = FD.frm_Outputs
+        f.Table_List.Text = "Volumes"
+        f.Table_Title.Text = "Bay volumes"
+        f.ACAD_Styles.Text = "Bays"
+        AddColumn(f, "Bay Name", "Bay", f.Extra_None)
+        AddColumn(f, "Total Cut (VOL)", "Cut", f.Extra_Total)
+        AddColumn(f, "Grade %", "Grade", f.Extra_Average)
+        Click(f.CommandButton27)
+        f.TStyle1.Text = "Volumes"
+        f.TBBayList.Text = "B2" : Click(f.Button3)  ' Add
+        f.TBBayList.Text = "B1" : Click(f.Button3)
+        f.TableOutput.Items(1).Selected = True
+        Click(f.Button13)                           ' B1 up
+        f.Preview_Table.Checked = True
+        CivilHost.Picks.Add("200,100")
+        Click(f.Button1)                            ' Insert Table
+        Dim p = FD.frm_Table_Preview
+        Assert.That(p.Visible)
+        Assert.That({p.DataGridView1.Item(0, 1).Value, p.DataGridView1.Item(1, 2).Value}, [Is].EqualTo({"B2m3", "-10.0 m3"}))
+        p.DataGridView1.ClearSelection()
+        p.DataGridView1.Item(0, 0).Selected = True
+        p.tValue.Text = "Bay 1"
+        p.Button1.PerformClick()                    ' set the selected cells
+        p.Button2.PerformClick()                    ' Apply Override
+        p.Close()
+        f.Hide()
+        Dim t = WrittenBack(doc).ModelSpace.Cast(Of AcadObject).OfType(Of AcadTable).Single()
+        Assert.That({t.Layer, t.StyleName, CStr(t.Rows), CStr(t.Columns)}, [Is].EqualTo({Module1.Global_Settings.Table_Layers, "Bays", "5", "3"}))
+        Assert.That(Enumerable.Range(0, 5).Select(Function(r) String.Join("|", Enumerable.Range(0, 3).Select(Function(c) t.GetText(r, c)))),
+                    [Is].EqualTo({"Bay volumes||", "Bay|Cut|Grade", "Bay 1|-4.0m3|-0.5m3", "B2m3|-6.0m3|-1.0m3", "|-10.0 m3|-0.8 m3"}))
+    End Sub
+
+    <Test>
+    Public Sub J29_bay_arrows_from_a_new_style()
+        Dim doc = OpenGraded()
         Dialogs.Reset()
         Dialogs.Answer()
         OpenOutputs()
         Dim f = FD.frm_Outputs
         f.Bay_Arrows_List.Text = "Slope"
         f.Block_List.Text = "ARROW"
-        Console.WriteLine("attrs: " & String.Join(",", f.aAttributes.Items.Cast(Of String)))
+        Assert.That(f.aAttributes.Items, [Is].EqualTo({"GRADE", "BAY"}))
         f.aAttributes.Text = "GRADE" : f.aaPrefix.Text = "" : f.aVariables.Text = "Grade %" : f.aaSuffix.Text = "%" : f.aaDP.Text = "2"
-        Click(f.CommandButton46)
+        Click(f.CommandButton46)                    ' attribute Add
         f.aAttributes.Text = "BAY" : f.aaPrefix.Text = "Bay " : f.aVariables.Text = "Bay Name" : f.aaSuffix.Text = "" : f.aaDP.Text = "0"
         Click(f.CommandButton46)
-        Click(f.CommandButton42)
-        Console.WriteLine(String.Join(vbLf, IO.File.ReadAllLines(IO.Path.Combine(Module1.Settings_Path, "Bay_Arrow_Styles.dat")).Where(Function(l) l.Contains("Slope") Or l.Contains("GRADE") Or l.Contains("BAY"))))
+        Click(f.CommandButton42)                    ' style Save
+        Assert.That(IO.File.ReadAllText(IO.Path.Combine(Module1.Settings_Path, "Bay_Arrow_Styles.dat")).Contains(
+                    """Slope"",""ARROW"","""","""",""""" & vbCrLf & """GRADE"","""",""Grade %"",""%"",2" & vbCrLf & """BAY"",""Bay "",""Bay Name"","""",0"), "style saved")
         f.Bay_Arrow_List.Text = "Slope"
         f.BA_Bay_List.Text = "B1" : Click(f.CommandButton47)
         f.BA_Bay_List.Text = "B2" : Click(f.CommandButton47)
-        Console.WriteLine("BA: " & String.Join(",", f.BA_List.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & "/" & i.SubItems(1).Text)))
-        Click(f.CommandButton49)
-        For Each b In doc.ModelSpace.Cast(Of AcadObject).OfType(Of AcadBlockReference)
-            Console.WriteLine(b.Name & " " & String.Join(",", CType(b.InsertionPoint, Double())) & " rot " & b.Rotation & " " & String.Join(",", CType(b.GetAttributes(), Object()).Select(Function(a) a.TagString & "=" & a.TextString)))
-        Next
-        Console.WriteLine(String.Join(",", Dialogs.Seen) & " / " & String.Join(",", Dialogs.Unanswered))
-    End Sub
-
-    Private Const Graded As String =
-        "LAYER" & vbTab & "name=0" & vbLf &
-        "LINETYPE" & vbTab & "name=Continuous" & vbLf &
-        "TEXTSTYLE" & vbTab & "name=Standard" & vbLf &
-        "TABLESTYLE" & vbTab & "name=Standard" & vbLf &
-        "SURFACESTYLE" & vbTab & "name=Standard" & vbLf &
-        "BLOCK" & vbTab & "name=Bay_Elevation" & vbLf &
-        "SITE" & vbTab & "name=S" & vbLf &
-        "TINSURFACE" & vbTab & "name=NS" & vbTab & "description=N-" & vbTab & "style=Standard" & vbTab & "points=0,0,100;100,0,101;100,100,101;0,100,100" & vbLf &
-        "FEATURELINE" & vbTab & "name=B1" & vbTab & "site=S" & vbTab & "vertices=10,10,0;30,10,0;30,30,0;10,30,0;10,10,0" & vbLf &
-        "FEATURELINE" & vbTab & "name=B2" & vbTab & "site=S" & vbTab & "vertices=50,10,0;70,10,0;70,30,0;50,30,0;50,10,0" & vbLf
-
-    <Test>
-    Public Sub Scratch_grade()
-        Dim doc = TestDrawing.Open(Graded)
-        Dialogs.Reset()
-        Dialogs.Answer()
-        OpenOutputs()
-        Dim g = FD.frm_Grade_Feature_Line
-        For Each b In {"B1", "B2"}
-            g.Load_Bay(b)
-            g.Show()
-            g.Hinge_Point_Z.Text = "100.5"
-            g.a_Grade.Text = "1"
-            CivilHost.Picks.Add(If(b = "B1", "30,10", "70,10"))
-            g.CommandButton10.PerformClick()
-            Console.WriteLine(b & " txt " & IO.File.Exists(TestDrawing.SL(doc, b & ".txt")) & " GA " & g.GA_X.Text & "," & g.GA_Y.Text)
-            If IO.File.Exists(TestDrawing.SL(doc, b & ".txt")) Then Console.WriteLine(IO.File.ReadAllText(TestDrawing.SL(doc, b & ".txt")))
-        Next
-        Console.WriteLine(String.Join(",", doc.Surfaces.Cast(Of Object).Select(Function(x) x.Name & ":" & x.Description)))
-        Console.WriteLine(String.Join(",", Dialogs.Seen) & " / " & String.Join(",", Dialogs.Unanswered))
+        Click(f.CommandButton49)                    ' Apply Bay Arrows
+        Dim b1 = doc.ModelSpace.Cast(Of AcadObject).OfType(Of AcadBlockReference).First()
+        b1.Move(b1.InsertionPoint, New Double() {25, 26, 0})
+        Click(f.CommandButton49)                    ' again: the old arrows go, B1's place is kept
+        f.Hide()
+        Dim arrows = WrittenBack(doc).ModelSpace.Cast(Of AcadObject).OfType(Of AcadBlockReference).ToList()
+        Assert.That(arrows.Select(Function(a) a.Name & " " & String.Join(",", CType(a.InsertionPoint, Double())) & " " & Math.Round(a.Rotation * 180 / Math.PI, 3) & " " &
+                                               String.Join(",", CType(a.GetAttributes(), Object()).Select(Function(x) x.TagString & "=" & x.TextString))),
+                    [Is].EquivalentTo({"ARROW 25,26,0 45 GRADE=1.50%,BAY=Bay B1", "ARROW 60,20,0 0 GRADE=1.50%,BAY=Bay B2"}))
+        Dim xt As Object = Nothing, xv As Object = Nothing
+        arrows(0).GetXData("Land Form", xt, xv)
+        Assert.That(xv, [Is].EqualTo({"Land Form", "B1"}).Or.EqualTo({"Land Form", "B2"}))
     End Sub
 
 End Class
