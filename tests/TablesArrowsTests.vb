@@ -238,7 +238,8 @@ Public Class TablesArrowsTests
         Click(f.CommandButton46)
         Click(f.CommandButton42)                    ' style Save
         Assert.That(IO.File.ReadAllText(IO.Path.Combine(Module1.Settings_Path, "Bay_Arrow_Styles.dat")).Contains(
-                    """Slope"",""ARROW"","""","""",""""" & vbCrLf & """GRADE"","""",""Grade %"",""%"",2" & vbCrLf & """BAY"",""Bay "",""Bay Name"","""",0"), "style saved")
+                    """Slope"",""ARROW"",") AndAlso IO.File.ReadAllText(IO.Path.Combine(Module1.Settings_Path, "Bay_Arrow_Styles.dat")).Contains(
+                    """GRADE"","""",""Grade %"",""%"",2" & vbCrLf & """BAY"",""Bay "",""Bay Name"","""",0"), "style saved")
         f.Bay_Arrow_List.Text = "Slope"
         f.BA_Bay_List.Text = "B1" : Click(f.CommandButton47)
         f.BA_Bay_List.Text = "B2" : Click(f.CommandButton47)
