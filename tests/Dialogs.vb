@@ -40,6 +40,14 @@ Public Module Dialogs
                End Sub
     End Function
 
+    ''' <summary>Answers an Open/Save file dialog (Mono's form): types the file name and presses Open or Save.</summary>
+    Public Function File(path As String) As Action(Of Form)
+        Return Sub(f)
+                   FindAll(Of ComboBox)(f).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+                   FindAll(Of Button)(f).First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
+               End Sub
+    End Function
+
     Public Function FindButton(f As Control, text As String) As Button
         Return FindAll(Of Button)(f).First(Function(b) b.Text.Replace("&", "") = text)
     End Function

@@ -83,7 +83,7 @@ Partial Public Class Batch_Report
                 Dim n As Integer
 
                 objs = frm_Grade_Feature_Line.SetSelection("*FEATURE*")
-                For n = 2 To objs.Count - 1
+                For n = 0 To objs.Count - 1
                     FeatureCollection = objs.Item(n)
                     LayerName = FeatureCollection.ObjectName
                     If LayerName = "AeccDbFeatureLine" Then
@@ -212,7 +212,7 @@ Partial Public Class Batch_Report
         Best_Z = Batch_Output.Items(2).SubItems(12).Text
         Batch_Output.Items(2).Checked = True
         Best_Line = 2
-        For i = 4 To Batch_Output.Items.Count
+        For i = 3 To Batch_Output.Items.Count - 1
             b = True
             If Batch_Output.Items(i).SubItems(13).Text = "Best Fit" Or Batch_Output.Items(i).SubItems(13).Text = "Current" Then b = False
             If Batch_Output.Items(i).Text = Best_Bay And b = True Then
@@ -500,7 +500,8 @@ Partial Public Class Batch_Report
             ' only the rows read so far.
             frm_Batch_Report.Batch_Output.Items.Clear()
 
-            For i = 0 To Line_Count - 1
+            ' The count line holds the last row's index (Button7 writes Items.Count - 1).
+            For i = 0 To Line_Count
                 a = oStreamreader.ReadLine
                 mine = frm_Batch_Report.Batch_Output.Items.Add(a)
                 a = oStreamreader.ReadLine
@@ -525,8 +526,8 @@ Partial Public Class Batch_Report
                 mine.SubItems.Add(a)
                 a = oStreamreader.ReadLine
                 mine.SubItems.Add(a)
-                mine.SubItems.Add(a)
                 a = oStreamreader.ReadLine
+                mine.SubItems.Add(a)
                 a = oStreamreader.ReadLine
                 ' The row colour follows the Notes value: Current is light blue, Best Fit light
                 ' green and Added light salmon. Any other note keeps the default colour.

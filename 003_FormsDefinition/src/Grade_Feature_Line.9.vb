@@ -244,10 +244,9 @@ Partial Public Class Grade_Feature_Line
     End Function
 
     ''' <summary>
-    ''' Reads the fixed file Bay_Backup.dat, which holds 39 fields in a different order from the
-    ''' per-line file, with no leading field and Surface_or_FL 16th. Neither loader can read the
-    ''' other's file. On Error Resume Next skips any failing statement and carries on with the next
-    ''' one.
+    ''' Reads the fixed file Bay_Backup.dat in the 38-field order Save_Grade_Form_BU writes (the
+    ''' per-line file's order without Bearing and No_Labels). On Error Resume Next skips any failing
+    ''' statement and carries on with the next one.
     ''' </summary>
     Public Function Load_Grade_Form_BU(ByRef Feature_Line1 As String)
         On Error Resume Next
@@ -291,6 +290,7 @@ Partial Public Class Grade_Feature_Line
         Dim Store_f_The_Gradient As String
         Dim Store_f_Perp_Gradient As String
         Dim Store_Import_Export As String
+        Dim Store_aCenter_X As String
         Dim Store_aCenter_Y As String
         Dim Store_To_CUT As String
         Dim Store_To_FILL As String
@@ -308,45 +308,44 @@ Partial Public Class Grade_Feature_Line
 
         FileOpen(1, FULL_PATH & System.IO.Path.DirectorySeparatorChar & "Bay_Backup.dat", OpenMode.Input)
 
-        Input(1, Store_Hinge_Point_Ch)          '1
+        Input(1, Store_Feature_Line)            '1
         Input(1, Store_Hinge_Point)             '2
-        Input(1, Store_Grade)                   '3
-        Input(1, Store_Grade_Angle)             '4
-        Input(1, Store_Design_Surface)          '5
-        Input(1, Store_Natural_Surface)         '6
-        Input(1, Store_SC_Text)                 '7
-        Input(1, Store_SF_Text)                 '8
-        Input(1, Store_NSV_Text)                '9
-        Input(1, Store_TC_Text)                 '10
-        Input(1, Store_RT_Text)                 '11
-        Input(1, Store_NV_Text)                 '12
-        Input(1, Store_CUTHA_Text)              '13
-        Input(1, Store_Cutm3_Text)              '14
-        Input(1, Store_Haul_Text)               '15
-        Input(1, Store_Surface_or_FL)           '16
+        Input(1, Store_Hinge_Point_Ch)          '3
+        Input(1, Store_Grade)                   '4
+        Input(1, Store_Grade_Angle)             '5
+        Input(1, Store_Design_Surface)          '6
+        Input(1, Store_Natural_Surface)         '7
+        Input(1, Store_SC_Text)                 '8
+        Input(1, Store_SF_Text)                 '9
+        Input(1, Store_NSV_Text)                '10
+        Input(1, Store_TC_Text)                 '11
+        Input(1, Store_RT_Text)                 '12
+        Input(1, Store_NV_Text)                 '13
+        Input(1, Store_CUTHA_Text)              '14
+        Input(1, Store_Cutm3_Text)              '15
+        Input(1, Store_Haul_Text)               '16
         Input(1, Store_GA_X)                    '17
         Input(1, Store_GA_Y)                    '18
-        Input(1, Store_Bay_Area)                '19
-        Input(1, Store_Bay_Elevations)          '20
-        Input(1, Store_f_Dist_Extension)        '21
-        Input(1, Store_f_y_intercept2)          '22
-        Input(1, Store_f_The_Gradient)          '23
-        Input(1, Store_f_Perp_Gradient)         '24
-        Input(1, Store_Defined_BDY)             '25
-        Input(1, Store_DF1X)                    '26
-        Input(1, Store_DF1Y)                    '27
-        Input(1, Store_DF2X)                    '28
-        Input(1, Store_DF2Y)                    '29
-        Input(1, Store_TTC)                     '30
-        Input(1, Store_TTF)                     '31
-        Input(1, Store_Bearing)                 '32
-        Input(1, Store_Simple)                  '33
-        Input(1, Store_aCenter_Y)               '34
-        Input(1, Store_Import_Export)           '35
-        Input(1, Store_To_CUT)                  '36
-        Input(1, Store_To_FILL)                 '37
-        Input(1, Store_Feature_Line)            '38
-        Input(1, Store_No_lable)                '39
+        Input(1, Store_Surface_or_FL)           '19
+        Input(1, Store_Bay_Area)                '20
+        Input(1, Store_Bay_Elevations)          '21
+        Input(1, Store_f_Dist_Extension)        '22
+        Input(1, Store_f_y_intercept2)          '23
+        Input(1, Store_f_The_Gradient)          '24
+        Input(1, Store_f_Perp_Gradient)         '25
+        Input(1, Store_TTC)                     '26
+        Input(1, Store_TTF)                     '27
+        Input(1, Store_Defined_BDY)             '28
+        Input(1, Store_DF1X)                    '29
+        Input(1, Store_DF1Y)                    '30
+        Input(1, Store_DF2X)                    '31
+        Input(1, Store_DF2Y)                    '32
+        Input(1, Store_To_CUT)                  '33
+        Input(1, Store_To_FILL)                 '34
+        Input(1, Store_Simple)                  '35
+        Input(1, Store_aCenter_X)               '36
+        Input(1, Store_aCenter_Y)               '37
+        Input(1, Store_Import_Export)           '38
 
         FileClose(1)
 

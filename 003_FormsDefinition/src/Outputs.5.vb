@@ -210,7 +210,7 @@ exit_command:
 		Bays.RemoveItem(Bays.ListIndex)
 	End Sub
 	
-	Private Sub CommandButton60_Click() Handles CommandButton60.Click
+	Private Sub CommandButton60_Click()
 		Dim Loc As Object
 		Dim Bay_Site_Levels As Object
 		Dim Row As Integer
