@@ -62,6 +62,8 @@ Public Module Dialogs
     End Function
 
     Private Sub Tick(sender As Object, e As EventArgs)
+        ' A dialog component shows the same form each time (Mono's file dialogs): a hidden one is new again.
+        _handled.RemoveWhere(Function(h) Not h.Visible)
         For Each f In Application.OpenForms.Cast(Of Form)().ToList()
             If f.Modal AndAlso f.Visible AndAlso Not _handled.Contains(f) Then
                 _handled.Add(f)
