@@ -1,0 +1,138 @@
+Imports Autodesk.AutoCAD.Interop
+Imports Forms_Definition.Forms_Definition
+
+''' <summary>Issue 12: the batch report over alternative grades (J30) and its review and apply (J31).</summary>
+Public Class BatchReportTests
+
+    ''' <summary>
+    ''' A plane natural surface NS, z = 10 + 0.02 x over 0..400, and two 100 x 100 bays made and
+    ''' graded as a user does it (New Bay from a feature line, hinge picked at the east corner, hinge
+    ''' Z 14, grade -2 towards the west, Calculate): B1 over x 100..200, B2 over x 250..350.
+    ''' </summary>
+    Private Shared Function GradedBays() As AcadDocument
+        Dim pts As New List(Of String)
+        For x = 0 To 400 Step 20
+            For y = 0 To 400 Step 20
+                pts.Add(x & "," & y & "," & (10 + 0.02 * x).ToString(Globalization.CultureInfo.InvariantCulture))
+            Next
+        Next
+        Dim doc = TestDrawing.Open(String.Join(vbLf, {
+            "LAYER	name=0", "LINETYPE	name=Continuous", "TEXTSTYLE	name=Standard", "TABLESTYLE	name=Standard", "SURFACESTYLE	name=Standard", "BLOCK	name=Bay_Elevation",
+            "TINSURFACE	name=NS	description=N-	style=Standard	points=" & String.Join(";", pts),
+            "SITE	name=S",
+            "LWPOLYLINE	layer=0	closed=1	vertices=0,0,0;400,0,0;400,400,0;0,400,0",
+            "FEATURELINE	name=B1	site=S	vertices=100,100,0;200,100,0;200,200,0;100,200,0;100,100,0",
+            "FEATURELINE	name=B2	site=S	vertices=250,100,0;350,100,0;350,200,0;250,200,0;250,100,0"}))
+        Dialogs.Reset()
+        Dialogs.Answer()
+        For Each b In {"B1,200", "B2,350"}
+            Dim f = b.Split(","c)
+            BayVolumesBehindCheck()
+            frm_Bay_Selection.CommandButton8.PerformClick()
+            frm_Select_Object.Object_List.Text = f(0)
+            frm_Select_Object.CommandButton5.PerformClick()
+            Dim g = frm_Grade_Feature_Line
+            CivilHost.Picks.Add(f(1) + 0.5 & ",100.5")
+            g.CommandButton3.PerformClick()
+            g.Hinge_Point_Z.Text = "14.000"
+            g.a_Grade.Text = "-2"
+            CivilHost.Picks.Add(f(1) - 100 & ",100")
+            g.CommandButton10.PerformClick()
+            g.CommandButton4.PerformClick()
+            g.Hide()
+        Next
+        Return doc
+    End Function
+
+    ''' <summary>What BayVolumes runs behind its licence check, up to the bay manager.</summary>
+    Private Shared Sub BayVolumesBehindCheck()
+        Module1.Open_Settings_File()
+        Module1.Save_Settings_File()
+        Module1.Set_Paths_Registry()
+        Module1.Open_Label_Styles()
+        Module1.Open_Table_Styles()
+        Module1.Open_Bay_Arrow_Styles()
+        Module1.Open_Settings_File()
+        Module1.Open_Global_Settings()
+        Try
+            frm_Outputs.Open_Outputs_Form()
+        Catch ex As Exception
+        End Try
+        frm_Outputs.Load_Output_Form()
+        Module1.Check_NS()
+        If frm_Bay_Selection.IsDisposed Then frm_Bay_Selection = New Bay_Selection()
+        frm_Bay_Selection.Init_Bay_Selection()
+        Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Bay_Selection)
+    End Sub
+
+    ''' <summary>
+    ''' What BayOutputs runs behind its licence check, then on its Batch Report tab: grades 1 and 3
+    ''' added, Add All bays, Include Best Fit (ticked by default), Output Report.
+    ''' </summary>
+    Private Shared Function RunBatch() As Batch_Report
+        Module1.Set_Paths_Registry()
+        Module1.Open_Global_Settings()
+        Module1.Open_Settings_File()
+        Module1.Save_Settings_File()
+        Module1.Open_Label_Styles()
+        Module1.Open_Table_Styles()
+        Module1.Open_Bay_Arrow_Styles()
+        Module1.Open_Settings_File()
+        Module1.Check_NS()
+        If frm_Outputs.IsDisposed Then frm_Outputs = New Outputs()
+        If frm_Grade_Feature_Line.IsDisposed Then frm_Grade_Feature_Line = New Grade_Feature_Line()
+        Try
+            frm_Outputs.Open_Outputs_Form()
+        Catch ex As Exception
+        End Try
+        frm_Outputs.Load_Output_Form()
+        Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Outputs)
+        Dim o = frm_Outputs
+        o.TabControl1.SelectedTab = o.TabPage4
+        o.Alternate_Grades_List.Items.Clear()
+        o.Alternate_Grade.Text = "1" : o.CommandButton60.PerformClick()
+        o.Alternate_Grade.Text = "3" : o.CommandButton60.PerformClick()
+        o.CommandButton57.PerformClick()
+        o.CommandButton56.PerformClick()
+        Return frm_Batch_Report
+    End Function
+
+    ''' <summary>A report row's 14 columns, bay to notes.</summary>
+    Private Shared Function Row(r As Batch_Report, i As Integer) As String()
+        Return r.Batch_Output.Items(i).SubItems.Cast(Of ListViewItem.ListViewSubItem)().Take(14).Select(Function(s) s.Text).ToArray()
+    End Function
+
+    Private Shared Function Num(t As String) As Double
+        Return Double.Parse(t, Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture)
+    End Function
+
+    ''' <summary>
+    ''' J30: a row for Current, Best Fit and each alternate grade of each bay, the bays put back
+    ''' afterwards, View Report shows the report again. By hand, NS z = 10 + 0.02 x over x 100..200:
+    ''' Current (14 at x = 200, rising 2 % westwards) is all fill, 2 m on average over 10,000 m2 =
+    ''' 20,000; Best Fit is the NS plane's own 2 %; at 1 % with hinge Z h the design less NS runs from
+    ''' h - 13 at x = 100 to h - 14 at x = 200, so fill = 100 (h - 13)^2 / 0.02 and cut = 100 (14 - h)^2 / 0.02.
+    ''' </summary>
+    <Test>
+    Public Sub Batch_report_over_two_bays_and_two_grades()
+        Dim doc = GradedBays()
+        Dim dat = IO.File.ReadAllText(TestDrawing.SL(doc, "B1.dat")).Split(","c)
+        Dim r = RunBatch()
+        Assert.That(r.Visible)
+        Assert.That(Enumerable.Range(0, r.Batch_Output.Items.Count).Select(Function(i) Row(r, i)(0) & " " & Row(r, i)(1) & " " & Row(r, i)(13)),
+                    [Is].EqualTo({"B1 -2 Current", "B1 2 Best Fit", "B1 1 1%", "B1 3 3%", "B2 -2 Current", "B2 2 Best Fit", "B2 1 1%", "B2 3 3%"}))
+        Assert.That(Num(Row(r, 0)(7)), [Is].EqualTo(20000).Within(0.5).Percent, "Current fill")
+        Assert.That(Num(Row(r, 1)(6)) + Num(Row(r, 1)(7)), [Is].LessThan(1), "Best Fit lies on the NS plane")
+        Dim h = Num(Row(r, 2)(3))
+        Assert.That(Num(Row(r, 2)(6)), [Is].EqualTo(100 * (14 - h) ^ 2 / 0.02).Within(1).Percent, "1 % cut")
+        Assert.That(Num(Row(r, 2)(7)), [Is].EqualTo(100 * (h - 13) ^ 2 / 0.02).Within(1).Percent, "1 % fill")
+        Assert.That(Num(Row(r, 2)(6)) / Num(Row(r, 2)(7)), [Is].EqualTo(1.3).Within(0.05), "balanced at CF_Ratio")
+        ' Put back from Bay_Backup.dat: hinge, hinge Z and grade as graded.
+        Assert.That(IO.File.ReadAllText(TestDrawing.SL(doc, "B1.dat")).Split(","c).Skip(1).Take(3), [Is].EqualTo(dat.Skip(1).Take(3)))
+        r.Hide()
+        frm_Outputs.CommandButton61.PerformClick()
+        Assert.That(r.Visible And r.Batch_Output.Items.Count = 8)
+        r.Hide()
+        frm_Outputs.Hide()
+    End Sub
+End Class
