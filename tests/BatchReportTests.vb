@@ -135,4 +135,93 @@ Public Class BatchReportTests
         r.Hide()
         frm_Outputs.Hide()
     End Sub
+
+    ''' <summary>
+    ''' J31: rows ticked by Bay_Select, the report saved to a .lev and opened equal, an entry added
+    ''' (New_Entry), the B1 1 % row applied to its bay (its volumes then match the bay calculated on
+    ''' its own), the report exported '*'-delimited, a row deleted.
+    ''' </summary>
+    <Test>
+    Public Sub Review_and_apply_the_batch_report()
+        Dim doc = GradedBays()
+        Dim r = RunBatch()
+        Dim ticked = Function() r.Batch_Output.CheckedIndices.Cast(Of Integer)().ToArray()
+        r.Bay_Select.SelectedItem = "Current"
+        Assert.That(ticked(), [Is].EqualTo({0, 4}))
+        r.Bay_Select.SelectedItem = "1%"
+        Assert.That(ticked(), [Is].EqualTo({2, 6}))
+        r.Bay_Select.SelectedItem = "Best Alternative"
+        Dim best = ticked()
+        Assert.That(best.Select(Function(i) Row(r, i)(0)), [Is].EqualTo({"B1", "B2"}))
+        For Each i In best
+            Dim alts = Enumerable.Range(0, 8).Where(Function(k) Row(r, k)(0) = Row(r, i)(0) And Row(r, k)(13).EndsWith("%"))
+            Assert.That(Num(Row(r, i)(12)), [Is].EqualTo(alts.Min(Function(k) Num(Row(r, k)(12)))), "least ABS of the bay's alternates")
+        Next
+
+        Dim lev = TestDrawing.SL(doc, "report.lev")
+        Dim rows = Enumerable.Range(0, 8).Select(Function(i) Row(r, i)).ToList()
+        Dialogs.Answer(Dialogs.File(lev), Dialogs.Click("OK"))
+        r.Button7.PerformClick()
+        Assert.That(IO.File.ReadAllLines(lev).Length, [Is].EqualTo(1 + 8 * 14))
+        r.Batch_Output.Items.Clear()
+        Dialogs.Answer(Dialogs.File(lev))
+        r.Button6.PerformClick()
+        Assert.That(Enumerable.Range(0, r.Batch_Output.Items.Count).Select(Function(i) Row(r, i)), [Is].EqualTo(rows))
+
+        r.Button1.PerformClick()
+        Dim n = frm_NewEntry
+        Assert.That(n.Bay_List.Items, [Is].EqualTo({"B1", "B2"}))
+        n.Bay_List.Text = "B2"
+        n.a_Grade.Text = "1.5"
+        n.CommandButton5.PerformClick()
+        Assert.That(n.IsDisposed And r.Batch_Output.Items.Count = 9)
+        Assert.That(Row(r, 8)(0) & " " & Row(r, 8)(1) & " " & Row(r, 8)(13), [Is].EqualTo("B2 1.5 Added"))
+        Assert.That(r.Batch_Output.Items(8).BackColor, [Is].EqualTo(Drawing.Color.LightSalmon))
+
+        For Each it As ListViewItem In r.Batch_Output.Items
+            it.Checked = it.Index = 2
+        Next
+        r.CommandButton17.PerformClick()
+        Dim g = frm_Grade_Feature_Line
+        Assert.That({g.Feature_Line.Text, g.a_Grade.Text, g.Hinge_Point_Z.Text}, [Is].EqualTo({"B1", Row(r, 2)(1), Row(r, 2)(3)}))
+        Assert.That(Num(g.To_CUT.Text), [Is].EqualTo(Num(Row(r, 2)(6))).Within(0.5).Percent, "cut of B1 calculated on its own")
+        Assert.That(Num(g.To_FILL.Text), [Is].EqualTo(Num(Row(r, 2)(7))).Within(0.5).Percent, "fill of B1 calculated on its own")
+        Assert.That(IO.File.ReadAllText(TestDrawing.SL(doc, "B1.dat")).Split(","c)(3), [Is].EqualTo("""1"""))
+
+        Dim txt = TestDrawing.SL(doc, "report.txt")
+        Dialogs.Answer(Dialogs.File(txt), Dialogs.Click("OK"))
+        r.CommandButton18.PerformClick()
+        Dim lines = IO.File.ReadAllLines(txt)
+        Assert.That(lines.Length, [Is].EqualTo(10))
+        Assert.That(lines(0), Does.StartWith("Bay Name*Grade%*Slope 1:?*"))
+        Assert.That(lines(3), Does.StartWith("B1*1*100*" & Row(r, 2)(3) & "*").And.EndsWith("*1%*"))
+
+        r.Batch_Output.Items(8).Selected = True
+        r.Button4.PerformClick()
+        Assert.That(r.Batch_Output.Items.Count, [Is].EqualTo(8))
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
+        r.Hide()
+        frm_Outputs.Hide()
+    End Sub
+
+    ''' <summary>
+    ''' Override (Override_Entry) with an empty grade: Edit_Entry1 cannot grade with it, the loop's
+    ''' Catch passes the row over, so the row keeps its figures and the form closes.
+    ''' </summary>
+    <Test>
+    Public Sub Override_with_an_empty_grade_keeps_the_row()
+        GradedBays()
+        Dim r = RunBatch()
+        Dim before = Row(r, 2)
+        r.Batch_Output.Items(2).Selected = True
+        r.Button5.PerformClick()
+        Dim o = frm_OverrideEntry
+        Assert.That(o.Text & " " & o.a_Grade.Text, [Is].EqualTo("Override Entry - B1 1"))
+        o.a_Grade.Text = ""
+        o.CommandButton5.PerformClick()
+        Assert.That(o.IsDisposed)
+        Assert.That(Row(r, 2), [Is].EqualTo(before))
+        r.Hide()
+        frm_Outputs.Hide()
+    End Sub
 End Class
