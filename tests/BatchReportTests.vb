@@ -41,6 +41,8 @@ Public Class BatchReportTests
             g.CommandButton4.PerformClick()
             g.Hide()
         Next
+        ' Closed as a user leaves it, so the next New Bay shows a fresh one.
+        frm_Select_Object.Close()
         Return doc
     End Function
 
@@ -221,6 +223,9 @@ Public Class BatchReportTests
         o.CommandButton5.PerformClick()
         Assert.That(o.IsDisposed)
         Assert.That(Row(r, 2), [Is].EqualTo(before))
+        ' Edit_Entry1 stopped after putting the empty grade into the grading form (and B1.dat).
+        Assert.That(frm_Grade_Feature_Line.a_Grade.Text, [Is].Empty)
+        frm_Grade_Feature_Line.a_Grade.Text = "-2"
         r.Hide()
         frm_Outputs.Hide()
     End Sub
