@@ -189,6 +189,10 @@ Public Class BatchReportTests
         Assert.That(Num(g.To_CUT.Text), [Is].EqualTo(Num(Row(r, 2)(6))).Within(0.5).Percent, "cut of B1 calculated on its own")
         Assert.That(Num(g.To_FILL.Text), [Is].EqualTo(Num(Row(r, 2)(7))).Within(0.5).Percent, "fill of B1 calculated on its own")
         Assert.That(IO.File.ReadAllText(TestDrawing.SL(doc, "B1.dat")).Split(","c)(3), [Is].EqualTo("""1"""))
+        ' In the drawing: B1's feature line at 1 % from the row's hinge Z at x = 200 down to x = 100.
+        Dim b1 = Enumerable.Range(0, doc.ModelSpace.Count).Select(Function(i) doc.ModelSpace.Item(i)).OfType(Of Autodesk.AECC.Interop.Land.AeccLandFeatureLine)().First(Function(f) f.Name = "B1")
+        Dim z = CType(b1.GetPoints(), Double())
+        Assert.That({z(2), z(5)}, [Is].EqualTo({Num(Row(r, 2)(3)) - 1, Num(Row(r, 2)(3))}).Within(0.001))
 
         Dim txt = TestDrawing.SL(doc, "report.txt")
         Dialogs.Answer(Dialogs.File(txt), Dialogs.Click("OK"))
