@@ -1,0 +1,260 @@
+Imports FD = Forms_Definition.Forms_Definition
+Imports Autodesk.AutoCAD.Interop
+Imports Autodesk.AutoCAD.Interop.Common
+
+''' <summary>Issue 11: table styles (J26), bay tables (J27), flow rates (J28), bay arrows (J29).</summary>
+Public Class TablesArrowsTests
+
+    ''' <summary>Two bay surfaces over a natural surface, for the lists (no grading needed).</summary>
+    Private Const Bays As String =
+        "LAYER" & vbTab & "name=0" & vbLf &
+        "LINETYPE" & vbTab & "name=Continuous" & vbLf &
+        "TEXTSTYLE" & vbTab & "name=Standard" & vbLf &
+        "TABLESTYLE" & vbTab & "name=Standard" & vbLf &
+        "TABLESTYLE" & vbTab & "name=Bays" & vbLf &
+        "SURFACESTYLE" & vbTab & "name=Standard" & vbLf &
+        "BLOCK" & vbTab & "name=Bay_Elevation" & vbLf &
+        "SITE" & vbTab & "name=S" & vbLf &
+        "TINSURFACE" & vbTab & "name=NS" & vbTab & "description=N-" & vbTab & "style=Standard" & vbTab & "points=0,0,10;100,0,10;100,100,10;0,100,10" & vbLf &
+        "TINSURFACE" & vbTab & "name=B1" & vbTab & "description=B-1" & vbTab & "style=Standard" & vbTab & "points=10,10,10;30,10,10;30,30,10;10,30,10" & vbLf &
+        "TINSURFACE" & vbTab & "name=B2" & vbTab & "description=B-2" & vbTab & "style=Standard" & vbTab & "points=50,10,10;70,10,10;70,30,10;50,30,10" & vbLf
+
+    ''' <summary>What BayOutputs runs after its licence check, without showing the form.</summary>
+    Private Shared Sub OpenOutputs()
+        Module1.Set_Paths_Registry()
+        Module1.Open_Global_Settings()
+        Module1.Open_Settings_File()
+        Module1.Save_Settings_File()
+        Module1.Open_Label_Styles()
+        Module1.Open_Table_Styles()
+        Module1.Open_Bay_Arrow_Styles()
+        Module1.Open_Settings_File()
+        Module1.Check_NS()
+        If FD.frm_Outputs.IsDisposed Then FD.frm_Outputs = New Outputs()
+        If FD.frm_Grade_Feature_Line.IsDisposed Then FD.frm_Grade_Feature_Line = New Grade_Feature_Line()
+        Try
+            FD.frm_Outputs.Open_Outputs_Form()
+        Catch ex As Exception
+        End Try
+        FD.frm_Outputs.Load_Output_Form()
+        FD.frm_Outputs.Show()
+    End Sub
+
+    ''' <summary>Brings the button's tab pages to the front, as a user does, and clicks it.</summary>
+    Private Shared Sub Click(b As Button)
+        Dim c As Control = b
+        While c IsNot Nothing
+            If TypeOf c Is TabPage Then CType(c.Parent, TabControl).SelectedTab = CType(c, TabPage)
+            c = c.Parent
+        End While
+        b.PerformClick()
+    End Sub
+
+    Private Shared Sub AddColumn(f As Outputs, variable As String, heading As String, extra As RadioButton)
+        f.COL_List.Text = variable
+        f.aHeading.Text = heading
+        f.COL_Width.Text = "30"
+        f.aSuffix.Text = "m3"
+        f.aDP.Text = "1"
+        f.aPrefix.Text = ""
+        extra.Checked = True
+        Click(f.CommandButton23)
+    End Sub
+
+    <Test>
+    Public Sub J26_table_style_add_move_save_rename_delete()
+        Dim doc = TestDrawing.Open(Bays)
+        Dialogs.Reset()
+        Dialogs.Answer()
+        OpenOutputs()
+        Dim f = FD.frm_Outputs
+        f.Table_List.Text = "Summary"
+        f.Table_Title.Text = "Bay summary"
+        f.ACAD_Styles.Text = "Bays"
+        AddColumn(f, "Total Cut (VOL)", "Cut", f.Extra_Total)
+        AddColumn(f, "Bay Name", "Bay", f.Extra_None)
+        AddColumn(f, "Grade %", "Grade", f.Extra_Average)
+        f.Cols_List.Items(1).Selected = True
+        Click(f.CommandButton31)            ' Bay up to the top
+        f.Cols_List.SelectedItems.Clear()
+        f.Cols_List.Items(2).Selected = True
+        Click(f.CommandButton24)            ' Grade removed
+        Click(f.CommandButton27)            ' Save Style
+        Dim file = IO.Path.Combine(Module1.Settings_Path, "Table_Styles.dat")
+        Dim text = IO.File.ReadAllText(file)
+        Assert.That(text.Contains("""Bays"",""Summary"",""Bay summary""" & vbCrLf & """Bay Name"",""Bay"",""30"",""m3"",""1"",""None"",""""" & vbCrLf &
+                                  """Total Cut (VOL)"",""Cut"",""30"",""m3"",""1"",""Total"",""""" & vbCrLf & """"","""",""0"""), "style saved")
+        Assert.That(text.Contains("Grade %"), [Is].False)
+        f.Table_List.Text = "Summary"                ' choosing the style loads its columns
+        Assert.That(f.Cols_List.Items.Count, [Is].EqualTo(2))
+        Assert.That(f.Cols_List.Items(1).SubItems(5).Text, [Is].EqualTo("Total"))
+
+        Dialogs.Answer(Dialogs.Type("Totals"))
+        Click(f.CommandButton28)            ' Rename
+        Assert.That(IO.File.ReadAllText(file).Contains("""Bays"",""Totals"",""Bay summary"""), "renamed")
+        f.Table_List.Text = "Totals"
+        Dialogs.Answer(Dialogs.Click("Yes"))
+        Click(f.CommandButton29)            ' Delete
+        Assert.That(IO.File.ReadAllText(file).Contains("""Totals"""), [Is].False, "deleted")
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
+        Assert.That(Dialogs.Seen.Count, [Is].EqualTo(2))
+    End Sub
+
+    <Test>
+    Public Sub J28_flow_rates_apply_close_and_reopen()
+        Dim doc = TestDrawing.Open(Bays)
+        Dialogs.Reset()
+        Dialogs.Answer()
+        OpenOutputs()
+        Click(FD.frm_Outputs.Button11)              ' Flow Rate Settings
+        Dim fr = FD.frm_FlowRate
+        Assert.That(fr.Flow_Rate_List.Items.Cast(Of ListViewItem).Select(Function(r) r.Text & "=" & r.SubItems(1).Text), [Is].EqualTo({"B1=10", "B2=10"}))
+        fr.Flow_Rate_List.Items(1).Selected = True
+        fr.txt_FlowRate.Text = "12.5"
+        fr.Button8.PerformClick()                   ' Apply
+        fr.CommandButton5.PerformClick()            ' Close writes the file
+        Dim file = TestDrawing.SL(doc, "Flow_Rate.dat")
+        Assert.That(IO.File.ReadAllLines(file), [Is].EqualTo({"2", """B1""", """10""", """B2""", """12.5"""}))
+        Click(FD.frm_Outputs.Button11)              ' reopened: the rates come from the file
+        Assert.That(FD.frm_FlowRate.Flow_Rate_List.Items.Cast(Of ListViewItem).Select(Function(r) r.Text & "=" & r.SubItems(1).Text), [Is].EqualTo({"B1=10", "B2=12.5"}))
+        Assert.That(FD.frm_FlowRate.Get_Flow_Rate("B2"), [Is].EqualTo("12.5"))
+        FD.frm_FlowRate.Hide()
+        FD.frm_Outputs.Hide()
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
+    End Sub
+
+    <Test>
+    Public Sub Flow_rate_typed_as_text_goes_into_the_table_as_typed()
+        Dim doc = TestDrawing.Open(Bays)
+        Dialogs.Reset()
+        Dialogs.Answer()
+        OpenOutputs()
+        Dim f = FD.frm_Outputs
+        Click(f.Button11)
+        FD.frm_FlowRate.Flow_Rate_List.Items(1).Selected = True
+        FD.frm_FlowRate.txt_FlowRate.Text = "fast"
+        FD.frm_FlowRate.Button8.PerformClick()
+        FD.frm_FlowRate.CommandButton5.PerformClick()
+        f.Table_List.Text = "Flows"
+        f.COL_List.Text = "Flow Rate (Ml/d)" : f.aHeading.Text = "Q" : f.COL_Width.Text = "20" : f.aSuffix.Text = "" : f.aDP.Text = "1" : f.aPrefix.Text = ""
+        f.Extra_None.Checked = True
+        Click(f.CommandButton23)
+        Click(f.CommandButton27)
+        f.TStyle1.Text = "Flows"
+        Click(f.Button4)                            ' Add All
+        f.Preview_Table.Checked = False
+        CivilHost.Picks.Add("200,100")
+        Click(f.Button1)                            ' Insert Table
+        Dim t = doc.ModelSpace.Cast(Of AcadObject).OfType(Of AcadTable).Single()
+        Assert.That({t.GetText(2, 0), t.GetText(3, 0)}, [Is].EqualTo({"10.0", "fast"}))
+        f.Hide()
+    End Sub
+
+    ''' <summary>
+    ''' Two graded bays as the grading form leaves them: B1 (10..30, hinge 10,10, grade towards 30,30) and
+    ''' B2 (50..70, hinge 50,10, grade towards 70,10), each with its SL/<bay>.dat (Save_Grade_Form) and
+    ''' SL/<bay>.txt (Save_Current_Bay_Information: cut -4 / -6, fill 5 / 7, 0.04 ha, grade -0.5 / -1).
+    ''' </summary>
+    Private Shared Function OpenGraded() As AcadDocument
+        Dim doc = TestDrawing.Open(String.Join(vbLf, {
+            "LAYER	name=0", "LINETYPE	name=Continuous", "TEXTSTYLE	name=Standard", "TABLESTYLE	name=Standard", "TABLESTYLE	name=Bays", "SURFACESTYLE	name=Standard",
+            "BLOCK	name=ARROW	attdef=GRADE	attdef=BAY",
+            "SITE	handle=100	name=Site 1	layer=0",
+            "TINSURFACE	handle=101	name=Natural	layer=0	description=N-	style=Standard	points=0,0,100;100,0,101;100,100,103;0,100,102",
+            "TINSURFACE	handle=102	name=B1	layer=0	description=B-	style=Standard	points=10,10,100.5;30,10,100.5;30,30,100.5;10,30,100.5",
+            "TINSURFACE	handle=103	name=B2	layer=0	description=b-	style=Standard	points=50,10,101;70,10,101;70,30,101;50,30,101",
+            "FEATURELINE	handle=104	name=B1	layer=0	site=Site 1	vertices=10,10,100.5;30,10,100.5;30,30,100.5;10,30,100.5;10,10,100.5",
+            "FEATURELINE	handle=105	name=B2	layer=0	site=Site 1	vertices=50,10,101;70,10,101;70,30,101;50,30,101;50,10,101"}))
+        IO.Directory.CreateDirectory(TestDrawing.SL(doc, ""))
+        For Each b In {"B1", "B2"}
+            Dim two = b = "B2"
+            IO.File.WriteAllText(TestDrawing.SL(doc, b & ".dat"), String.Join(",", {b, "0.000", "101.200", "1.5", "Set", b, "Natural",
+                "-", "-", "-", "-", "-", "-", "-", "-", "-", If(two, "70", "30"), If(two, "10", "30"), "True", "400", "-", "0", "0", "0", "0", "-", "-", "0", "0", "0", "0", "0",
+                "130", "100", "C", If(two, "60", "20"), "20", "0", "0", "False"}.Select(Function(x) """" & x & """")) & vbCrLf)
+            IO.File.WriteAllText(TestDrawing.SL(doc, b & ".txt"), String.Join(",", {b, "101", "100", "Natural", "4", "100", "50", "0.04", "10", "2", "3", "1", "1", "0", "0", "0",
+                If(two, "-6", "-4"), If(two, "7", "5"), If(two, "-1", "-0.5"), "1", "20", "0", "0", If(two, "60", "20"), "20", "False"}.Select(Function(x) """" & x & """")) & vbCrLf)
+        Next
+        Return doc
+    End Function
+
+    ''' <summary>The drawing as the host writes it back and reads it again.</summary>
+    Private Shared Function WrittenBack(doc As AcadDocument) As AcadDocument
+        Dim file = IO.Path.Combine(doc.Path, "Back.dwg")
+        CivilHost.DrawingFile.Write(doc, file)
+        Return CivilHost.DrawingFile.Read(file)
+    End Function
+
+    <Test>
+    Public Sub J27_bay_table_with_total_row_preview_and_override()
+        Dim doc = OpenGraded()
+        Dialogs.Reset()
+        Dialogs.Answer()
+        OpenOutputs()
+        Dim f = FD.frm_Outputs
+        f.Table_List.Text = "Volumes"
+        f.Table_Title.Text = "Bay volumes"
+        f.ACAD_Styles.Text = "Bays"
+        AddColumn(f, "Bay Name", "Bay", f.Extra_None)
+        AddColumn(f, "Total Cut (VOL)", "Cut", f.Extra_Total)
+        AddColumn(f, "Grade %", "Grade", f.Extra_Average)
+        Click(f.CommandButton27)
+        f.TStyle1.Text = "Volumes"
+        f.TBBayList.Text = "B2" : Click(f.Button3)  ' Add
+        f.TBBayList.Text = "B1" : Click(f.Button3)
+        f.TableOutput.Items(1).Selected = True
+        Click(f.Button13)                           ' B1 up
+        f.Preview_Table.Checked = True
+        CivilHost.Picks.Add("200,100")
+        Click(f.Button1)                            ' Insert Table
+        Dim p = FD.frm_Table_Preview
+        Assert.That(p.Visible)
+        Assert.That({p.DataGridView1.Item(0, 1).Value, p.DataGridView1.Item(1, 2).Value}, [Is].EqualTo({"B2m3", "-10.0 m3"}))
+        p.DataGridView1.ClearSelection()
+        p.DataGridView1.Item(0, 0).Selected = True
+        p.tValue.Text = "Bay 1"
+        p.Button1.PerformClick()                    ' set the selected cells
+        p.Button2.PerformClick()                    ' Apply Override
+        p.Close()
+        f.Hide()
+        Dim t = WrittenBack(doc).ModelSpace.Cast(Of AcadObject).OfType(Of AcadTable).Single()
+        Assert.That({t.Layer, t.StyleName, CStr(t.Rows), CStr(t.Columns)}, [Is].EqualTo({Module1.Global_Settings.Table_Layers, "Bays", "5", "3"}))
+        Assert.That(Enumerable.Range(0, 5).Select(Function(r) String.Join("|", Enumerable.Range(0, 3).Select(Function(c) t.GetText(r, c)))),
+                    [Is].EqualTo({"Bay volumes||", "Bay|Cut|Grade", "Bay 1|-4.0m3|-0.5m3", "B2m3|-6.0m3|-1.0m3", "|-10.0 m3|-0.8 m3"}))
+    End Sub
+
+    <Test>
+    Public Sub J29_bay_arrows_from_a_new_style()
+        Dim doc = OpenGraded()
+        Dialogs.Reset()
+        Dialogs.Answer()
+        OpenOutputs()
+        Dim f = FD.frm_Outputs
+        f.Bay_Arrows_List.Text = "Slope"
+        f.Block_List.Text = "ARROW"
+        Assert.That(f.aAttributes.Items, [Is].EqualTo({"GRADE", "BAY"}))
+        f.aAttributes.Text = "GRADE" : f.aaPrefix.Text = "" : f.aVariables.Text = "Grade %" : f.aaSuffix.Text = "%" : f.aaDP.Text = "2"
+        Click(f.CommandButton46)                    ' attribute Add
+        f.aAttributes.Text = "BAY" : f.aaPrefix.Text = "Bay " : f.aVariables.Text = "Bay Name" : f.aaSuffix.Text = "" : f.aaDP.Text = "0"
+        Click(f.CommandButton46)
+        Click(f.CommandButton42)                    ' style Save
+        Assert.That(IO.File.ReadAllText(IO.Path.Combine(Module1.Settings_Path, "Bay_Arrow_Styles.dat")).Contains(
+                    """Slope"",""ARROW"",") AndAlso IO.File.ReadAllText(IO.Path.Combine(Module1.Settings_Path, "Bay_Arrow_Styles.dat")).Contains(
+                    """GRADE"","""",""Grade %"",""%"",2" & vbCrLf & """BAY"",""Bay "",""Bay Name"","""",0"), "style saved")
+        f.Bay_Arrow_List.Text = "Slope"
+        f.BA_Bay_List.Text = "B1" : Click(f.CommandButton47)
+        f.BA_Bay_List.Text = "B2" : Click(f.CommandButton47)
+        Click(f.CommandButton49)                    ' Apply Bay Arrows
+        Dim b1 = doc.ModelSpace.Cast(Of AcadObject).OfType(Of AcadBlockReference).First()
+        b1.Move(b1.InsertionPoint, New Double() {25, 26, 0})
+        Click(f.CommandButton49)                    ' again: the old arrows go, B1's place is kept
+        f.Hide()
+        Dim arrows = WrittenBack(doc).ModelSpace.Cast(Of AcadObject).OfType(Of AcadBlockReference).ToList()
+        Assert.That(arrows.Select(Function(a) a.Name & " " & String.Join(",", CType(a.InsertionPoint, Double())) & " " & Math.Round(a.Rotation * 180 / Math.PI, 3) & " " &
+                                               String.Join(",", CType(a.GetAttributes(), Object()).Select(Function(x) x.TagString & "=" & x.TextString))),
+                    [Is].EquivalentTo({"ARROW 25,26,0 45 GRADE=1.50%,BAY=Bay B1", "ARROW 60,20,0 0 GRADE=1.50%,BAY=Bay B2"}))
+        Dim xt As Object = Nothing, xv As Object = Nothing
+        arrows(0).GetXData("Land Form", xt, xv)
+        Assert.That(xv, [Is].EqualTo({"Land Form", "B1"}).Or.EqualTo({"Land Form", "B2"}))
+    End Sub
+
+End Class
