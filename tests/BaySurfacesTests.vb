@@ -1,0 +1,88 @@
+Imports Autodesk.AutoCAD.Interop
+Imports Forms_Definition.Forms_Definition
+
+''' <summary>Issue 8: final surface (J17), combine (J18), split (J19) and delete (J20) bays, from the bay manager.</summary>
+Public Class BaySurfacesTests
+
+    ''' <summary>
+    ''' A plane natural surface z = 100 + 0.01x + 0.02y, three square bays in Site 1: B1 (10..30, z 100.5),
+    ''' B2 (40..60, z 101) and B3 (50..70, z 102, overlapping B2), and B4 (z 103) alone in Site 2.
+    ''' </summary>
+    Private Function OpenBays(ParamArray extra As String()) As AcadDocument
+        Return TestDrawing.Open(String.Join(vbLf, {
+            "LAYER	name=0", "LINETYPE	name=Continuous", "TEXTSTYLE	name=Standard", "TABLESTYLE	name=Standard", "SURFACESTYLE	name=Standard",
+            "SITE	handle=100	name=Site 1	layer=0", "SITE	handle=101	name=Site 2	layer=0",
+            "TINSURFACE	handle=102	name=Natural	layer=0	description=N-	style=Standard	points=0,0,100;100,0,101;100,100,103;0,100,102",
+            "TINSURFACE	handle=103	name=B1	layer=0	description=B-	style=Standard	points=10,10,100.5;30,10,100.5;30,30,100.5;10,30,100.5",
+            "TINSURFACE	handle=104	name=B2	layer=0	description=b-	style=Standard	points=40,10,101;60,10,101;60,30,101;40,30,101",
+            "TINSURFACE	handle=105	name=B3	layer=0	description=B-	style=Standard	points=50,10,102;70,10,102;70,30,102;50,30,102",
+            "TINSURFACE	handle=106	name=B4	layer=0	description=B-	style=Standard	points=10,60,103;30,60,103;30,80,103;10,80,103",
+            "FEATURELINE	handle=107	name=B1	layer=0	site=Site 1	vertices=10,10,100.5;30,10,100.5;30,30,100.5;10,30,100.5;10,10,100.5",
+            "FEATURELINE	handle=108	name=B2	layer=0	site=Site 1	vertices=40,10,101;60,10,101;60,30,101;40,30,101;40,10,101",
+            "FEATURELINE	handle=109	name=B3	layer=0	site=Site 1	vertices=50,10,102;70,10,102;70,30,102;50,30,102;50,10,102",
+            "FEATURELINE	handle=10A	name=B4	layer=0	site=Site 2	vertices=10,60,103;30,60,103;30,80,103;10,80,103;10,60,103"}.Concat(extra)))
+    End Function
+
+    ''' <summary>What BayVolumes does after CheckLic(): the load chain, the outputs form, Check_NS, the bay manager.</summary>
+    Private Sub BayVolumesBehindCheck()
+        Module1.Open_Settings_File()
+        Module1.Save_Settings_File()
+        Module1.Set_Paths_Registry()
+        Module1.Open_Label_Styles()
+        Module1.Open_Table_Styles()
+        Module1.Open_Bay_Arrow_Styles()
+        Module1.Open_Settings_File()
+        Module1.Open_Global_Settings()
+        Try
+            frm_Outputs.Open_Outputs_Form()
+        Catch ex As Exception
+        End Try
+        frm_Outputs.Load_Output_Form()
+        Module1.Check_NS()
+        If frm_Bay_Selection.IsDisposed Then frm_Bay_Selection = New Bay_Selection()
+        frm_Bay_Selection.Init_Bay_Selection()
+        Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Bay_Selection)
+    End Sub
+
+    ''' <summary>The drawing as written back to its file, read again.</summary>
+    Private Function WrittenBack(doc As AcadDocument) As AcadDocument
+        Dim file = IO.Path.Combine(doc.Path, doc.Name)
+        CivilHost.DrawingFile.Write(doc, file)
+        Return CivilHost.DrawingFile.Read(file)
+    End Function
+
+    ''' <summary>
+    ''' J17: Add Site lists Site 1's bays, Remove and Add put B1 back at the end; the built "Final"
+    ''' (f-, the final surface style) holds every listed bay, the later one winning where B2 and B3 overlap.
+    ''' </summary>
+    <Test>
+    Public Sub Final_surface_pastes_the_listed_bays()
+        Dim doc = OpenBays()
+        Dialogs.Reset()
+        BayVolumesBehindCheck()
+        frm_Bay_Selection.CommandButton12.PerformClick()
+        Dim f = frm_Create_Final_Surface
+        Assert.That(f.Visible And Not frm_Bay_Selection.Visible)
+        Assert.That(f.Bay_List.Items, [Is].EqualTo({"B1", "B2", "B3", "B4"}))
+        Assert.That(f.Site_List.Items, [Is].EqualTo({"Site 1", "Site 2"}))
+        f.CommandButton36.PerformClick()
+        Assert.That(f.Final_Surface.Items.Cast(Of ListViewItem).Select(Function(i) i.Text), [Is].EqualTo({"B1", "B2", "B3"}))
+        f.Final_Surface.Items(0).Selected = True
+        f.CommandButton16.PerformClick()
+        f.Bay_List.Text = "B1"
+        f.CommandButton15.PerformClick()
+        Assert.That(f.Final_Surface.Items.Cast(Of ListViewItem).Select(Function(i) i.Text), [Is].EqualTo({"B2", "B3", "B1"}))
+        Dialogs.Answer(Dialogs.Click("OK"))
+        f.CommandButton17.PerformClick()
+        Assert.That(Dialogs.Seen.Count = 1 And Dialogs.Unanswered.Count = 0)
+        f.CommandButton4.PerformClick()
+
+        Dim final = WrittenBack(doc).Surfaces.Item("Final")
+        Assert.That({final.Description, final.Style}, [Is].EqualTo({"f-", "Standard"}))
+        Assert.That(final.FindElevationAtXY(20, 20), [Is].EqualTo(100.5).Within(0.000001))
+        Assert.That(final.FindElevationAtXY(60, 20), [Is].EqualTo(102).Within(0.000001), "B3 pasted after B2")
+        Assert.That(final.FindElevationAtXY(68, 28), [Is].EqualTo(102).Within(0.000001))
+        Assert.That(final.FindElevationAtXY(20, 70), [Is].EqualTo(-99999.99), "B4 is not listed")
+    End Sub
+
+End Class
