@@ -110,6 +110,7 @@ Namespace Autodesk.AutoCAD.Interop
             Surfaces.Items.Remove(TryCast(obj, AeccSurface))
             Sites.Items.Remove(TryCast(obj, AeccSite))
             PointGroups.Items.Remove(TryCast(obj, AeccPointGroup))
+            SelectionSets.Forget(obj)
             For Each s In Sites.Items
                 s.FeatureLines.Items.Remove(TryCast(obj, AeccLandFeatureLine))
                 s.Alignments.Items.Remove(TryCast(obj, AeccAlignment))
@@ -149,6 +150,13 @@ Namespace Autodesk.AutoCAD.Interop
 
         Friend Sub Remove(name As String)
             _sets.Remove(name)
+        End Sub
+
+        ''' <summary>An erased entity leaves every selection set that holds it.</summary>
+        Friend Sub Forget(obj As AcadObject)
+            For Each s In _sets.Values
+                s.Items.Remove(obj)
+            Next
         End Sub
     End Class
 

@@ -85,4 +85,72 @@ Public Class BaySurfacesTests
         Assert.That(final.FindElevationAtXY(20, 70), [Is].EqualTo(-99999.99), "B4 is not listed")
     End Sub
 
+    ''' <summary>The bays' files as the bay manager writes them: the first opened from the list, the others from the grading form's combo.</summary>
+    Private Sub SaveBayFiles(ParamArray bays As String())
+        BayVolumesBehindCheck()
+        frm_Bay_Selection.Bay_List.SelectedItem = bays(0)
+        frm_Bay_Selection.GetType().GetMethod("Bay_List_MouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm_Bay_Selection, {Nothing, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0)})
+        For Each b In bays.Skip(1)
+            frm_Grade_Feature_Line.Change_Bay.SelectedItem = b
+        Next
+        frm_Grade_Feature_Line.Hide()
+    End Sub
+
+    ''' <summary>
+    ''' J20: "Delete Selected Bay" answered No keeps B1, answered Yes removes its feature line, label,
+    ''' blocks, MAX/MIN blocks, file and surface (B2's label stays); "Delete Bays in Site" then removes
+    ''' B2, B3 and Site 1, and B4 in Site 2 stays.
+    ''' </summary>
+    <Test>
+    Public Sub Delete_bays_removes_everything_of_the_bay()
+        Dim doc = OpenBays("MTEXT	handle=200	layer=0	at=20,20,0	text=B1	xdata=1001:Land Form|1000:B1",
+                           "MTEXT	handle=201	layer=0	at=50,20,0	text=B2	xdata=1001:Land Form|1000:B2",
+                           "INSERT	handle=202	name=Arrow	layer=0	at=20,20,0	xdata=1001:Land Form|1000:B1",
+                           "INSERT	handle=203	name=Max	layer=0	at=12,12,0	xdata=1001:Land Form|1000:B1MAX",
+                           "INSERT	handle=204	name=Min	layer=0	at=28,28,0	xdata=1001:Land Form|1000:B1MIN")
+        Dim file = IO.Path.Combine(doc.Path, doc.Name)
+        Dialogs.Reset()
+        Dialogs.Answer()
+        SaveBayFiles("B1", "B2", "B3")
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
+        BayVolumesBehindCheck()
+        frm_Bay_Selection.Bay_List.SelectedItem = "B1"
+        frm_Bay_Selection.CommandButton16.PerformClick()
+        Dim d = frm_Delete_Bays
+        Assert.That(d.Visible And d.Site_List.Text = "Site 1")
+        Assert.That(d.ListBox1.Items, [Is].EqualTo({"B1", "B2", "B3"}))
+        CivilHost.DrawingFile.Write(doc, file)
+        Dim unchanged = IO.File.ReadAllText(file)
+        Dialogs.Answer(Dialogs.Click("No"))
+        d.CommandButton16.PerformClick()
+        Assert.That(d.Visible And IO.File.Exists(TestDrawing.SL(doc, "B1.dat")))
+        CivilHost.DrawingFile.Write(doc, file)
+        Assert.That(IO.File.ReadAllText(file), [Is].EqualTo(unchanged))
+
+        Dialogs.Answer(Dialogs.Click("Yes"))
+        d.CommandButton16.PerformClick()
+        Assert.That(d.IsDisposed)
+        Assert.That(frm_Bay_Selection.Bay_List.Items, [Is].EqualTo({"B2", "B3", "B4"}))
+        Dim w = WrittenBack(doc)
+        Assert.That(w.Surfaces.Cast(Of Autodesk.AECC.Interop.Land.AeccSurface).Select(Function(s) s.Name), [Is].EqualTo({"Natural", "B2", "B3", "B4"}))
+        Assert.That(w.Sites.Item("Site 1").FeatureLines.Cast(Of Autodesk.AECC.Interop.Land.AeccLandFeatureLine).Select(Function(f) f.Name), [Is].EqualTo({"B2", "B3"}))
+        Assert.That(w.ModelSpace.Cast(Of Object).Count(Function(e) TypeOf e Is Autodesk.AutoCAD.Interop.Common.AcadMText OrElse TypeOf e Is Autodesk.AutoCAD.Interop.Common.AcadBlockReference), [Is].EqualTo(1), "B2's label")
+        Assert.That(IO.File.Exists(TestDrawing.SL(doc, "B1.dat")), [Is].False)
+        Assert.That(IO.File.Exists(TestDrawing.SL(doc, "B2.dat")))
+
+        frm_Bay_Selection.CommandButton16.PerformClick()
+        d = frm_Delete_Bays
+        Assert.That(d.ListBox1.Items, [Is].EqualTo({"B2", "B3"}))
+        Dialogs.Answer(Dialogs.Click("Yes"), Dialogs.Click("OK"))
+        d.CommandButton17.PerformClick()
+        Assert.That(d.IsDisposed And Dialogs.Unanswered.Count = 0)
+        Assert.That(frm_Bay_Selection.Bay_List.Items, [Is].EqualTo({"B4"}))
+        w = WrittenBack(doc)
+        Assert.That(w.Sites.Cast(Of Autodesk.AECC.Interop.Land.AeccSite).Select(Function(s) s.Name), [Is].EqualTo({"Site 2"}))
+        Assert.That(w.Surfaces.Cast(Of Autodesk.AECC.Interop.Land.AeccSurface).Select(Function(s) s.Name), [Is].EqualTo({"Natural", "B4"}))
+        Assert.That(w.ModelSpace.Cast(Of Object).Count(Function(e) TypeOf e Is Autodesk.AutoCAD.Interop.Common.AcadMText), [Is].EqualTo(0))
+        Assert.That(IO.Directory.GetFiles(TestDrawing.SL(doc, ""), "B*.dat"), [Is].Empty)
+        frm_Bay_Selection.Hide()
+    End Sub
+
 End Class
