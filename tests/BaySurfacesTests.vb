@@ -96,6 +96,20 @@ Public Class BaySurfacesTests
         frm_Grade_Feature_Line.Hide()
     End Sub
 
+    ''' <summary>The bays graded as a user grades them (J12): natural surface chosen, grade direction picked north of the hinge.</summary>
+    Private Sub GradeBays(ParamArray bays As String())
+        SaveBayFiles(bays(0))
+        Dim g = frm_Grade_Feature_Line
+        g.Show()
+        For Each b In bays
+            If g.Feature_Line.Text <> b Then g.Change_Bay.SelectedItem = b
+            g.Natural_Surface.Text = "Natural"
+            CivilHost.Picks.Add(g.HingePX.Text & "," & (CDbl(g.HingePY.Text) + 20))
+            g.CommandButton10.PerformClick()
+        Next
+        g.Hide()
+    End Sub
+
     ''' <summary>
     ''' J20: "Delete Selected Bay" answered No keeps B1, answered Yes removes its feature line, label,
     ''' blocks, MAX/MIN blocks, file and surface (B2's label stays); "Delete Bays in Site" then removes
@@ -151,6 +165,39 @@ Public Class BaySurfacesTests
         Assert.That(w.ModelSpace.Cast(Of Object).Count(Function(e) TypeOf e Is Autodesk.AutoCAD.Interop.Common.AcadMText), [Is].EqualTo(0))
         Assert.That(IO.Directory.GetFiles(TestDrawing.SL(doc, ""), "B*.dat"), [Is].Empty)
         frm_Bay_Selection.Hide()
+    End Sub
+
+    ''' <summary>
+    ''' J18: Site 1, two bays, a pick in B2 and one in B3: their outline (40..70 x 10..30) becomes the
+    ''' feature line B2 in Site 1; B3 with its file and the temporary SLTEMP go; B2 is loaded, calculated and shown.
+    ''' </summary>
+    <Test>
+    Public Sub Combine_bays_joins_the_picked_bays()
+        Dim doc = OpenBays()
+        Dialogs.Reset()
+        Dialogs.Answer()
+        GradeBays("B1", "B2", "B3")
+        BayVolumesBehindCheck()
+        CivilHost.Picks.Add("45,20")
+        CivilHost.Picks.Add("65,20")
+        Dim cap As Action(Of Form) = Sub(f)
+                                         Console.WriteLine("DIALOG " & f.Text & ": " & String.Join(" | ", f.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Where(Function(x) x.FieldType Is GetType(String)).Select(Function(x) x.Name & "=" & CStr(x.GetValue(f)))))
+                                         f.Close()
+                                     End Sub
+        Dialogs.Answer(Dialogs.Click("   Continue"), Dialogs.Type("2"), cap, cap, cap, cap)
+        frm_Bay_Selection.Button1.PerformClick()
+        Dim g = frm_Grade_Feature_Line
+        Assert.That(g.Visible And g.Feature_Line.Text = "B2")
+        Dim w = WrittenBack(doc)
+        Dim lines = w.Sites.Item("Site 1").FeatureLines.Cast(Of Autodesk.AECC.Interop.Land.AeccLandFeatureLine).ToList()
+        Assert.That(lines.Select(Function(f) f.Name), [Is].EqualTo({"B1", "B2"}))
+        Dim pts = CType(lines(1).GetPoints(), Double())
+        Assert.That({pts.Where(Function(v, i) i Mod 3 = 0).Min(), pts.Where(Function(v, i) i Mod 3 = 0).Max(), pts.Where(Function(v, i) i Mod 3 = 1).Min(), pts.Where(Function(v, i) i Mod 3 = 1).Max()}, [Is].EqualTo({40, 70, 10, 30}))
+        Assert.That(w.Surfaces.Cast(Of Autodesk.AECC.Interop.Land.AeccSurface).Select(Function(s) s.Name), Has.No.Member("B3").And.No.Member("SLTEMP"))
+        Assert.That(IO.File.Exists(TestDrawing.SL(doc, "B3.dat")), [Is].False)
+        Assert.That(IO.File.ReadAllText(TestDrawing.SL(doc, "B2.txt")), [Is].Not.Empty)
+        g.Hide()
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
     End Sub
 
 End Class
