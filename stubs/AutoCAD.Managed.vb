@@ -41,8 +41,12 @@ Namespace Autodesk.AutoCAD.ApplicationServices
             End Get
         End Property
 
+        ''' <summary>The other forms come back enabled also when the dialog ends by hiding itself (Mono leaves them disabled then).</summary>
         Public Shared Function ShowModalDialog(form As Form) As DialogResult
-            Return form.ShowDialog()
+            Dim enabled = System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Where(Function(f) f IsNot form AndAlso f.Enabled).ToList()
+            Dim result = form.ShowDialog()
+            enabled.ForEach(Sub(f) f.Enabled = True)
+            Return result
         End Function
 
         Public Shared Sub ShowModelessDialog(form As Form)

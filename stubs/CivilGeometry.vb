@@ -73,11 +73,43 @@ Namespace Autodesk.AECC.Interop.Land
             If pts.Count < 3 Then Return result
             Dim tin As New Delaunay(pts)
             Dim tris = tin.Triangles()
+            ' A (non-destructive) boundary cuts the triangles it crosses: its corners on the surface and
+            ' its crossings of the triangles' edges become points, at the surface's elevation there.
+            Dim cuts = BoundaryCuts(tris.Select(Function(t) New Double()() {pts(t(0)), pts(t(1)), pts(t(2))}).ToList(), boundaries)
+            If cuts.Count > 0 Then
+                pts = MergeDuplicates(pts.Concat(cuts).ToList())
+                tin = New Delaunay(pts)
+                tris = tin.Triangles()
+            End If
             For Each t In tris
                 Dim a = pts(t(0)), b = pts(t(1)), c = pts(t(2))
                 If KeepTriangle((a(0) + b(0) + c(0)) / 3, (a(1) + b(1) + c(1)) / 3, boundaries) Then result.Add(New Double()() {a, b, c})
             Next
             Return result
+        End Function
+
+        Private Function BoundaryCuts(triangles As List(Of Double()()), boundaries As List(Of AeccSurfaceBoundary)) As List(Of Double())
+            Dim cuts As New List(Of Double())
+            If boundaries Is Nothing Then Return cuts
+            For Each b In boundaries
+                If b Is Nothing OrElse b.Polygon Is Nothing OrElse b.Polygon.Count < 3 Then Continue For
+                For i = 0 To b.Polygon.Count - 1
+                    Dim p = b.Polygon(i), q = b.Polygon((i + 1) Mod b.Polygon.Count)
+                    Dim z = ElevationAt(triangles, p(0), p(1))
+                    If Not Double.IsNaN(z) Then cuts.Add(New Double() {p(0), p(1), z})
+                    For Each t In triangles
+                        For k = 0 To 2
+                            Dim a = t(k), c = t((k + 1) Mod 3)
+                            Dim d = (q(0) - p(0)) * (c(1) - a(1)) - (q(1) - p(1)) * (c(0) - a(0))
+                            If d = 0 Then Continue For
+                            Dim u = ((a(0) - p(0)) * (c(1) - a(1)) - (a(1) - p(1)) * (c(0) - a(0))) / d
+                            Dim v = ((a(0) - p(0)) * (q(1) - p(1)) - (a(1) - p(1)) * (q(0) - p(0))) / d
+                            If u >= 0 AndAlso u <= 1 AndAlso v >= 0 AndAlso v <= 1 Then cuts.Add(New Double() {a(0) + v * (c(0) - a(0)), a(1) + v * (c(1) - a(1)), a(2) + v * (c(2) - a(2))})
+                        Next
+                    Next
+                Next
+            Next
+            Return cuts
         End Function
 
         ''' <summary>The points with finite coordinates, as new x,y,z arrays, one per place.</summary>

@@ -180,11 +180,7 @@ Public Class BaySurfacesTests
         BayVolumesBehindCheck()
         CivilHost.Picks.Add("45,20")
         CivilHost.Picks.Add("65,20")
-        Dim cap As Action(Of Form) = Sub(f)
-                                         Console.WriteLine("DIALOG " & f.Text & ": " & String.Join(" | ", f.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Where(Function(x) x.FieldType Is GetType(String)).Select(Function(x) x.Name & "=" & CStr(x.GetValue(f)))))
-                                         f.Close()
-                                     End Sub
-        Dialogs.Answer(Dialogs.Click("   Continue"), Dialogs.Type("2"), cap, cap, cap, cap)
+        Dialogs.Answer(Dialogs.Click("   Continue"), Dialogs.Type("2"))
         frm_Bay_Selection.Button1.PerformClick()
         Dim g = frm_Grade_Feature_Line
         Assert.That(g.Visible And g.Feature_Line.Text = "B2")
@@ -197,6 +193,40 @@ Public Class BaySurfacesTests
         Assert.That(IO.File.Exists(TestDrawing.SL(doc, "B3.dat")), [Is].False)
         Assert.That(IO.File.ReadAllText(TestDrawing.SL(doc, "B2.txt")), [Is].Not.Empty)
         g.Hide()
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
+    End Sub
+
+    ''' <summary>
+    ''' J19: B2 (40..60) split by a closed polyline over 50..80: the part inside keeps the name B2
+    ''' (50..60), the rest becomes B2a (40..50.01, the hide boundary lying 0.01 inside the polyline);
+    ''' both are graded and calculated.
+    ''' </summary>
+    <Test>
+    Public Sub Split_bay_makes_two_bays()
+        Dim doc = OpenBays("LWPOLYLINE	handle=300	layer=0	closed=1	vertices=50,0,0;80,0,0;80,40,0;50,40,0")
+        Dialogs.Reset()
+        Dialogs.Answer()
+        GradeBays("B2")
+        BayVolumesBehindCheck()
+        CivilHost.Picks.Add("45,20")
+        CivilHost.Picks.Add("handle=300 at=80,20")
+        Dim cap As Action(Of Form) = Sub(f)
+                                         Console.WriteLine("DIALOG " & f.Text & ": " & String.Join(" | ", f.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Where(Function(x) x.Name = "msgbox_text").Select(Function(x) CStr(x.GetValue(f)))))
+                                         f.Close()
+                                     End Sub
+        Dialogs.Answer(Dialogs.Click("   Continue"), cap, cap, cap, cap, cap, cap)
+        frm_Bay_Selection.Button2.PerformClick()
+        Dim w = WrittenBack(doc)
+        Dim lines = w.Sites.Item("Site 1").FeatureLines.Cast(Of Autodesk.AECC.Interop.Land.AeccLandFeatureLine).ToDictionary(Function(f) f.Name)
+        Assert.That(lines.Keys, [Is].EqualTo({"B1", "B3", "B2", "B2a"}))
+        For Each bay In {("B2", 50.0, 60.0), ("B2a", 40.0, 50.01)}
+            Dim pts = CType(lines(bay.Item1).GetPoints(), Double())
+            Assert.That({pts.Where(Function(v, i) i Mod 3 = 0).Min(), pts.Where(Function(v, i) i Mod 3 = 0).Max(), pts.Where(Function(v, i) i Mod 3 = 1).Min(), pts.Where(Function(v, i) i Mod 3 = 1).Max()}, [Is].EqualTo({bay.Item2, bay.Item3, 10, 30}).Within(0.000001), bay.Item1)
+            Assert.That(IO.File.ReadAllText(TestDrawing.SL(doc, bay.Item1 & ".txt")), [Is].Not.Empty, bay.Item1)
+            Assert.That(w.Surfaces.Item(bay.Item1).Description, Does.StartWith("b-").IgnoreCase, bay.Item1)
+        Next
+        Assert.That(frm_Grade_Feature_Line.Feature_Line.Text, [Is].EqualTo("B2a"))
+        frm_Grade_Feature_Line.Hide()
         Assert.That(Dialogs.Unanswered, [Is].Empty)
     End Sub
 
