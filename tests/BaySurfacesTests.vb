@@ -13,10 +13,10 @@ Public Class BaySurfacesTests
             "LAYER	name=0", "LINETYPE	name=Continuous", "TEXTSTYLE	name=Standard", "TABLESTYLE	name=Standard", "SURFACESTYLE	name=Standard",
             "SITE	handle=100	name=Site 1	layer=0", "SITE	handle=101	name=Site 2	layer=0",
             "TINSURFACE	handle=102	name=Natural	layer=0	description=N-	style=Standard	points=0,0,100;100,0,101;100,100,103;0,100,102",
-            "TINSURFACE	handle=103	name=B1	layer=0	description=B-	style=Standard	points=10,10,100.5;30,10,100.5;30,30,100.5;10,30,100.5",
+            "TINSURFACE	handle=103	name=B1	layer=0	description=b-	style=Standard	points=10,10,100.5;30,10,100.5;30,30,100.5;10,30,100.5",
             "TINSURFACE	handle=104	name=B2	layer=0	description=b-	style=Standard	points=40,10,101;60,10,101;60,30,101;40,30,101",
-            "TINSURFACE	handle=105	name=B3	layer=0	description=B-	style=Standard	points=50,10,102;70,10,102;70,30,102;50,30,102",
-            "TINSURFACE	handle=106	name=B4	layer=0	description=B-	style=Standard	points=10,60,103;30,60,103;30,80,103;10,80,103",
+            "TINSURFACE	handle=105	name=B3	layer=0	description=b-	style=Standard	points=50,10,102;70,10,102;70,30,102;50,30,102",
+            "TINSURFACE	handle=106	name=B4	layer=0	description=b-	style=Standard	points=10,60,103;30,60,103;30,80,103;10,80,103",
             "FEATURELINE	handle=107	name=B1	layer=0	site=Site 1	vertices=10,10,100.5;30,10,100.5;30,30,100.5;10,30,100.5;10,10,100.5",
             "FEATURELINE	handle=108	name=B2	layer=0	site=Site 1	vertices=40,10,101;60,10,101;60,30,101;40,30,101;40,10,101",
             "FEATURELINE	handle=109	name=B3	layer=0	site=Site 1	vertices=50,10,102;70,10,102;70,30,102;50,30,102;50,10,102",
@@ -87,6 +87,7 @@ Public Class BaySurfacesTests
 
     ''' <summary>The bays' files as the bay manager writes them: the first opened from the list, the others from the grading form's combo.</summary>
     Private Sub SaveBayFiles(ParamArray bays As String())
+        frm_Grade_Feature_Line.Dispose() ' as closed by the user: the bay manager opens a new one
         BayVolumesBehindCheck()
         frm_Bay_Selection.Bay_List.SelectedItem = bays(0)
         frm_Bay_Selection.GetType().GetMethod("Bay_List_MouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm_Bay_Selection, {Nothing, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0)})
@@ -182,6 +183,7 @@ Public Class BaySurfacesTests
         CivilHost.Picks.Add("65,20")
         Dialogs.Answer(Dialogs.Click("   Continue"), Dialogs.Type("2"))
         frm_Bay_Selection.Button1.PerformClick()
+        frm_PickSite.Dispose() ' hidden, not closed, by Continue: a new one for the next test's dialog answers
         Dim g = frm_Grade_Feature_Line
         Assert.That(g.Visible And g.Feature_Line.Text = "B2")
         Dim w = WrittenBack(doc)
@@ -190,9 +192,10 @@ Public Class BaySurfacesTests
         Dim pts = CType(lines(1).GetPoints(), Double())
         Assert.That({pts.Where(Function(v, i) i Mod 3 = 0).Min(), pts.Where(Function(v, i) i Mod 3 = 0).Max(), pts.Where(Function(v, i) i Mod 3 = 1).Min(), pts.Where(Function(v, i) i Mod 3 = 1).Max()}, [Is].EqualTo({40, 70, 10, 30}))
         Assert.That(w.Surfaces.Cast(Of Autodesk.AECC.Interop.Land.AeccSurface).Select(Function(s) s.Name), Has.No.Member("B3").And.No.Member("SLTEMP"))
+        Assert.That({w.Surfaces.Item("B2").FindElevationAtXY(42, 12), w.Surfaces.Item("B2").FindElevationAtXY(68, 28)}, Has.All.GreaterThan(0), "B2 graded over both")
         Assert.That(IO.File.Exists(TestDrawing.SL(doc, "B3.dat")), [Is].False)
         Assert.That(IO.File.ReadAllText(TestDrawing.SL(doc, "B2.txt")), [Is].Not.Empty)
-        g.Hide()
+        g.Dispose()
         Assert.That(Dialogs.Unanswered, [Is].Empty)
     End Sub
 
@@ -210,12 +213,9 @@ Public Class BaySurfacesTests
         BayVolumesBehindCheck()
         CivilHost.Picks.Add("45,20")
         CivilHost.Picks.Add("handle=300 at=80,20")
-        Dim cap As Action(Of Form) = Sub(f)
-                                         Console.WriteLine("DIALOG " & f.Text & ": " & String.Join(" | ", f.GetType().GetFields(Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Where(Function(x) x.Name = "msgbox_text").Select(Function(x) CStr(x.GetValue(f)))))
-                                         f.Close()
-                                     End Sub
-        Dialogs.Answer(Dialogs.Click("   Continue"), cap, cap, cap, cap, cap, cap)
+        Dialogs.Answer(Dialogs.Click("   Continue"))
         frm_Bay_Selection.Button2.PerformClick()
+        frm_PickSite.Dispose() ' hidden, not closed, by Continue: a new one for the next test's dialog answers
         Dim w = WrittenBack(doc)
         Dim lines = w.Sites.Item("Site 1").FeatureLines.Cast(Of Autodesk.AECC.Interop.Land.AeccLandFeatureLine).ToDictionary(Function(f) f.Name)
         Assert.That(lines.Keys, [Is].EqualTo({"B1", "B3", "B2", "B2a"}))
@@ -223,10 +223,12 @@ Public Class BaySurfacesTests
             Dim pts = CType(lines(bay.Item1).GetPoints(), Double())
             Assert.That({pts.Where(Function(v, i) i Mod 3 = 0).Min(), pts.Where(Function(v, i) i Mod 3 = 0).Max(), pts.Where(Function(v, i) i Mod 3 = 1).Min(), pts.Where(Function(v, i) i Mod 3 = 1).Max()}, [Is].EqualTo({bay.Item2, bay.Item3, 10, 30}).Within(0.000001), bay.Item1)
             Assert.That(IO.File.ReadAllText(TestDrawing.SL(doc, bay.Item1 & ".txt")), [Is].Not.Empty, bay.Item1)
-            Assert.That(w.Surfaces.Item(bay.Item1).Description, Does.StartWith("b-").IgnoreCase, bay.Item1)
+            Assert.That(w.Surfaces.Item(bay.Item1).Description, [Is].EqualTo("b-"), bay.Item1)
+            Assert.That(w.Surfaces.Item(bay.Item1).FindElevationAtXY(bay.Item2 + 1, 20), [Is].GreaterThan(0), bay.Item1)
+            Assert.That(w.Surfaces.Item(bay.Item1).FindElevationAtXY(bay.Item2 - 1, 20), [Is].EqualTo(-99999.99), bay.Item1)
         Next
         Assert.That(frm_Grade_Feature_Line.Feature_Line.Text, [Is].EqualTo("B2a"))
-        frm_Grade_Feature_Line.Hide()
+        frm_Grade_Feature_Line.Dispose()
         Assert.That(Dialogs.Unanswered, [Is].Empty)
     End Sub
 
