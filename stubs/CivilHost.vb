@@ -173,8 +173,10 @@ Namespace CivilHost
             Return String.Join(";", list.Select(Function(p) Pt(p)))
         End Function
 
+        ' A point; x,y stands for x,y,0.
         Private Function ToPt(s As String) As Double()
-            Return s.Split(","c).Select(AddressOf ToNum).ToArray()
+            Dim p = s.Split(","c).Select(AddressOf ToNum).ToArray()
+            Return If(p.Length = 2, New Double() {p(0), p(1), 0}, p)
         End Function
 
         Private Function ToPts(s As String) As List(Of Double())
