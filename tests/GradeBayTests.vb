@@ -18,9 +18,10 @@ Public Class GradeBayTests
         Next
         Return TestDrawing.Open(String.Join(vbLf, {
             "LAYER" & vbTab & "name=0", "LINETYPE" & vbTab & "name=Continuous", "TEXTSTYLE" & vbTab & "name=Standard",
-            "TABLESTYLE" & vbTab & "name=Standard", "SURFACESTYLE" & vbTab & "name=Standard", "BLOCK" & vbTab & "name=Bay_Elevation",
+            "TABLESTYLE" & vbTab & "name=Standard", "SURFACESTYLE" & vbTab & "name=Standard", "BLOCK" & vbTab & "name=Bay_Elevation", "BLOCK" & vbTab & "name=ARROW" & vbTab & "attdef=NAME", "BLOCK" & vbTab & "name=CUT" & vbTab & "attdef=CUT", "BLOCK" & vbTab & "name=FILL" & vbTab & "attdef=FILL", "BLOCK" & vbTab & "name=MAXMIN" & vbTab & "attdef=Z",
+            "LAYER" & vbTab & "name=GRID", "LAYER" & vbTab & "name=LBL",
             "TINSURFACE" & vbTab & "name=NS" & vbTab & "description=N-" & vbTab & "style=Standard" & vbTab & "points=" & String.Join(";", pts),
-            "SITE" & vbTab & "name=S",
+            "SITE" & vbTab & "name=S", "POINTGROUP" & vbTab & "name=_All Points",
             "LWPOLYLINE" & vbTab & "layer=0" & vbTab & "closed=1" & vbTab & "vertices=100,100,0;300,100,0;300,300,0;100,300,0",
             "FEATURELINE" & vbTab & "name=B1" & vbTab & "site=S" & vbTab & "vertices=100,100,0;300,100,0;300,300,0;100,300,0;100,100,0"}))
     End Function
@@ -135,6 +136,70 @@ Public Class GradeBayTests
         g.CommandButton5.PerformClick()
         Assert.That(g.Visible, [Is].False)
         Assert.That(IO.File.ReadAllText(TestDrawing.SL(doc, "B1.dat")), Does.Contain("""" & cut & """"))
+    End Sub
+
+    ''' <summary>J13: labels, arrow, grid, cut/fill centroids, max/min, extra labels and bay text as Global_Settings asks.</summary>
+    <Test>
+    Public Sub Annotations()
+        Dim doc = OpenBay()
+        Dim g = frm_Grade_Feature_Line
+        g.Hinge_Point_Z.Text = "14"
+        g.a_Grade.Text = "0"
+        CivilHost.Picks.Add("100.5,100.5")
+        g.CommandButton3.PerformClick()
+        CivilHost.Picks.Add("300,100")
+        g.CommandButton10.PerformClick()
+        LForm_Label_Styles(0).Label_Entries(0).v_Variable = "Design Elevation"
+        LForm_Label_Styles(0).Label_Entries(0).Condition = "Display always"
+        LForm_Label_Styles(0).Label_Entries(0).aLayer = "LBL" : LForm_Label_Styles(0).Label_Entries(0).Display_Label = True
+        Module1.Save_Label_Styles()
+        LForm_Bay_Arrow_Styles(0).aBlock = "ARROW"
+        LForm_Bay_Arrow_Styles(0).Attribute_Entries(0).aAttribute = "NAME"
+        LForm_Bay_Arrow_Styles(0).Attribute_Entries(0).aValue = "Bay Name"
+        Module1.Save_Bay_Arrow_Styles()
+        With Module1.Global_Settings
+            .Bay_Labels = True : .Bay_Arrow = True : .Display_Grid = True : .DG_Layer = "GRID" : .DG_Linetype = "Continuous"
+            .CF_Centroid = True : .Cut_Block = "CUT" : .Fill_Block = "FILL" : .aMaxMin_Labels = True : .MaxMin_Block = "MAXMIN" : .MaxMin_Block2 = "MAXMIN" : .MaxMin_Block3 = "MAXMIN" : .MaxMin_Block4 = "MAXMIN"
+            .Extra_Labels = True : .aBayText = True
+        End With
+        Module1.Save_Global_Settings()
+        frm_Outputs.Point_Group_List.Text = "_All Points"
+        g.CommandButton4.PerformClick()
+        Dim ents = doc.ModelSpace.Cast(Of Object)().ToList()
+        Dim tagged = Function(tag As String) ents.Where(Function(e)
+                                                            Dim t As Object = Nothing, v As Object = Nothing
+                                                            e.GetXData("", t, v)
+                                                            Return v IsNot Nothing AndAlso v(1) = tag
+                                                        End Function).ToList()
+        Assert.That(Dialogs.Seen, [Is].Empty)
+        ' Grid: cell edges every 10 (DGS) half a spacing off the grid points, on GRID.
+        Dim lines = ents.Where(Function(e) e.ObjectName = "AcDbLine").ToList()
+        Assert.That(lines.Count, [Is].EqualTo(39), "19 columns (x = 105..285) and 20 rows (y = 105..295)")
+        Assert.That(lines.All(Function(l) l.Layer = "GRID" And l.Linetype = "Continuous"))
+        Assert.That(lines.Any(Function(l) l.StartPoint(0) = 105 And l.StartPoint(1) = 95 And l.EndPoint(1) = 295))
+        ' Grid labels: the design elevation 14 on LBL under each grid point (half a text height down),
+        ' and extra labels half way from a point to the boundary: (200,140) -> (200,120).
+        Dim labels = tagged("B1").Where(Function(e) e.ObjectName = "AcDbMText").ToList()
+        Assert.That(labels.All(Function(t) t.TextString = "14" And t.Layer = "LBL"))
+        Assert.That(labels.Any(Function(t) t.InsertionPoint(0) = 200 And t.InsertionPoint(1) = 199.5))
+        Assert.That(labels.Any(Function(t) Math.Abs(t.InsertionPoint(0) - 200) < 0.001 And t.InsertionPoint(1) = 119.5))
+        ' Arrow at the bay centre, along hinge -> grade point, its attribute the bay name.
+        Dim arrow = tagged("B1").Single(Function(e) e.ObjectName = "AcDbBlockReference")
+        Assert.That({arrow.Name, arrow.InsertionPoint(0), arrow.InsertionPoint(1), arrow.Rotation}, [Is].EqualTo({"ARROW", 200, 200, 0}))
+        Assert.That(arrow.GetAttributes()(0).TextString, [Is].EqualTo("B1"))
+        ' Cut centroid east of the zero line x = 200, fill west of it.
+        Dim cf = tagged("B1CF")
+        Assert.That(cf.Select(Function(e) e.Name), [Is].EquivalentTo({"CUT", "FILL"}))
+        Assert.That(cf.Single(Function(e) e.Name = "CUT").InsertionPoint(0), [Is].GreaterThan(200))
+        Assert.That(cf.Single(Function(e) e.Name = "FILL").InsertionPoint(0), [Is].LessThan(200))
+        ' Max/min at MaxMin_Factor 0.5 from the centre to the boundary along the grade line.
+        Dim mx = tagged("B1MAX").Single(), mn = tagged("B1MIN").Single()
+        Assert.That({mx.InsertionPoint(0), mn.InsertionPoint(0)}, [Is].EqualTo({150, 250}).Within(0.001))
+        Assert.That(mx.GetAttributes()(0).TextString, [Is].EqualTo("14.00"))
+        ' Bay name at the bay centre, once.
+        Dim bt = tagged("B1BTEXT").Single()
+        Assert.That({bt.TextString, bt.InsertionPoint(0), bt.InsertionPoint(1), bt.Layer}, [Is].EqualTo({"B1", 200, 200, "0"}))
+        g.Hide()
     End Sub
 
     ''' <summary>

@@ -719,9 +719,11 @@ ByRef Single_Point As Boolean, ByRef Apply_Extra_Labels As Boolean, ByVal Delete
                     'Ensures objects added by other applications are not affected.
                     iLast = iSS.Count - 1
                     For ii = 0 To iLast
+                        ' A For bound is read once: the set shrinks by each text deleted below.
+                        If ii > iLast Then Exit For
                         Dim oItem_Object3 As Object
 
-                        oItem_Object3 = ThisDrawing.ModelSpace.Item(ii)
+                        oItem_Object3 = iSS.Item(ii)
 
                         ename = oItem_Object3.ObjectName
 
