@@ -9,7 +9,7 @@ Public Class GradeBayTests
     ''' A plane natural surface NS, z = 10 + 0.02 x over 0..400 (points every 20), and a 200 x 200
     ''' square feature line B1 from (100,100) to (300,300) on site S, made from the polyline before it.
     ''' </summary>
-    Private Shared Function Drawing(Optional valley As Double = 0) As AcadDocument
+    Private Shared Function Drawing(Optional valley As Double = 0, Optional pad As String = "") As AcadDocument
         Dim pts As New List(Of String)
         For x = 0 To 400 Step 20
             For y = 0 To 400 Step 20
@@ -23,12 +23,12 @@ Public Class GradeBayTests
             "TINSURFACE" & vbTab & "name=NS" & vbTab & "description=N-" & vbTab & "style=Standard" & vbTab & "points=" & String.Join(";", pts),
             "SITE" & vbTab & "name=S", "POINTGROUP" & vbTab & "name=_All Points",
             "LWPOLYLINE" & vbTab & "layer=0" & vbTab & "closed=1" & vbTab & "vertices=100,100,0;300,100,0;300,300,0;100,300,0",
-            "FEATURELINE" & vbTab & "name=B1" & vbTab & "site=S" & vbTab & "vertices=100,100,0;300,100,0;300,300,0;100,300,0;100,100,0"}))
+            "FEATURELINE" & vbTab & "name=B1" & vbTab & "site=S" & vbTab & "vertices=100,100,0;300,100,0;300,300,0;100,300,0;100,100,0", pad}))
     End Function
 
     ''' <summary>What BayVolumes runs behind its licence check, then New Bay (Feature Line) B1 as a user creates it.</summary>
-    Private Shared Function OpenBay(Optional valley As Double = 0) As AcadDocument
-        Dim doc = Drawing(valley)
+    Private Shared Function OpenBay(Optional valley As Double = 0, Optional pad As String = "") As AcadDocument
+        Dim doc = Drawing(valley, pad)
         Dialogs.Reset()
         Dialogs.Answer()
         Module1.Open_Settings_File()
@@ -48,6 +48,11 @@ Public Class GradeBayTests
         If frm_Bay_Selection.IsDisposed Then frm_Bay_Selection = New Bay_Selection()
         frm_Bay_Selection.Init_Bay_Selection()
         Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Bay_Selection)
+        If pad <> "" Then
+            CivilHost.Picks.Add("150,120")
+            frm_Bay_Selection.CommandButton9.PerformClick()
+            Return doc
+        End If
         frm_Bay_Selection.CommandButton8.PerformClick()
         frm_Select_Object.Object_List.Text = "B1"
         frm_Select_Object.CommandButton5.PerformClick()
@@ -229,6 +234,22 @@ Public Class GradeBayTests
         Assert.That(g.a_Grade.Text, [Is].EqualTo(g.BestFit.Text))
         Assert.That(g.Bearing.Text, [Is].EqualTo(g.aBestBearing.Text))
         g.L1.Checked = True : g.L2.Checked = True
+        g.Hide()
+    End Sub
+
+    ''' <summary>
+    ''' J14 surface mode: a level pad Pad at 12.5 over x = 100..300, y = 100..150. The balance grid (GS 50)
+    ''' samples cell corners x = 100, 150, 200 (the program's count leaves out the last, 250): natural
+    ''' 12, 13, 14. Least cut + fill with cut/fill within aBalanced (15%) is at 13, cut = fill: +0.5.
+    ''' </summary>
+    <Test>
+    Public Sub Best_fit_surface()
+        Dim doc = OpenBay(pad:="TINSURFACE" & vbTab & "name=Pad" & vbTab & "description=design" & vbTab & "style=Standard" & vbTab & "points=100,100,12.5;300,100,12.5;300,150,12.5;100,150,12.5")
+        Dim g = frm_Grade_Feature_Line
+        Assert.That(g.Surface.Checked And g.Feature_Line.Text = "Pad")
+        g.CommandButton27.PerformClick()
+        Assert.That(g.Surface_Adjust.Text, [Is].EqualTo("Adjust Surface by 0.5 to achieve best fit."))
+        Assert.That(doc.Surfaces.Cast(Of AeccSurface)().Select(Function(f) f.Name), [Is].EquivalentTo({"NS", "Pad"}), "Pad_Volume deleted")
         g.Hide()
     End Sub
 

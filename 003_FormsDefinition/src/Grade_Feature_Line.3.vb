@@ -354,7 +354,9 @@ skiptitle1:
         result = frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Global_Settings.GS, Global_Settings.GS, (Design_Surface.Text), "1", (Natural_Surface.Text))
 
         result = Save_Grade_Form()
+        frm_Create_Edit_Bay.Build_Volume_Surface()
         result = frm_Create_Edit_Bay.Volume_Output("1", (Design_Surface.Text), "A")
+        frm_Create_Edit_Bay.Delete_Volume_Surface(Feature_Line.Text & "_Volume")
 
 
         result = Save_Grade_Form()
@@ -381,7 +383,9 @@ skiptitle1:
         frm_Create_Edit_Bay.Design_Surface.Items.Add(Design_Surface.Text)
         frm_Create_Edit_Bay.Design_Surface.Text = Design_Surface.Text
         result = frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Calc_Settings.CG_X, Calc_Settings.CG_Y, (Design_Surface.Text), "1", (Natural_Surface.Text))
+        frm_Create_Edit_Bay.Build_Volume_Surface()
         result = frm_Create_Edit_Bay.Volume_Output("1", (Design_Surface.Text), "A")
+        frm_Create_Edit_Bay.Delete_Volume_Surface(Feature_Line.Text & "_Volume")
 
         result = Save_Grade_Form()
 
