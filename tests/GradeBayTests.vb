@@ -271,6 +271,8 @@ Public Class GradeBayTests
         Assert.That(CDbl(g.Hinge_Point_Z.Text), [Is].EqualTo(13.5))
         Assert.That(CDbl(g.To_CUT.Text), [Is].EqualTo(31250).Within(0.2).Percent)
         Assert.That(CDbl(g.Import_Export.Text), [Is].EqualTo(-26000).Within(0.5).Percent)
+        Dialogs.Answer(Dialogs.Type("13"), Dialogs.Click("No")) : g.Button4.PerformClick()
+        Assert.That({CDbl(g.Hinge_Point_Z.Text), CDbl(g.To_CUT.Text), CDbl(g.Import_Export.Text)}, [Is].EqualTo({13.5, 31250, -26000}).Within(0.5).Percent, "No restores 13.5")
         Assert.That(Dialogs.Unanswered, [Is].Empty)
         g.Hide()
     End Sub
@@ -284,6 +286,8 @@ Public Class GradeBayTests
         CivilHost.Picks.Add("300.5,100.5")
         g.CommandButton3.PerformClick()
         g.a_Grade.Text = "2.5"
+        g.Change_GS.PerformClick()
+        Assert.That(g.a_Slope1.Text, [Is].EqualTo("40.0000"), "2.5% is 1:40") : g.Change_GS.PerformClick()
         g.Bearing.Text = "180"
         Dialogs.Answer(Dialogs.Click("OK"))
         g.Button2.PerformClick()
