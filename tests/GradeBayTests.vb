@@ -143,7 +143,11 @@ Public Class GradeBayTests
         Assert.That(IO.File.ReadAllText(TestDrawing.SL(doc, "B1.dat")), Does.Contain("""" & cut & """"))
     End Sub
 
-    ''' <summary>J13: labels, arrow, grid, cut/fill centroids, max/min, extra labels and bay text as Global_Settings asks.</summary>
+    ''' <summary>
+    ''' J13: labels, arrow, grid, cut/fill centroids, max/min, extra labels and bay text as Global_Settings
+    ''' asks, on the level pad at 14 (cut east of x = 200). Calc_Button looks up the outputs form's point
+    ''' group, here the drawing's "_All Points".
+    ''' </summary>
     <Test>
     Public Sub Annotations()
         Dim doc = OpenBay()
