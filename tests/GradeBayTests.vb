@@ -9,7 +9,7 @@ Public Class GradeBayTests
     ''' A plane natural surface NS, z = 10 + 0.02 x over 0..400 (points every 20), and a 200 x 200
     ''' square feature line B1 from (100,100) to (300,300) on site S, made from the polyline before it.
     ''' </summary>
-    Private Shared Function Drawing(Optional valley As Double = 0) As AcadDocument
+    Private Shared Function Drawing(Optional valley As Double = 0, Optional pad As String = "") As AcadDocument
         Dim pts As New List(Of String)
         For x = 0 To 400 Step 20
             For y = 0 To 400 Step 20
@@ -18,16 +18,17 @@ Public Class GradeBayTests
         Next
         Return TestDrawing.Open(String.Join(vbLf, {
             "LAYER" & vbTab & "name=0", "LINETYPE" & vbTab & "name=Continuous", "TEXTSTYLE" & vbTab & "name=Standard",
-            "TABLESTYLE" & vbTab & "name=Standard", "SURFACESTYLE" & vbTab & "name=Standard", "BLOCK" & vbTab & "name=Bay_Elevation",
+            "TABLESTYLE" & vbTab & "name=Standard", "SURFACESTYLE" & vbTab & "name=Standard", "BLOCK" & vbTab & "name=Bay_Elevation", "BLOCK" & vbTab & "name=ARROW" & vbTab & "attdef=NAME", "BLOCK" & vbTab & "name=CUT" & vbTab & "attdef=CUT", "BLOCK" & vbTab & "name=FILL" & vbTab & "attdef=FILL", "BLOCK" & vbTab & "name=MAXMIN" & vbTab & "attdef=Z",
+            "LAYER" & vbTab & "name=GRID", "LAYER" & vbTab & "name=LBL",
             "TINSURFACE" & vbTab & "name=NS" & vbTab & "description=N-" & vbTab & "style=Standard" & vbTab & "points=" & String.Join(";", pts),
-            "SITE" & vbTab & "name=S",
+            "SITE" & vbTab & "name=S", "POINTGROUP" & vbTab & "name=_All Points",
             "LWPOLYLINE" & vbTab & "layer=0" & vbTab & "closed=1" & vbTab & "vertices=100,100,0;300,100,0;300,300,0;100,300,0",
-            "FEATURELINE" & vbTab & "name=B1" & vbTab & "site=S" & vbTab & "vertices=100,100,0;300,100,0;300,300,0;100,300,0;100,100,0"}))
+            "FEATURELINE" & vbTab & "name=B1" & vbTab & "site=S" & vbTab & "vertices=100,100,0;300,100,0;300,300,0;100,300,0;100,100,0", pad}))
     End Function
 
     ''' <summary>What BayVolumes runs behind its licence check, then New Bay (Feature Line) B1 as a user creates it.</summary>
-    Private Shared Function OpenBay(Optional valley As Double = 0) As AcadDocument
-        Dim doc = Drawing(valley)
+    Private Shared Function OpenBay(Optional valley As Double = 0, Optional pad As String = "") As AcadDocument
+        Dim doc = Drawing(valley, pad)
         Dialogs.Reset()
         Dialogs.Answer()
         Module1.Open_Settings_File()
@@ -47,6 +48,11 @@ Public Class GradeBayTests
         If frm_Bay_Selection.IsDisposed Then frm_Bay_Selection = New Bay_Selection()
         frm_Bay_Selection.Init_Bay_Selection()
         Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Bay_Selection)
+        If pad <> "" Then
+            CivilHost.Picks.Add("150,120")
+            frm_Bay_Selection.CommandButton9.PerformClick()
+            Return doc
+        End If
         frm_Bay_Selection.CommandButton8.PerformClick()
         frm_Select_Object.Object_List.Text = "B1"
         frm_Select_Object.CommandButton5.PerformClick()
@@ -138,6 +144,74 @@ Public Class GradeBayTests
     End Sub
 
     ''' <summary>
+    ''' J13: labels, arrow, grid, cut/fill centroids, max/min, extra labels and bay text as Global_Settings
+    ''' asks, on the level pad at 14 (cut east of x = 200). Calc_Button looks up the outputs form's point
+    ''' group, here the drawing's "_All Points".
+    ''' </summary>
+    <Test>
+    Public Sub Annotations()
+        Dim doc = OpenBay()
+        Dim g = frm_Grade_Feature_Line
+        g.Hinge_Point_Z.Text = "14"
+        g.a_Grade.Text = "0"
+        CivilHost.Picks.Add("100.5,100.5")
+        g.CommandButton3.PerformClick()
+        CivilHost.Picks.Add("300,100")
+        g.CommandButton10.PerformClick()
+        LForm_Label_Styles(0).Label_Entries(0).v_Variable = "Design Elevation"
+        LForm_Label_Styles(0).Label_Entries(0).Condition = "Display always"
+        LForm_Label_Styles(0).Label_Entries(0).aLayer = "LBL" : LForm_Label_Styles(0).Label_Entries(0).Display_Label = True
+        Module1.Save_Label_Styles()
+        LForm_Bay_Arrow_Styles(0).aBlock = "ARROW"
+        LForm_Bay_Arrow_Styles(0).Attribute_Entries(0).aAttribute = "NAME"
+        LForm_Bay_Arrow_Styles(0).Attribute_Entries(0).aValue = "Bay Name"
+        Module1.Save_Bay_Arrow_Styles()
+        With Module1.Global_Settings
+            .Bay_Labels = True : .Bay_Arrow = True : .Display_Grid = True : .DG_Layer = "GRID" : .DG_Linetype = "Continuous"
+            .CF_Centroid = True : .Cut_Block = "CUT" : .Fill_Block = "FILL" : .aMaxMin_Labels = True : .MaxMin_Block = "MAXMIN" : .MaxMin_Block2 = "MAXMIN" : .MaxMin_Block3 = "MAXMIN" : .MaxMin_Block4 = "MAXMIN"
+            .Extra_Labels = True : .aBayText = True
+        End With
+        Module1.Save_Global_Settings()
+        frm_Outputs.Point_Group_List.Text = "_All Points"
+        g.CommandButton4.PerformClick()
+        Dim ents = doc.ModelSpace.Cast(Of Object)().ToList()
+        Dim tagged = Function(tag As String) ents.Where(Function(e)
+                                                            Dim t As Object = Nothing, v As Object = Nothing
+                                                            e.GetXData("", t, v)
+                                                            Return v IsNot Nothing AndAlso v(1) = tag
+                                                        End Function).ToList()
+        Assert.That(Dialogs.Seen, [Is].Empty)
+        ' Grid: cell edges every 10 (DGS) half a spacing off the grid points, on GRID.
+        Dim lines = ents.Where(Function(e) e.ObjectName = "AcDbLine").ToList()
+        Assert.That(lines.Count, [Is].EqualTo(39), "19 columns (x = 105..285) and 20 rows (y = 105..295)")
+        Assert.That(lines.All(Function(l) l.Layer = "GRID" And l.Linetype = "Continuous"))
+        Assert.That(lines.Any(Function(l) l.StartPoint(0) = 105 And l.StartPoint(1) = 95 And l.EndPoint(1) = 295))
+        ' Grid labels: the design elevation 14 on LBL under each grid point (half a text height down),
+        ' and extra labels half way from a point to the boundary: (200,140) -> (200,120).
+        Dim labels = tagged("B1").Where(Function(e) e.ObjectName = "AcDbMText").ToList()
+        Assert.That(labels.All(Function(t) t.TextString = "14" And t.Layer = "LBL"))
+        Assert.That(labels.Any(Function(t) t.InsertionPoint(0) = 200 And t.InsertionPoint(1) = 199.5))
+        Assert.That(labels.Any(Function(t) Math.Abs(t.InsertionPoint(0) - 200) < 0.001 And t.InsertionPoint(1) = 119.5))
+        ' Arrow at the bay centre, along hinge -> grade point, its attribute the bay name.
+        Dim arrow = tagged("B1").Single(Function(e) e.ObjectName = "AcDbBlockReference")
+        Assert.That({arrow.Name, arrow.InsertionPoint(0), arrow.InsertionPoint(1), arrow.Rotation}, [Is].EqualTo({"ARROW", 200, 200, 0}))
+        Assert.That(arrow.GetAttributes()(0).TextString, [Is].EqualTo("B1"))
+        ' Cut centroid east of the zero line x = 200, fill west of it.
+        Dim cf = tagged("B1CF")
+        Assert.That(cf.Select(Function(e) e.Name), [Is].EquivalentTo({"CUT", "FILL"}))
+        Assert.That(cf.Single(Function(e) e.Name = "CUT").InsertionPoint(0), [Is].GreaterThan(200))
+        Assert.That(cf.Single(Function(e) e.Name = "FILL").InsertionPoint(0), [Is].LessThan(200))
+        ' Max/min at MaxMin_Factor 0.5 from the centre to the boundary along the grade line.
+        Dim mx = tagged("B1MAX").Single(), mn = tagged("B1MIN").Single()
+        Assert.That({mx.InsertionPoint(0), mn.InsertionPoint(0)}, [Is].EqualTo({150, 250}).Within(0.001))
+        Assert.That(mx.GetAttributes()(0).TextString, [Is].EqualTo("14.00"))
+        ' Bay name at the bay centre, once.
+        Dim bt = tagged("B1BTEXT").Single()
+        Assert.That({bt.TextString, bt.InsertionPoint(0), bt.InsertionPoint(1), bt.Layer}, [Is].EqualTo({"B1", 200, 200, "0"}))
+        g.Hide()
+    End Sub
+
+    ''' <summary>
     ''' J14: with both locks off, the grade comes from the natural surface along the grade
     ''' direction (2%) and the hinge elevation from the balance search, which leaves cut/fill
     ''' within CF_Ratio +- CF_Buffer; the labels copy into the fields.
@@ -167,6 +241,22 @@ Public Class GradeBayTests
         g.Hide()
     End Sub
 
+    ''' <summary>
+    ''' J14 surface mode: a level pad Pad at 12.5 over x = 100..300, y = 100..150. The balance grid (GS 50)
+    ''' samples cell corners x = 100, 150, 200 (the program's count leaves out the last, 250): natural
+    ''' 12, 13, 14. Least cut + fill with cut/fill within aBalanced (15%) is at 13, cut = fill: +0.5.
+    ''' </summary>
+    <Test>
+    Public Sub Best_fit_surface()
+        Dim doc = OpenBay(pad:="TINSURFACE" & vbTab & "name=Pad" & vbTab & "description=design" & vbTab & "style=Standard" & vbTab & "points=100,100,12.5;300,100,12.5;300,150,12.5;100,150,12.5")
+        Dim g = frm_Grade_Feature_Line
+        Assert.That(g.Surface.Checked And g.Feature_Line.Text = "Pad")
+        g.CommandButton27.PerformClick()
+        Assert.That(g.Surface_Adjust.Text, [Is].EqualTo("Adjust Surface by 0.5 to achieve best fit."))
+        Assert.That(doc.Surfaces.Cast(Of AeccSurface)().Select(Function(f) f.Name), [Is].EquivalentTo({"NS", "Pad"}), "Pad_Volume deleted")
+        g.Hide()
+    End Sub
+
     ''' <summary>J15: a trial elevation of 13.5 under the level pad at 14 exports (31250 + 20000 - 11250 - 20000) * 1.3.</summary>
     <Test>
     Public Sub Trial_elevation()
@@ -185,6 +275,8 @@ Public Class GradeBayTests
         Assert.That(CDbl(g.Hinge_Point_Z.Text), [Is].EqualTo(13.5))
         Assert.That(CDbl(g.To_CUT.Text), [Is].EqualTo(31250).Within(0.2).Percent)
         Assert.That(CDbl(g.Import_Export.Text), [Is].EqualTo(-26000).Within(0.5).Percent)
+        Dialogs.Answer(Dialogs.Type("13"), Dialogs.Click("No")) : g.Button4.PerformClick()
+        Assert.That({CDbl(g.Hinge_Point_Z.Text), CDbl(g.To_CUT.Text), CDbl(g.Import_Export.Text)}, [Is].EqualTo({13.5, 31250, -26000}).Within(0.5).Percent, "No restores 13.5")
         Assert.That(Dialogs.Unanswered, [Is].Empty)
         g.Hide()
     End Sub
@@ -198,6 +290,8 @@ Public Class GradeBayTests
         CivilHost.Picks.Add("300.5,100.5")
         g.CommandButton3.PerformClick()
         g.a_Grade.Text = "2.5"
+        g.Change_GS.PerformClick()
+        Assert.That(g.a_Slope1.Text, [Is].EqualTo("40.0000"), "2.5% is 1:40") : g.Change_GS.PerformClick()
         g.Bearing.Text = "180"
         Dialogs.Answer(Dialogs.Click("OK"))
         g.Button2.PerformClick()
