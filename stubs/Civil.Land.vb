@@ -94,6 +94,8 @@ Namespace Autodesk.AECC.Interop.Land
         Inherits AcadObject
         Public Property Description As String = ""
         Friend Vertices As New List(Of Double())
+        ''' <summary>The feature line it was made from: a rebuild takes up its current elevations.</summary>
+        Friend Source As AeccLandFeatureLine
     End Class
 
     Public Class AeccSurfaceBoundaries
@@ -138,7 +140,7 @@ Namespace Autodesk.AECC.Interop.Land
         Public Function AddStandardBreakline(Entities As Object, Description As String, MidOrdinate As Double) As Object
             Dim added As New List(Of AeccSurfaceBreakline)
             For Each e In Entities
-                Dim b = New AeccSurfaceBreakline With {.Description = Description}
+                Dim b = New AeccSurfaceBreakline With {.Description = Description, .Source = TryCast(e, AeccLandFeatureLine)}
                 b.Vertices.AddRange(CivilGeometry.EntityVertices(e))
                 Items.Add(b)
                 added.Add(b)
@@ -253,6 +255,9 @@ Namespace Autodesk.AECC.Interop.Land
         End Function
 
         Public Sub Rebuild()
+            For Each b In Breaklines.Items.Where(Function(x) x.Source IsNot Nothing)
+                b.Vertices = CivilGeometry.EntityVertices(b.Source)
+            Next
             Invalidate()
         End Sub
 

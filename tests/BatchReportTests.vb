@@ -113,7 +113,9 @@ Public Class BatchReportTests
     ''' afterwards, View Report shows the report again. By hand, NS z = 10 + 0.02 x over x 100..200:
     ''' Current (14 at x = 200, rising 2 % westwards) is all fill, 2 m on average over 10,000 m2 =
     ''' 20,000; Best Fit is the NS plane's own 2 %; at 1 % with hinge Z h the design less NS runs from
-    ''' h - 13 at x = 100 to h - 14 at x = 200, so fill = 100 (h - 13)^2 / 0.02 and cut = 100 (14 - h)^2 / 0.02.
+    ''' h - 13 at x = 100 to h - 14 at x = 200, so fill = 100 (h - 13)^2 / 0.02 and cut = 100 (14 - h)^2 / 0.02;
+    ''' at 3 % (graded after 1 %, the design surface rebuilt from the regraded feature line) it runs
+    ''' from h - 15 to h - 14, so cut = 100 (15 - h)^2 / 0.02 and fill = 100 (h - 14)^2 / 0.02.
     ''' </summary>
     <Test>
     Public Sub Batch_report_over_two_bays_and_two_grades()
@@ -129,6 +131,9 @@ Public Class BatchReportTests
         Assert.That(Num(Row(r, 2)(6)), [Is].EqualTo(100 * (14 - h) ^ 2 / 0.02).Within(1).Percent, "1 % cut")
         Assert.That(Num(Row(r, 2)(7)), [Is].EqualTo(100 * (h - 13) ^ 2 / 0.02).Within(1).Percent, "1 % fill")
         Assert.That(Num(Row(r, 2)(6)) / Num(Row(r, 2)(7)), [Is].EqualTo(1.3).Within(0.05), "balanced at CF_Ratio")
+        Dim h3 = Num(Row(r, 3)(3))
+        Assert.That(Num(Row(r, 3)(6)), [Is].EqualTo(100 * (15 - h3) ^ 2 / 0.02).Within(1.5).Percent, "3 % cut")
+        Assert.That(Num(Row(r, 3)(7)), [Is].EqualTo(100 * (h3 - 14) ^ 2 / 0.02).Within(1.5).Percent, "3 % fill")
         ' Put back from Bay_Backup.dat: hinge, hinge Z and grade as graded.
         Assert.That(IO.File.ReadAllText(TestDrawing.SL(doc, "B1.dat")).Split(","c).Skip(1).Take(3), [Is].EqualTo(dat.Skip(1).Take(3)))
         r.Hide()
