@@ -152,27 +152,6 @@ Public Class OutputsLabelsTests
         Assert.That(Dialogs.Seen, [Is].Empty)
     End Sub
 
-    ''' <summary>Grades a bay as J12 does: open it (as Bay_Selection does), grade and hinge Z, then pick the grade direction.</summary>
-    Private Shared Sub Grade(doc As AcadDocument, bay As String, hingeZ As String, grade As String, direction As String)
-        ' New Bay (Feature Line) in the bay manager, as BayVolumes opens it (J10).
-        If frm_Bay_Selection.IsDisposed Then frm_Bay_Selection = New Bay_Selection()
-        frm_Bay_Selection.Init_Bay_Selection()
-        Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Bay_Selection)
-        frm_Bay_Selection.CommandButton8.PerformClick()
-        frm_Select_Object.Object_List.Text = bay
-        frm_Select_Object.CommandButton5.PerformClick()
-        Dim g = frm_Grade_Feature_Line
-        g.Natural_Surface.Text = "Natural"
-        g.Hinge_Point_Ch.SelectedIndex = 0
-        g.Hinge_Point_Z.Text = hingeZ
-        g.a_Grade.Text = grade
-        ' A bay opened from the batch report (J31) leaves this button disabled in the shared form.
-        g.CommandButton10.Enabled = True
-        CivilHost.Picks.Add(direction)
-        g.CommandButton10.PerformClick()
-        g.Hide()
-    End Sub
-
     ''' <summary>Label style "Grid" made on the Styles tab: design, natural and cut lines, 3 DP; leaves the Output tab shown.</summary>
     Private Shared Sub GridStyle()
         Dim f = frm_Outputs
@@ -195,8 +174,8 @@ Public Class OutputsLabelsTests
         Dialogs.Reset()
         Dialogs.Answer()
         BayOutputs()
-        Grade(doc, "B1", "100.6", "1", "40,20")
-        Grade(doc, "B2", "101.8", "2", "60,80")
+        TestDrawing.Grade("B1", "100.6", "1", "40,20")
+        TestDrawing.Grade("B2", "101.8", "2", "60,80")
         BayOutputs()
         Dim f = frm_Outputs
         GridStyle()
@@ -236,8 +215,8 @@ Public Class OutputsLabelsTests
         Dialogs.Reset()
         Dialogs.Answer()
         BayOutputs()
-        Grade(doc, "B1", "100.6", "1", "40,20")
-        Grade(doc, "B2", "101.8", "2", "60,80")
+        TestDrawing.Grade("B1", "100.6", "1", "40,20")
+        TestDrawing.Grade("B2", "101.8", "2", "60,80")
         BayOutputs()
         GridStyle()
         ' The default label style (Settings > Outputs) is the one these labels take.

@@ -148,12 +148,13 @@ Public Class TablesArrowsTests
         Dim t = doc.ModelSpace.Cast(Of AcadObject).OfType(Of AcadTable).Single()
         Assert.That({t.GetText(2, 0), t.GetText(3, 0)}, [Is].EqualTo({"10.0", "fast"}))
         f.Hide()
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
     End Sub
 
     ''' <summary>
-    ''' Two graded bays as the grading form leaves them: B1 (10..30, hinge 10,10, grade towards 30,30) and
-    ''' B2 (50..70, hinge 50,10, grade towards 70,10), each with its SL/<bay>.dat (Save_Grade_Form) and
-    ''' SL/<bay>.txt (Save_Current_Bay_Information: cut -4 / -6, fill 5 / 7, 0.04 ha, grade -0.5 / -1).
+    ''' Natural z = 100 + 0.01 x + 0.02 y, the feature lines made from the polylines before them (New Bay
+    ''' passes the first two model space items over), and two bays graded through the program (hinge Z 101.2,
+    ''' 1.5 %): B1 (10..30, hinge 10,10, towards 30,30) and B2 (50..70, hinge 50,10, towards 70,10).
     ''' </summary>
     Private Shared Function OpenGraded() As AcadDocument
         Dim doc = TestDrawing.Open(String.Join(vbLf, {
@@ -161,19 +162,14 @@ Public Class TablesArrowsTests
             "BLOCK	name=ARROW	attdef=GRADE	attdef=BAY",
             "SITE	handle=100	name=Site 1	layer=0",
             "TINSURFACE	handle=101	name=Natural	layer=0	description=N-	style=Standard	points=0,0,100;100,0,101;100,100,103;0,100,102",
-            "TINSURFACE	handle=102	name=B1	layer=0	description=B-	style=Standard	points=10,10,100.5;30,10,100.5;30,30,100.5;10,30,100.5",
-            "TINSURFACE	handle=103	name=B2	layer=0	description=b-	style=Standard	points=50,10,101;70,10,101;70,30,101;50,30,101",
+            "LWPOLYLINE	layer=0	closed=1	vertices=10,10,0;30,10,0;30,30,0;10,30,0", "LWPOLYLINE	layer=0	closed=1	vertices=50,10,0;70,10,0;70,30,0;50,30,0",
             "FEATURELINE	handle=104	name=B1	layer=0	site=Site 1	vertices=10,10,100.5;30,10,100.5;30,30,100.5;10,30,100.5;10,10,100.5",
             "FEATURELINE	handle=105	name=B2	layer=0	site=Site 1	vertices=50,10,101;70,10,101;70,30,101;50,30,101;50,10,101"}))
-        IO.Directory.CreateDirectory(TestDrawing.SL(doc, ""))
-        For Each b In {"B1", "B2"}
-            Dim two = b = "B2"
-            IO.File.WriteAllText(TestDrawing.SL(doc, b & ".dat"), String.Join(",", {b, "0.000", "101.200", "1.5", "Set", b, "Natural",
-                "-", "-", "-", "-", "-", "-", "-", "-", "-", If(two, "70", "30"), If(two, "10", "30"), "True", "400", "-", "0", "0", "0", "0", "-", "-", "0", "0", "0", "0", "0",
-                "130", "100", "C", If(two, "60", "20"), "20", "0", "0", "False"}.Select(Function(x) """" & x & """")) & vbCrLf)
-            IO.File.WriteAllText(TestDrawing.SL(doc, b & ".txt"), String.Join(",", {b, "101", "100", "Natural", "4", "100", "50", "0.04", "10", "2", "3", "1", "1", "0", "0", "0",
-                If(two, "-6", "-4"), If(two, "7", "5"), If(two, "-1", "-0.5"), "1", "20", "0", "0", If(two, "60", "20"), "20", "False"}.Select(Function(x) """" & x & """")) & vbCrLf)
-        Next
+        Dialogs.Reset()
+        Dialogs.Answer()
+        OpenOutputs()
+        TestDrawing.Grade("B1", "101.2", "1.5", "30,30")
+        TestDrawing.Grade("B2", "101.2", "1.5", "70,10")
         Return doc
     End Function
 
@@ -184,11 +180,10 @@ Public Class TablesArrowsTests
         Return CivilHost.DrawingFile.Read(file)
     End Function
 
+    ''' <summary>The cuts are those grading saved for the bays (SL/B1.txt 0, SL/B2.txt 8.89, from the calculation grid).</summary>
     <Test>
     Public Sub J27_bay_table_with_total_row_preview_and_override()
         Dim doc = OpenGraded()
-        Dialogs.Reset()
-        Dialogs.Answer()
         OpenOutputs()
         Dim f = FD.frm_Outputs
         f.Table_List.Text = "Volumes"
@@ -208,7 +203,7 @@ Public Class TablesArrowsTests
         Click(f.Button1)                            ' Insert Table
         Dim p = FD.frm_Table_Preview
         Assert.That(p.Visible)
-        Assert.That({p.DataGridView1.Item(0, 1).Value, p.DataGridView1.Item(1, 2).Value}, [Is].EqualTo({"B2m3", "-10.0 m3"}))
+        Assert.That({p.DataGridView1.Item(0, 1).Value, p.DataGridView1.Item(1, 2).Value}, [Is].EqualTo({"B2m3", "8.9 m3"}))
         p.DataGridView1.ClearSelection()
         p.DataGridView1.Item(0, 0).Selected = True
         p.tValue.Text = "Bay 1"
@@ -219,14 +214,13 @@ Public Class TablesArrowsTests
         Dim t = WrittenBack(doc).ModelSpace.Cast(Of AcadObject).OfType(Of AcadTable).Single()
         Assert.That({t.Layer, t.StyleName, CStr(t.Rows), CStr(t.Columns)}, [Is].EqualTo({Module1.Global_Settings.Table_Layers, "Bays", "5", "3"}))
         Assert.That(Enumerable.Range(0, 5).Select(Function(r) String.Join("|", Enumerable.Range(0, 3).Select(Function(c) t.GetText(r, c)))),
-                    [Is].EqualTo({"Bay volumes||", "Bay|Cut|Grade", "Bay 1|-4.0m3|-0.5m3", "B2m3|-6.0m3|-1.0m3", "|-10.0 m3|-0.8 m3"}))
+                    [Is].EqualTo({"Bay volumes||", "Bay|Cut|Grade", "Bay 1|0.0m3|1.5m3", "B2m3|8.9m3|1.5m3", "|8.9 m3|1.5 m3"}))
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
     End Sub
 
     <Test>
     Public Sub J29_bay_arrows_from_a_new_style()
         Dim doc = OpenGraded()
-        Dialogs.Reset()
-        Dialogs.Answer()
         OpenOutputs()
         Dim f = FD.frm_Outputs
         f.Bay_Arrows_List.Text = "Slope"
@@ -255,6 +249,7 @@ Public Class TablesArrowsTests
         Dim xt As Object = Nothing, xv As Object = Nothing
         arrows(0).GetXData("Land Form", xt, xv)
         Assert.That(xv, [Is].EqualTo({"Land Form", "B1"}).Or.EqualTo({"Land Form", "B2"}))
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
     End Sub
 
 End Class

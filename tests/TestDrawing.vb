@@ -1,5 +1,6 @@
 Imports Autodesk.AutoCAD.ApplicationServices
 Imports Autodesk.AutoCAD.Interop
+Imports FD = Forms_Definition.Forms_Definition
 
 ''' <summary>
 ''' Opens a drawing on the host stand-in, in a folder of its own with its own copy of the shipped
@@ -32,6 +33,30 @@ Public Module TestDrawing
     Public Function OpenSample() As AcadDocument
         Return Open(IO.File.ReadAllText(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Sample.dwg")))
     End Function
+
+    ''' <summary>
+    ''' Grades a bay as a user does (J12): New Bay (Feature Line) in the bay manager, natural surface
+    ''' "Natural", hinge at the first vertex, hinge Z and grade typed, then the grade direction picked.
+    ''' </summary>
+    Public Sub Grade(bay As String, hingeZ As String, grade As String, direction As String)
+        If FD.frm_Bay_Selection.IsDisposed Then FD.frm_Bay_Selection = New Bay_Selection()
+        Dim s = FD.frm_Bay_Selection
+        s.Init_Bay_Selection()
+        Application.ShowModelessDialog(s)
+        s.CommandButton8.PerformClick()
+        FD.frm_Select_Object.Object_List.Text = bay
+        FD.frm_Select_Object.CommandButton5.PerformClick()
+        Dim g = FD.frm_Grade_Feature_Line
+        g.Natural_Surface.Text = "Natural"
+        g.Hinge_Point_Ch.SelectedIndex = 0
+        g.Hinge_Point_Z.Text = hingeZ
+        g.a_Grade.Text = grade
+        ' A bay opened from the batch report (J31) leaves this button disabled in the shared form.
+        g.CommandButton10.Enabled = True
+        CivilHost.Picks.Add(direction)
+        g.CommandButton10.PerformClick()
+        g.Hide()
+    End Sub
 
     ''' <summary>The drawing's per-drawing folder, where the program keeps its files.</summary>
     Public Function SL(doc As AcadDocument, file As String) As String
