@@ -673,12 +673,14 @@ Namespace Autodesk.AutoCAD.Interop.Common
         ''' </summary>
         Public Function OffsetPolyline(points As IList(Of Double()), closed As Boolean, distance As Double) As List(Of Double())
             Dim pts = points.ToList()
-            If closed AndAlso pts.Count > 1 AndAlso pts(0)(0) = pts(pts.Count - 1)(0) AndAlso pts(0)(1) = pts(pts.Count - 1)(1) Then pts.RemoveAt(pts.Count - 1)
+            ' An open line whose ends meet is offset as a loop too (mitred where it starts), and its copy ends where it starts.
+            Dim ring = pts.Count > 2 AndAlso pts(0)(0) = pts(pts.Count - 1)(0) AndAlso pts(0)(1) = pts(pts.Count - 1)(1)
+            If ring Then pts.RemoveAt(pts.Count - 1)
             Dim n = pts.Count
             ' Right-hand normal of each segment; for a closed counter-clockwise loop it points outwards.
             Dim sign = If(closed AndAlso SignedArea(pts) < 0, -1, 1)
             Dim lines As New List(Of Double())
-            Dim segs = If(closed, n, n - 1)
+            Dim segs = If(closed Or ring, n, n - 1)
             For i = 0 To segs - 1
                 Dim a = pts(i), b = pts((i + 1) Mod n)
                 Dim dx = b(0) - a(0), dy = b(1) - a(1), l = Math.Sqrt(dx * dx + dy * dy)
@@ -688,16 +690,18 @@ Namespace Autodesk.AutoCAD.Interop.Common
             Next
             Dim result As New List(Of Double())
             For i = 0 To lines.Count - 1
-                If Not closed AndAlso i = 0 Then
+                If Not (closed Or ring) AndAlso i = 0 Then
                     result.Add(New Double() {lines(0)(0), lines(0)(1), lines(0)(4)})
                     Continue For
                 End If
                 Dim prev = lines((i - 1 + lines.Count) Mod lines.Count), cur = lines(i)
                 result.Add(LineMeet(prev, cur))
             Next
-            If Not closed AndAlso lines.Count > 0 Then
+            If Not (closed Or ring) AndAlso lines.Count > 0 Then
                 Dim last = lines(lines.Count - 1)
                 result.Add(New Double() {last(2), last(3), last(5)})
+            ElseIf ring AndAlso Not closed AndAlso result.Count > 0 Then
+                result.Add(result(0).Clone())
             End If
             Return result
         End Function

@@ -421,9 +421,10 @@ Namespace Autodesk.AECC.Interop.Land
             End Get
         End Property
 
+        ''' <summary>Its points (all PI points here): GetPoints gives one more for a closed line, its first again.</summary>
         Public ReadOnly Property PointsCount As Integer Implements IAeccLandFeatureLine.PointsCount
             Get
-                Return Vertices.Count
+                Return PIPointsCount
             End Get
         End Property
 
