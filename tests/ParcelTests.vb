@@ -1,0 +1,116 @@
+Imports Autodesk.AutoCAD.Interop
+Imports Forms_Definition.Forms_Definition
+
+''' <summary>Issue 9: converting parcels to bays (J21).</summary>
+Public Class ParcelTests
+
+    ''' <summary>A plane natural surface z = 100 + 0.01x + 0.02y and a site of three rectangular parcels.</summary>
+    Private Function OpenParcels() As AcadDocument
+        Dim doc = TestDrawing.Open(String.Join(vbLf, {
+            "LAYER	name=0", "LINETYPE	name=Continuous", "TEXTSTYLE	name=Standard", "TABLESTYLE	name=Standard", "SURFACESTYLE	name=Standard",
+            "SITE	handle=100	name=Lots	layer=0",
+            "TINSURFACE	handle=101	name=Natural	layer=0	description=N-	style=Standard	points=0,0,100;100,0,101;100,100,103;0,100,102",
+            "PARCEL	name=Lot 1	layer=0	site=Lots	corners=10,10,0;40,10,0;40,30,0;10,30,0",
+            "PARCEL	name=Lot 2	layer=0	site=Lots	corners=50,10,0;80,10,0;80,30,0;50,30,0",
+            "PARCEL	name=Lot 3	layer=0	site=Lots	corners=10,50,0;30,50,0;30,90,0;10,90,0",
+            "POINTGROUP	handle=102	name=Labels	layer=0	points=",
+            "BLOCK	handle=103	name=ARROW	attdef=BAY"}))
+        Dim ba = IO.Path.Combine(Module1.Settings_Path, "Bay_Arrow_Styles.dat")
+        Dim bl = IO.File.ReadAllLines(ba)
+        bl(0) = """Default"",""ARROW"",""ARROW"",""ARROW"",""ARROW"""
+        IO.File.WriteAllLines(ba, bl)
+        ' One named set of alternate grades (name, then 19 grades) in the drawing's settings.
+        Dim gs = IO.Path.Combine(Module1.Settings_Path, "Global_Settings.dat")
+        Dim lines = IO.File.ReadAllLines(gs)
+        lines(1) = """Std""" : lines(2) = """0.5""" : lines(3) = """1""" : lines(4) = """1.5"""
+        IO.File.WriteAllLines(gs, lines)
+        Return doc
+    End Function
+
+    ''' <summary>What BayParcelOffset does after CheckLic().</summary>
+    Private Sub BayParcelOffsetBehindCheck()
+        Module1.Open_Settings_File()
+        Module1.Save_Settings_File()
+        Module1.Set_Paths_Registry()
+        Module1.Open_Label_Styles()
+        Module1.Open_Table_Styles()
+        Module1.Open_Bay_Arrow_Styles()
+        Module1.Open_Settings_File()
+        Module1.Open_Global_Settings()
+        frm_Outputs.Load_Output_Form()
+        Module1.Check_NS()
+        If frm_Convert_Parcel_To_Bay.IsDisposed Then frm_Convert_Parcel_To_Bay = New Convert_Parcel_To_Bay()
+        If frm_Grade_Feature_Line.IsDisposed Then frm_Grade_Feature_Line = New Grade_Feature_Line()
+        frm_Convert_Parcel_To_Bay.Init()
+        Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Convert_Parcel_To_Bay)
+    End Sub
+
+    Private Shared Function Row(f As Convert_Parcel_To_Bay, i As Integer) As String()
+        Return f.Parcel_List.Items(i).SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(c) c.Text).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' J21: the form lists the choices and the site's parcels, each offset 0.01 outwards, hinge at
+    ''' the higher end of its longest side (by hand: Lot 1 hinge 40.01,9.99 at 100.5999, low end
+    ''' 9.99,9.99 at 100.2997, bearing 180, grade 0.3002/30.02 = 1 %, nearest alternate 1, slope
+    ''' 1:100; Lot 3 hinge 30.01,90.01 at 102.1003, bearing 270, grade 2 %, alternate 1.5, 1:50);
+    ''' rows are removed, refreshed and overridden; the conversion makes graded bays in Lots_SL.
+    ''' </summary>
+    <Test>
+    Public Sub Parcels_become_graded_bays()
+        Dim doc = OpenParcels()
+        Dialogs.Reset()
+        Dialogs.Answer()
+        Dim shapes = doc.ModelSpace.Count
+        BayParcelOffsetBehindCheck()
+        Dim f = frm_Convert_Parcel_To_Bay
+        Assert.That({f.HP.Text, f.GAP.Text, f.Alt_Grades.Text, f.Base_Surface.Text, f.Site_List.Text, f.LPointGroup.Text}, [Is].EqualTo({"Highest Elevation", "Lowest Elevation", "Std", "Natural", "Lots", "Labels"}))
+        Assert.That(Row(f, 0), [Is].EqualTo({"Lot 1", "600.00", "180.00", "1.000", "1", "100", "100.60", "100.30", "Default", "Default", "Y", "Y", "Lot 1", "1", "9.99", "9.99", "4", "40.01", "9.99"}))
+        Assert.That(Row(f, 2), [Is].EqualTo({"Lot 3", "800.00", "270.00", "2.000", "1.5", "50", "102.10", "101.30", "Default", "Default", "Y", "Y", "Lot 3", "2", "30.01", "49.99", "4", "30.01", "90.01"}))
+        Assert.That(doc.ModelSpace.Count = shapes And doc.Sites.Item("Lots").FeatureLines.Count = 0, "temporary entities deleted")
+
+        f.Use_PN.Checked = False
+        f.Parcel_List.Items(1).Selected = True
+        f.Button4.PerformClick()
+        Assert.That(f.Parcel_List.Items.Cast(Of ListViewItem).Select(Function(r) r.Text), [Is].EqualTo({"B (1)", "B (3)"}))
+        f.Button2.PerformClick()
+        Assert.That(f.Parcel_List.Items.Count, [Is].EqualTo(3))
+
+        ' Override row 3: name, bearing from two picks, grade 1.5 %.
+        f.Parcel_List.Items(2).Selected = True
+        f.Button5.PerformClick()
+        Dim e = frm_Edit_Parcel_Entry
+        Assert.That(e.Visible And e.aBay_Name.Text = "B (3)" And e.a_Grade.Text = "2.000")
+        e.aBay_Name.Text = "Pad 3"
+        CivilHost.Picks.Add("30,90")
+        CivilHost.Picks.Add("30,50")
+        e.CommandButton10.PerformClick()
+        Dialogs.FindAll(Of RadioButton)(e).First(Function(c) c.Name = "Bearing_Set").Checked = True
+        Dialogs.FindAll(Of RadioButton)(e).First(Function(c) c.Name = "GradeSet").Checked = True
+        e.a_Grade.Text = "1.5" : e.a_Slope1.Text = "67"
+        e.CommandButton5.PerformClick()
+        Assert.That(Row(f, 2).Take(6), [Is].EqualTo({"Pad 3", "800.00", "270.00", "1.5", "1.5", "67"}))
+
+        f.CommandButton5.PerformClick()
+        Assert.That(frm_Events.Visible)
+        Assert.That(frm_Events.Event_Text.Text, Does.Contain("Converting Parcels to Bays (3)...").And.Contain("Parcels to Bays conversion completed..."))
+        Dim bays = doc.Sites.Item("Lots_SL").FeatureLines
+        Assert.That(Enumerable.Range(0, bays.Count).Select(Function(i) bays.Item(i).Name), [Is].EqualTo({"B (1)", "B (2)", "Pad 3"}))
+        For i = 0 To 2
+            Dim b = bays.Item(i), r = Row(f, i)
+            Dim dat = IO.File.ReadAllText(TestDrawing.SL(doc, b.Name & ".dat")).Split(","c).Select(Function(v) v.Trim(""""c)).ToArray()
+            Assert.That(IO.File.Exists(TestDrawing.SL(doc, b.Name & ".txt")), b.Name)
+            ' A plane through the hinge (its elevation in the bay file) falling at the bay's grade along the row's bearing.
+            Dim pts As Double() = b.GetPoints()
+            Dim grade = CDbl(dat(3)) / 100, hz = CDbl(dat(2)), bearing = CDbl(r(2)) * Math.PI / 180, h = 3 * CInt(r(13))
+            For k = 0 To pts.Length - 1 Step 3
+                Dim along = (pts(k) - pts(h)) * Math.Cos(bearing) + (pts(k + 1) - pts(h + 1)) * Math.Sin(bearing)
+                Assert.That(pts(k + 2), [Is].EqualTo(hz - grade * along).Within(0.002), b.Name & " vertex " & k \ 3)
+            Next
+        Next
+        Assert.That(doc.ModelSpace.Cast(Of Object).Count(Function(x) x.ObjectName = "AcDbBlockReference"), [Is].EqualTo(3), "bay arrows")
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
+        f.Hide()
+        frm_Events.Hide()
+    End Sub
+End Class
