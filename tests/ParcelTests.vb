@@ -110,7 +110,26 @@ Public Class ParcelTests
         Next
         Assert.That(doc.ModelSpace.Cast(Of Object).Count(Function(x) x.ObjectName = "AcDbBlockReference"), [Is].EqualTo(3), "bay arrows")
         Assert.That(Dialogs.Unanswered, [Is].Empty)
-        f.Hide()
-        frm_Events.Hide()
+        f.CommandButton4.PerformClick()
+        frm_Events.CommandButton4.PerformClick()
+    End Sub
+    ''' <summary>An empty Offset_Distance: CDbl fails before Parcel_To_Bay, the handler swallows it, nothing is made and the log shows only the start.</summary>
+    <Test>
+    Public Sub An_empty_offset_converts_nothing()
+        Dim doc = OpenParcels()
+        Dialogs.Reset()
+        Dialogs.Answer()
+        BayParcelOffsetBehindCheck()
+        Dim f = frm_Convert_Parcel_To_Bay
+        frm_Events.Event_Text.Text = ""
+        f.Offset_Distance.Text = ""
+        f.CommandButton5.PerformClick()
+        Assert.That(frm_Events.Visible)
+        Assert.That(frm_Events.Event_Text.Text, Does.Contain("Converting Parcels to Bays (3)...").And.Not.Contain("completed"))
+        Assert.That(doc.Sites.Count, [Is].EqualTo(1))
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
+        f.Offset_Distance.Text = ".01"
+        f.CommandButton4.PerformClick()
+        frm_Events.CommandButton4.PerformClick()
     End Sub
 End Class
