@@ -40,6 +40,14 @@ Public Module Dialogs
                End Sub
     End Function
 
+    ''' <summary>Answers an Open/Save file dialog (Mono's form): types the file name and presses Open or Save.</summary>
+    Public Function File(path As String) As Action(Of Form)
+        Return Sub(f)
+                   FindAll(Of ComboBox)(f).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
+                   FindAll(Of Button)(f).First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
+               End Sub
+    End Function
+
     Public Function FindButton(f As Control, text As String) As Button
         Return FindAll(Of Button)(f).First(Function(b) b.Text.Replace("&", "") = text)
     End Function
@@ -54,6 +62,8 @@ Public Module Dialogs
     End Function
 
     Private Sub Tick(sender As Object, e As EventArgs)
+        ' A dialog component shows the same form each time (Mono's file dialogs): a hidden one is new again.
+        _handled.RemoveWhere(Function(h) Not h.Visible)
         For Each f In Application.OpenForms.Cast(Of Form)().ToList()
             If f.Modal AndAlso f.Visible AndAlso Not _handled.Contains(f) Then
                 _handled.Add(f)
