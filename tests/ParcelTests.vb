@@ -4,17 +4,24 @@ Imports Forms_Definition.Forms_Definition
 ''' <summary>Issue 9: converting parcels to bays (J21).</summary>
 Public Class ParcelTests
 
-    ''' <summary>A plane natural surface z = 100 + 0.01x + 0.02y and a site of three rectangular parcels.</summary>
+    ''' <summary>A plane natural surface z = 100 + 0.01x + 0.02y (points every 5) and a site of three rectangular parcels.</summary>
     Private Function OpenParcels() As AcadDocument
+        Dim natural = String.Join(";", From x In Enumerable.Range(0, 21) From y In Enumerable.Range(0, 21) Select FormattableString.Invariant($"{5 * x},{5 * y},{100 + 0.05 * x + 0.1 * y:0.00}"))
         Dim doc = TestDrawing.Open(String.Join(vbLf, {
             "LAYER	name=0", "LINETYPE	name=Continuous", "TEXTSTYLE	name=Standard", "TABLESTYLE	name=Standard", "SURFACESTYLE	name=Standard",
             "SITE	handle=100	name=Lots	layer=0",
-            "TINSURFACE	handle=101	name=Natural	layer=0	description=N-	style=Standard	points=0,0,100;100,0,101;100,100,103;0,100,102",
+            "TINSURFACE	handle=101	name=Natural	layer=0	description=N-	style=Standard	points=" & natural,
             "PARCEL	name=Lot 1	layer=0	site=Lots	corners=10,10,0;40,10,0;40,30,0;10,30,0",
             "PARCEL	name=Lot 2	layer=0	site=Lots	corners=50,10,0;80,10,0;80,30,0;50,30,0",
             "PARCEL	name=Lot 3	layer=0	site=Lots	corners=10,50,0;30,50,0;30,90,0;10,90,0",
-            "POINTGROUP	handle=102	name=Labels	layer=0	points=",
+            "COGOPOINT	layer=0	number=1	x=25	y=20	z=0", "COGOPOINT	layer=0	number=2	x=20	y=70	z=0", "COGOPOINT	layer=0	number=3	x=90	y=90	z=0",
+            "POINTGROUP	handle=102	name=Labels	layer=0	points=1,2,3",
             "BLOCK	handle=103	name=ARROW	attdef=BAY"}))
+        ' The Default label style shows the design elevation.
+        Dim ls = IO.Path.Combine(Module1.Settings_Path, "Label_Styles.dat")
+        Dim ll = IO.File.ReadAllLines(ls)
+        ll(1) = """Display always"",""2"",""1"",""D="","""",""Design Elevation"",#TRUE#,255,128,0,""0"""
+        IO.File.WriteAllLines(ls, ll)
         Dim ba = IO.Path.Combine(Module1.Settings_Path, "Bay_Arrow_Styles.dat")
         Dim bl = IO.File.ReadAllLines(ba)
         bl(0) = """Default"",""ARROW"",""ARROW"",""ARROW"",""ARROW"""
@@ -22,6 +29,7 @@ Public Class ParcelTests
         ' One named set of alternate grades (name, then 19 grades) in the drawing's settings.
         Dim gs = IO.Path.Combine(Module1.Settings_Path, "Global_Settings.dat")
         Dim lines = IO.File.ReadAllLines(gs)
+        lines(0) = lines(0).Replace("4,4,50,", "4,4,2,") ' grid spacing 2 for the best-fit grade on these small bays
         lines(1) = """Std""" : lines(2) = """0.5""" : lines(3) = """1""" : lines(4) = """1.5"""
         IO.File.WriteAllLines(gs, lines)
         Return doc
@@ -54,7 +62,8 @@ Public Class ParcelTests
     ''' the higher end of its longest side (by hand: Lot 1 hinge 40.01,9.99 at 100.5999, low end
     ''' 9.99,9.99 at 100.2997, bearing 180, grade 0.3002/30.02 = 1 %, nearest alternate 1, slope
     ''' 1:100; Lot 3 hinge 30.01,90.01 at 102.1003, bearing 270, grade 2 %, alternate 1.5, 1:50);
-    ''' rows are removed, refreshed and overridden; the conversion makes graded bays in Lots_SL.
+    ''' rows are removed, refreshed and overridden; the conversion makes graded bays in Lots_SL, each
+    ''' with its "b-" surface, bay file, volumes, point-group labels and arrow.
     ''' </summary>
     <Test>
     Public Sub Parcels_become_graded_bays()
@@ -107,8 +116,21 @@ Public Class ParcelTests
                 Dim along = (pts(k) - pts(h)) * Math.Cos(bearing) + (pts(k + 1) - pts(h + 1)) * Math.Sin(bearing)
                 Assert.That(pts(k + 2), [Is].EqualTo(hz - grade * along).Within(0.002), b.Name & " vertex " & k \ 3)
             Next
+            ' The best-fit grade is the natural fall along the bearing: 1 % westwards, 2 % southwards (it replaces Pad 3's 1.5).
+            Assert.That(grade * 100, [Is].EqualTo({1, 1, 2}(i)), b.Name)
+            Assert.That(doc.Surfaces.Item(b.Name).Description, [Is].EqualTo("b-"))
         Next
+        ' Pad 3 (20.02 x 40.02) by hand from its hinge z H: design - natural = (H - 101.8002) - 0.01 x, zero at
+        ' x0 = 100 (H - 101.8002); fill = 40.02 * 0.005 (x0 - 9.99)^2, cut = 40.02 * 0.005 (30.01 - x0)^2
+        ' (H = 101.994: 17.64 and 22.61, cut/fill 1.28 inside 1.3 +- 0.05).
+        Dim txt = IO.File.ReadAllText(TestDrawing.SL(doc, "Pad 3.txt")).Split(","c)
+        Dim x0 = 100 * (CDbl(IO.File.ReadAllText(TestDrawing.SL(doc, "Pad 3.dat")).Split(","c)(2).Trim(""""c)) - 101.8002)
+        Assert.That(CDbl(txt(16)), [Is].EqualTo(40.02 * 0.005 * (30.01 - x0) ^ 2).Within(0.5).Percent, "cut")
+        Assert.That(CDbl(txt(17)), [Is].EqualTo(40.02 * 0.005 * (x0 - 9.99) ^ 2).Within(0.5).Percent, "fill")
+        Assert.That(CDbl(txt(16)) / CDbl(txt(17)), [Is].InRange(1.25, 1.35))
         Assert.That(doc.ModelSpace.Cast(Of Object).Count(Function(x) x.ObjectName = "AcDbBlockReference"), [Is].EqualTo(3), "bay arrows")
+        ' Labels at the group's points on a bay: (25,20) on B (1) at 100.4709 + 0.01 (25 - 9.99), (20,70) on Pad 3 at 101.994 - 0.02 (90.01 - 70).
+        Assert.That(doc.ModelSpace.Cast(Of Object).Where(Function(x) x.ObjectName = "AcDbMText").Select(Function(m) CStr(m.TextString)), [Is].EqualTo({"D=100.62", "D=101.59"}))
         Assert.That(Dialogs.Unanswered, [Is].Empty)
         f.CommandButton4.PerformClick()
         frm_Events.CommandButton4.PerformClick()
