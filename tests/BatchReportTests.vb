@@ -27,7 +27,7 @@ Public Class BatchReportTests
         Dialogs.Answer()
         For Each b In {"B1,200", "B2,350"}
             Dim f = b.Split(","c)
-            BayVolumesBehindCheck()
+            BehindCheck.BayVolumes()
             frm_Bay_Selection.CommandButton8.PerformClick()
             frm_Select_Object.Object_List.Text = f(0)
             frm_Select_Object.CommandButton5.PerformClick()
@@ -46,49 +46,12 @@ Public Class BatchReportTests
         Return doc
     End Function
 
-    ''' <summary>What BayVolumes runs behind its licence check, up to the bay manager.</summary>
-    Private Shared Sub BayVolumesBehindCheck()
-        Module1.Open_Settings_File()
-        Module1.Save_Settings_File()
-        Module1.Set_Paths_Registry()
-        Module1.Open_Label_Styles()
-        Module1.Open_Table_Styles()
-        Module1.Open_Bay_Arrow_Styles()
-        Module1.Open_Settings_File()
-        Module1.Open_Global_Settings()
-        Try
-            frm_Outputs.Open_Outputs_Form()
-        Catch ex As Exception
-        End Try
-        frm_Outputs.Load_Output_Form()
-        Module1.Check_NS()
-        If frm_Bay_Selection.IsDisposed Then frm_Bay_Selection = New Bay_Selection()
-        frm_Bay_Selection.Init_Bay_Selection()
-        Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Bay_Selection)
-    End Sub
-
     ''' <summary>
     ''' What BayOutputs runs behind its licence check, then on its Batch Report tab: grades 1 and 3
     ''' added, Add All bays, Include Best Fit (ticked by default), Output Report.
     ''' </summary>
     Private Shared Function RunBatch() As Batch_Report
-        Module1.Set_Paths_Registry()
-        Module1.Open_Global_Settings()
-        Module1.Open_Settings_File()
-        Module1.Save_Settings_File()
-        Module1.Open_Label_Styles()
-        Module1.Open_Table_Styles()
-        Module1.Open_Bay_Arrow_Styles()
-        Module1.Open_Settings_File()
-        Module1.Check_NS()
-        If frm_Outputs.IsDisposed Then frm_Outputs = New Outputs()
-        If frm_Grade_Feature_Line.IsDisposed Then frm_Grade_Feature_Line = New Grade_Feature_Line()
-        Try
-            frm_Outputs.Open_Outputs_Form()
-        Catch ex As Exception
-        End Try
-        frm_Outputs.Load_Output_Form()
-        Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Outputs)
+        BehindCheck.BayOutputs()
         Dim o = frm_Outputs
         o.TabControl1.SelectedTab = o.TabPage4
         o.Alternate_Grades_List.Items.Clear()

@@ -16,27 +16,6 @@ Public Class BayManagerTests
             "FEATURELINE	handle=105	name=B2	layer=0	site=Site 1	vertices=50,10,101;70,10,101;70,30,101;50,30,101;50,10,101"}.Concat(extra)))
     End Function
 
-    ''' <summary>What BayVolumes does after CheckLic(): the load chain, the outputs form, Check_NS, the bay manager.</summary>
-    Private Sub BayVolumesBehindCheck()
-        Module1.Open_Settings_File()
-        Module1.Save_Settings_File()
-        Module1.Set_Paths_Registry()
-        Module1.Open_Label_Styles()
-        Module1.Open_Table_Styles()
-        Module1.Open_Bay_Arrow_Styles()
-        Module1.Open_Settings_File()
-        Module1.Open_Global_Settings()
-        Try
-            frm_Outputs.Open_Outputs_Form()
-        Catch ex As Exception
-        End Try
-        frm_Outputs.Load_Output_Form()
-        Module1.Check_NS()
-        If frm_Bay_Selection.IsDisposed Then frm_Bay_Selection = New Bay_Selection()
-        frm_Bay_Selection.Init_Bay_Selection()
-        Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Bay_Selection)
-    End Sub
-
     ''' <summary>Raises a control event whose handler is private to its form (a mouse double-click).</summary>
     Private Shared Sub DoubleClick(form As Object, handler As String)
         form.GetType().GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {Nothing, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0)})
@@ -47,7 +26,7 @@ Public Class BayManagerTests
     Public Sub Bay_manager_lists_the_bays()
         OpenBays("TINSURFACE	handle=106	name=Pad	layer=0	description=design	style=Standard	points=80,80,102;95,80,102;95,95,102")
         Dialogs.Reset()
-        BayVolumesBehindCheck()
+        BehindCheck.BayVolumes()
         Assert.That(frm_Bay_Selection.Visible)
         Assert.That(frm_Bay_Selection.Bay_List.Items, [Is].EqualTo({"B1", "B2"}))
         Assert.That(Dialogs.Seen, [Is].Empty, "a natural surface is defined: no Define_NS prompt")
@@ -67,7 +46,7 @@ Public Class BayManagerTests
             "-", "-", "-", "-", "-", "-", "-", "-", "-", "60", "10", "True", "400", "-", "0", "0", "0", "0", "-", "-", "0", "0", "0", "0", "0",
             "130", "100", "C", "60", "20", "0", "0", "False"}.Select(Function(f) """" & f & """")) & vbCrLf)
         Dialogs.Reset()
-        BayVolumesBehindCheck()
+        BehindCheck.BayVolumes()
         frm_Bay_Selection.Bay_List.SelectedItem = "B2"
         DoubleClick(frm_Bay_Selection, "Bay_List_MouseDoubleClick")
         Dim g = frm_Grade_Feature_Line
@@ -90,7 +69,7 @@ Public Class BayManagerTests
         Assert.That(g.Feature_Line.Text, [Is].EqualTo("B2"))
 
         g.Hide()
-        BayVolumesBehindCheck()
+        BehindCheck.BayVolumes()
         CivilHost.Picks.Add("15,28")
         frm_Bay_Selection.CommandButton10.PerformClick()
         Assert.That(g.Visible And g.Feature_Line.Text = "B1")
@@ -109,7 +88,7 @@ Public Class BayManagerTests
     Public Sub A_pick_outside_every_bay_opens_nothing()
         Dim doc = OpenBays()
         frm_Grade_Feature_Line.Hide()
-        BayVolumesBehindCheck()
+        BehindCheck.BayVolumes()
         CivilHost.Picks.Add("90,90")
         frm_Bay_Selection.CommandButton10.PerformClick()
         Assert.That(frm_Grade_Feature_Line.Visible, [Is].False)
@@ -121,7 +100,7 @@ Public Class BayManagerTests
     <Test>
     Public Sub New_bay_from_a_feature_line()
         Dim doc = OpenBays("FEATURELINE	handle=106	name=B3	layer=0	site=Site 1	vertices=10,50,0;40,50,0;40,70,0;10,70,0;10,50,0")
-        BayVolumesBehindCheck()
+        BehindCheck.BayVolumes()
         frm_Bay_Selection.CommandButton8.PerformClick()
         Assert.That(frm_Select_Object.Object_List.Items, [Is].EqualTo({"B1", "B2", "B3"}))
         Assert.That(frm_Bay_Selection.IsDisposed)
@@ -144,7 +123,7 @@ Public Class BayManagerTests
         ' The grading form was closed (so disposed) before.
         frm_Grade_Feature_Line.Show()
         frm_Grade_Feature_Line.Close()
-        BayVolumesBehindCheck()
+        BehindCheck.BayVolumes()
         CivilHost.Picks.Add("85,85")
         frm_Bay_Selection.CommandButton9.PerformClick()
         Dim g = frm_Grade_Feature_Line

@@ -23,27 +23,6 @@ Public Class BaySurfacesTests
             "FEATURELINE	handle=10A	name=B4	layer=0	site=Site 2	vertices=10,60,103;30,60,103;30,80,103;10,80,103;10,60,103"}.Concat(extra)))
     End Function
 
-    ''' <summary>What BayVolumes does after CheckLic(): the load chain, the outputs form, Check_NS, the bay manager.</summary>
-    Private Sub BayVolumesBehindCheck()
-        Module1.Open_Settings_File()
-        Module1.Save_Settings_File()
-        Module1.Set_Paths_Registry()
-        Module1.Open_Label_Styles()
-        Module1.Open_Table_Styles()
-        Module1.Open_Bay_Arrow_Styles()
-        Module1.Open_Settings_File()
-        Module1.Open_Global_Settings()
-        Try
-            frm_Outputs.Open_Outputs_Form()
-        Catch ex As Exception
-        End Try
-        frm_Outputs.Load_Output_Form()
-        Module1.Check_NS()
-        If frm_Bay_Selection.IsDisposed Then frm_Bay_Selection = New Bay_Selection()
-        frm_Bay_Selection.Init_Bay_Selection()
-        Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Bay_Selection)
-    End Sub
-
     ''' <summary>The drawing as written back to its file, read again.</summary>
     Private Function WrittenBack(doc As AcadDocument) As AcadDocument
         Dim file = IO.Path.Combine(doc.Path, doc.Name)
@@ -59,7 +38,7 @@ Public Class BaySurfacesTests
     Public Sub Final_surface_pastes_the_listed_bays()
         Dim doc = OpenBays()
         Dialogs.Reset()
-        BayVolumesBehindCheck()
+        BehindCheck.BayVolumes()
         frm_Bay_Selection.CommandButton12.PerformClick()
         Dim f = frm_Create_Final_Surface
         Assert.That(f.Visible And Not frm_Bay_Selection.Visible)
@@ -88,7 +67,7 @@ Public Class BaySurfacesTests
     ''' <summary>The bays' files as the bay manager writes them: the first opened from the list, the others from the grading form's combo.</summary>
     Private Sub SaveBayFiles(ParamArray bays As String())
         frm_Grade_Feature_Line.Dispose() ' as closed by the user: the bay manager opens a new one
-        BayVolumesBehindCheck()
+        BehindCheck.BayVolumes()
         frm_Bay_Selection.Bay_List.SelectedItem = bays(0)
         frm_Bay_Selection.GetType().GetMethod("Bay_List_MouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm_Bay_Selection, {Nothing, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0)})
         For Each b In bays.Skip(1)
@@ -128,7 +107,7 @@ Public Class BaySurfacesTests
         Dialogs.Answer()
         SaveBayFiles("B1", "B2", "B3")
         Assert.That(Dialogs.Unanswered, [Is].Empty)
-        BayVolumesBehindCheck()
+        BehindCheck.BayVolumes()
         frm_Bay_Selection.Bay_List.SelectedItem = "B1"
         frm_Bay_Selection.CommandButton16.PerformClick()
         Dim d = frm_Delete_Bays
@@ -178,7 +157,7 @@ Public Class BaySurfacesTests
         Dialogs.Reset()
         Dialogs.Answer()
         GradeBays("B1", "B2", "B3")
-        BayVolumesBehindCheck()
+        BehindCheck.BayVolumes()
         CivilHost.Picks.Add("45,20")
         CivilHost.Picks.Add("65,20")
         Dialogs.Answer(Dialogs.Click("   Continue"), Dialogs.Type("2"))
@@ -210,7 +189,7 @@ Public Class BaySurfacesTests
         Dialogs.Reset()
         Dialogs.Answer()
         GradeBays("B2")
-        BayVolumesBehindCheck()
+        BehindCheck.BayVolumes()
         CivilHost.Picks.Add("45,20")
         CivilHost.Picks.Add("handle=300 at=80,20")
         Dialogs.Answer(Dialogs.Click("   Continue"))

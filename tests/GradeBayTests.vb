@@ -31,23 +31,7 @@ Public Class GradeBayTests
         Dim doc = Drawing(valley, pad)
         Dialogs.Reset()
         Dialogs.Answer()
-        Module1.Open_Settings_File()
-        Module1.Save_Settings_File()
-        Module1.Set_Paths_Registry()
-        Module1.Open_Label_Styles()
-        Module1.Open_Table_Styles()
-        Module1.Open_Bay_Arrow_Styles()
-        Module1.Open_Settings_File()
-        Module1.Open_Global_Settings()
-        Try
-            frm_Outputs.Open_Outputs_Form()
-        Catch ex As Exception
-        End Try
-        frm_Outputs.Load_Output_Form()
-        Module1.Check_NS()
-        If frm_Bay_Selection.IsDisposed Then frm_Bay_Selection = New Bay_Selection()
-        frm_Bay_Selection.Init_Bay_Selection()
-        Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Bay_Selection)
+        BehindCheck.BayVolumes()
         If pad <> "" Then
             CivilHost.Picks.Add("150,120")
             frm_Bay_Selection.CommandButton9.PerformClick()

@@ -23,33 +23,12 @@ Public Class OutputsLabelsTests
         "TINSURFACE" & vbTab & "handle=104" & vbTab & "name=B1" & vbTab & "layer=0" & vbTab & "description=b-" & vbTab & "style=Standard" & vbTab & "points=20,20,101;40,20,101;40,40,101;20,40,101",
         "TINSURFACE" & vbTab & "handle=105" & vbTab & "name=B2" & vbTab & "layer=0" & vbTab & "description=b-" & vbTab & "style=Standard" & vbTab & "points=60,60,102;80,60,102;80,80,102;60,80,102")
 
-    ''' <summary>BayOutputs from the first line after its CheckLic(), shown modeless.</summary>
-    Private Shared Sub BayOutputs()
-        Module1.Set_Paths_Registry()
-        Module1.Open_Global_Settings()
-        Module1.Open_Settings_File()
-        Module1.Save_Settings_File()
-        Module1.Open_Label_Styles()
-        Module1.Open_Table_Styles()
-        Module1.Open_Bay_Arrow_Styles()
-        Module1.Open_Settings_File()
-        Module1.Check_NS()
-        If frm_Outputs.IsDisposed Then frm_Outputs = New Outputs()
-        If frm_Grade_Feature_Line.IsDisposed Then frm_Grade_Feature_Line = New Grade_Feature_Line()
-        Try
-            frm_Outputs.Open_Outputs_Form()
-        Catch ex As Exception
-        End Try
-        frm_Outputs.Load_Output_Form()
-        Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Outputs)
-    End Sub
-
     <Test>
     Public Sub J22_Outputs_window_lists_come_back_after_Close()
         Dim doc = TestDrawing.Open(Drawing)
         Dialogs.Reset()
         Dialogs.Answer()
-        BayOutputs()
+        BehindCheck.BayOutputs()
         Dim f = frm_Outputs
         Assert.That(f.Bay_List.Items.Cast(Of Object).Select(Function(o) o.ToString()), [Is].EqualTo({"B1", "B2"}))
         Assert.That(f.Text_Style.Items.Cast(Of Object).Select(Function(o) o.ToString()), Does.Contain("Romans"))
@@ -65,7 +44,7 @@ Public Class OutputsLabelsTests
         Assert.That(dat(0), [Is].EqualTo("2"))
         Assert.That(dat(1), [Is].EqualTo("B1"))
         f.Label_Output.Items.Clear()
-        BayOutputs()
+        BehindCheck.BayOutputs()
         Assert.That(f.Label_Output.Items.Cast(Of ListViewItem).Select(Function(i) i.Text), [Is].EqualTo({"B1", "B2"}))
         Assert.That(f.TableOutput.Items.Count, [Is].EqualTo(2))
         Assert.That(f.BA_List.Items.Count, [Is].EqualTo(2))
@@ -80,7 +59,7 @@ Public Class OutputsLabelsTests
         Dim doc = TestDrawing.Open(Drawing)
         Dialogs.Reset()
         Dialogs.Answer()
-        BayOutputs()
+        BehindCheck.BayOutputs()
         Dim f = frm_Outputs
         f.TabControl1.SelectedTab = f.TabPage1
         f.TabControl2.SelectedTab = f.TabPage6
@@ -135,7 +114,7 @@ Public Class OutputsLabelsTests
         TestDrawing.Open(Drawing)
         Dialogs.Reset()
         Dialogs.Answer()
-        BayOutputs()
+        BehindCheck.BayOutputs()
         Dim f = frm_Outputs
         f.TabControl1.SelectedTab = f.TabPage1
         f.TabControl2.SelectedTab = f.TabPage6
@@ -173,10 +152,10 @@ Public Class OutputsLabelsTests
         Dim doc = TestDrawing.Open(Ground)
         Dialogs.Reset()
         Dialogs.Answer()
-        BayOutputs()
+        BehindCheck.BayOutputs()
         TestDrawing.Grade("B1", "100.6", "1", "40,20")
         TestDrawing.Grade("B2", "101.8", "2", "60,80")
-        BayOutputs()
+        BehindCheck.BayOutputs()
         Dim f = frm_Outputs
         GridStyle()
         f.Label_Style_List.Text = "Grid"
@@ -214,10 +193,10 @@ Public Class OutputsLabelsTests
         Dim doc = TestDrawing.Open(Ground)
         Dialogs.Reset()
         Dialogs.Answer()
-        BayOutputs()
+        BehindCheck.BayOutputs()
         TestDrawing.Grade("B1", "100.6", "1", "40,20")
         TestDrawing.Grade("B2", "101.8", "2", "60,80")
-        BayOutputs()
+        BehindCheck.BayOutputs()
         GridStyle()
         ' The default label style (Settings > Outputs) is the one these labels take.
         Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Settings)

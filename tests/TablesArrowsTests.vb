@@ -19,27 +19,6 @@ Public Class TablesArrowsTests
         "TINSURFACE" & vbTab & "name=B1" & vbTab & "description=B-1" & vbTab & "style=Standard" & vbTab & "points=10,10,10;30,10,10;30,30,10;10,30,10" & vbLf &
         "TINSURFACE" & vbTab & "name=B2" & vbTab & "description=B-2" & vbTab & "style=Standard" & vbTab & "points=50,10,10;70,10,10;70,30,10;50,30,10" & vbLf
 
-    ''' <summary>What BayOutputs runs after its licence check, without showing the form.</summary>
-    Private Shared Sub OpenOutputs()
-        Module1.Set_Paths_Registry()
-        Module1.Open_Global_Settings()
-        Module1.Open_Settings_File()
-        Module1.Save_Settings_File()
-        Module1.Open_Label_Styles()
-        Module1.Open_Table_Styles()
-        Module1.Open_Bay_Arrow_Styles()
-        Module1.Open_Settings_File()
-        Module1.Check_NS()
-        If FD.frm_Outputs.IsDisposed Then FD.frm_Outputs = New Outputs()
-        If FD.frm_Grade_Feature_Line.IsDisposed Then FD.frm_Grade_Feature_Line = New Grade_Feature_Line()
-        Try
-            FD.frm_Outputs.Open_Outputs_Form()
-        Catch ex As Exception
-        End Try
-        FD.frm_Outputs.Load_Output_Form()
-        FD.frm_Outputs.Show()
-    End Sub
-
     ''' <summary>Brings the button's tab pages to the front, as a user does, and clicks it.</summary>
     Private Shared Sub Click(b As Button)
         Dim c As Control = b
@@ -66,7 +45,7 @@ Public Class TablesArrowsTests
         Dim doc = TestDrawing.Open(Bays)
         Dialogs.Reset()
         Dialogs.Answer()
-        OpenOutputs()
+        BehindCheck.BayOutputs()
         Dim f = FD.frm_Outputs
         f.Table_List.Text = "Summary"
         f.Table_Title.Text = "Bay summary"
@@ -105,7 +84,7 @@ Public Class TablesArrowsTests
         Dim doc = TestDrawing.Open(Bays)
         Dialogs.Reset()
         Dialogs.Answer()
-        OpenOutputs()
+        BehindCheck.BayOutputs()
         Click(FD.frm_Outputs.Button11)              ' Flow Rate Settings
         Dim fr = FD.frm_FlowRate
         Assert.That(fr.Flow_Rate_List.Items.Cast(Of ListViewItem).Select(Function(r) r.Text & "=" & r.SubItems(1).Text), [Is].EqualTo({"B1=10", "B2=10"}))
@@ -128,7 +107,7 @@ Public Class TablesArrowsTests
         Dim doc = TestDrawing.Open(Bays)
         Dialogs.Reset()
         Dialogs.Answer()
-        OpenOutputs()
+        BehindCheck.BayOutputs()
         Dim f = FD.frm_Outputs
         Click(f.Button11)
         FD.frm_FlowRate.Flow_Rate_List.Items(1).Selected = True
@@ -167,7 +146,7 @@ Public Class TablesArrowsTests
             "FEATURELINE	handle=105	name=B2	layer=0	site=Site 1	vertices=50,10,101;70,10,101;70,30,101;50,30,101;50,10,101"}))
         Dialogs.Reset()
         Dialogs.Answer()
-        OpenOutputs()
+        BehindCheck.BayOutputs()
         TestDrawing.Grade("B1", "101.2", "1.5", "30,30")
         TestDrawing.Grade("B2", "101.2", "1.5", "70,10")
         Return doc
@@ -184,7 +163,7 @@ Public Class TablesArrowsTests
     <Test>
     Public Sub J27_bay_table_with_total_row_preview_and_override()
         Dim doc = OpenGraded()
-        OpenOutputs()
+        BehindCheck.BayOutputs()
         Dim f = FD.frm_Outputs
         f.Table_List.Text = "Volumes"
         f.Table_Title.Text = "Bay volumes"
@@ -221,7 +200,7 @@ Public Class TablesArrowsTests
     <Test>
     Public Sub J29_bay_arrows_from_a_new_style()
         Dim doc = OpenGraded()
-        OpenOutputs()
+        BehindCheck.BayOutputs()
         Dim f = FD.frm_Outputs
         f.Bay_Arrows_List.Text = "Slope"
         f.Block_List.Text = "ARROW"
