@@ -1,6 +1,6 @@
 ' Stand-in for AutoCAD's managed API (acmgd/accoremgd/acdbmgd): ApplicationServices, DatabaseServices,
 ' EditorInput and Runtime, with only the members the plug-in calls. AutoCAD itself is not rebuilt:
-' the documents are the in-memory drawings of CivilHost.Drawing.
+' the documents are in-memory drawings (AcadDocument) that CivilHost.DrawingFile reads.
 Imports System.Collections
 Imports System.Runtime.CompilerServices
 Imports System.Windows.Forms
