@@ -5,8 +5,8 @@ Imports Forms_Definition.Forms_Definition
 ''' the check, which the stand-in licence library never passes.
 ''' </summary>
 Public Module BehindCheck
-    ''' <summary>BayVolumes: the load chain, the outputs form, Check_NS, the bay manager shown modeless.</summary>
-    Public Sub BayVolumes()
+    ''' <summary>The load chain, in the order BayVolumes and BayParcelOffset run it.</summary>
+    Public Sub LoadChain()
         Module1.Open_Settings_File()
         Module1.Save_Settings_File()
         Module1.Set_Paths_Registry()
@@ -15,6 +15,11 @@ Public Module BehindCheck
         Module1.Open_Bay_Arrow_Styles()
         Module1.Open_Settings_File()
         Module1.Open_Global_Settings()
+    End Sub
+
+    ''' <summary>BayVolumes: the load chain, the outputs form, Check_NS, the bay manager shown modeless.</summary>
+    Public Sub BayVolumes()
+        LoadChain()
         Try
             frm_Outputs.Open_Outputs_Form()
         Catch ex As Exception
@@ -45,5 +50,16 @@ Public Module BehindCheck
         End Try
         frm_Outputs.Load_Output_Form()
         Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Outputs)
+    End Sub
+
+    ''' <summary>BayParcelOffset: the load chain, Check_NS, the parcel form initialised and shown modeless.</summary>
+    Public Sub BayParcelOffset()
+        LoadChain()
+        frm_Outputs.Load_Output_Form()
+        Module1.Check_NS()
+        If frm_Convert_Parcel_To_Bay.IsDisposed Then frm_Convert_Parcel_To_Bay = New Convert_Parcel_To_Bay()
+        If frm_Grade_Feature_Line.IsDisposed Then frm_Grade_Feature_Line = New Grade_Feature_Line()
+        frm_Convert_Parcel_To_Bay.Init()
+        Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Convert_Parcel_To_Bay)
     End Sub
 End Module

@@ -35,24 +35,6 @@ Public Class ParcelTests
         Return doc
     End Function
 
-    ''' <summary>What BayParcelOffset does after CheckLic().</summary>
-    Private Sub BayParcelOffsetBehindCheck()
-        Module1.Open_Settings_File()
-        Module1.Save_Settings_File()
-        Module1.Set_Paths_Registry()
-        Module1.Open_Label_Styles()
-        Module1.Open_Table_Styles()
-        Module1.Open_Bay_Arrow_Styles()
-        Module1.Open_Settings_File()
-        Module1.Open_Global_Settings()
-        frm_Outputs.Load_Output_Form()
-        Module1.Check_NS()
-        If frm_Convert_Parcel_To_Bay.IsDisposed Then frm_Convert_Parcel_To_Bay = New Convert_Parcel_To_Bay()
-        If frm_Grade_Feature_Line.IsDisposed Then frm_Grade_Feature_Line = New Grade_Feature_Line()
-        frm_Convert_Parcel_To_Bay.Init()
-        Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Convert_Parcel_To_Bay)
-    End Sub
-
     Private Shared Function Row(f As Convert_Parcel_To_Bay, i As Integer) As String()
         Return f.Parcel_List.Items(i).SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(c) c.Text).ToArray()
     End Function
@@ -71,7 +53,7 @@ Public Class ParcelTests
         Dialogs.Reset()
         Dialogs.Answer()
         Dim shapes = doc.ModelSpace.Count
-        BayParcelOffsetBehindCheck()
+        BehindCheck.BayParcelOffset()
         Dim f = frm_Convert_Parcel_To_Bay
         Assert.That({f.HP.Text, f.GAP.Text, f.Alt_Grades.Text, f.Base_Surface.Text, f.Site_List.Text, f.LPointGroup.Text}, [Is].EqualTo({"Highest Elevation", "Lowest Elevation", "Std", "Natural", "Lots", "Labels"}))
         Assert.That(Row(f, 0), [Is].EqualTo({"Lot 1", "600.00", "180.00", "1.000", "1", "100", "100.60", "100.30", "Default", "Default", "Y", "Y", "Lot 1", "1", "9.99", "9.99", "4", "40.01", "9.99"}))
@@ -141,7 +123,7 @@ Public Class ParcelTests
         Dim doc = OpenParcels()
         Dialogs.Reset()
         Dialogs.Answer()
-        BayParcelOffsetBehindCheck()
+        BehindCheck.BayParcelOffset()
         Dim f = frm_Convert_Parcel_To_Bay
         frm_Events.Event_Text.Text = ""
         f.Offset_Distance.Text = ""

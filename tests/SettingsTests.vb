@@ -17,18 +17,6 @@ Public Class SettingsTests
         Assert.That(Module1.Calc_Settings.CT, [Is].EqualTo(-0.07))
     End Sub
 
-    ''' <summary>The commands' load chain, in BayVolumes' order.</summary>
-    Private Shared Sub LoadChain()
-        Module1.Open_Settings_File()
-        Module1.Save_Settings_File()
-        Module1.Set_Paths_Registry()
-        Module1.Open_Label_Styles()
-        Module1.Open_Table_Styles()
-        Module1.Open_Bay_Arrow_Styles()
-        Module1.Open_Settings_File()
-        Module1.Open_Global_Settings()
-    End Sub
-
     ''' <summary>On the sample drawing the chain asks nothing, loads the shipped values and writes Global_Settings.dat back unchanged.</summary>
     <Test>
     Public Sub Load_chain_gives_shipped_values()
@@ -36,7 +24,7 @@ Public Class SettingsTests
         Dim file = IO.Path.Combine(Module1.Settings_Path, "Global_Settings.dat")
         Dim shipped = IO.File.ReadAllText(file)
         Dialogs.Reset()
-        LoadChain()
+        BehindCheck.LoadChain()
         Assert.That(Dialogs.Seen, [Is].Empty)
         Assert.That({Module1.Global_Settings.ESR, Module1.Global_Settings.GS, Module1.Global_Settings.Min_Grade}, [Is].EqualTo({4, 50, 0.1}))
         Assert.That({Module1.Global_Settings.BL_Style, Module1.Global_Settings.BA_Arrow, Module1.Global_Settings.BE_Style, Module1.Global_Settings.MaxMin_Block, Module1.Global_Settings.Cut_Block},
@@ -56,7 +44,7 @@ Public Class SettingsTests
         Dialogs.Reset()
         ' Once from the chain and once from Init_Settings, which Open_Global_Settings runs.
         Dialogs.Answer(Dialogs.Click("OK"), Dialogs.Click("OK"))
-        LoadChain()
+        BehindCheck.LoadChain()
         Assert.That(Dialogs.Seen.Count, [Is].EqualTo(2))
         Assert.That(Dialogs.Unanswered, [Is].Empty)
         Assert.That(Module1.Global_Settings.ESR, [Is].EqualTo(4))
