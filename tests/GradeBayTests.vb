@@ -7,13 +7,14 @@ Public Class GradeBayTests
 
     ''' <summary>
     ''' A plane natural surface NS, z = 10 + 0.02 x over 0..400 (points every 20), and a 200 x 200
-    ''' square feature line B1 from (100,100) to (300,300) on site S, made from the polyline before it.
+    ''' square feature line B1 from (100,100) to (300,300) on site S, made from the polyline before it
+    ''' (or the given ground and bay).
     ''' </summary>
-    Private Shared Function Drawing(Optional valley As Double = 0, Optional pad As String = "") As AcadDocument
+    Private Shared Function Drawing(Optional valley As Double = 0, Optional pad As String = "", Optional ground As Func(Of Double, Double, Double) = Nothing, Optional bay As String = "100,100,0;300,100,0;300,300,0;100,300,0") As AcadDocument
         Dim pts As New List(Of String)
         For x = 0 To 400 Step 20
             For y = 0 To 400 Step 20
-                pts.Add(x & "," & y & "," & (10 + 0.02 * x + valley * (y - 200) ^ 2).ToString(Globalization.CultureInfo.InvariantCulture))
+                pts.Add(x & "," & y & "," & If(ground Is Nothing, 10 + 0.02 * x + valley * (y - 200) ^ 2, ground(x, y)).ToString(Globalization.CultureInfo.InvariantCulture))
             Next
         Next
         Return TestDrawing.Open(String.Join(vbLf, {
@@ -22,13 +23,13 @@ Public Class GradeBayTests
             "LAYER" & vbTab & "name=GRID", "LAYER" & vbTab & "name=LBL",
             "TINSURFACE" & vbTab & "name=NS" & vbTab & "description=N-" & vbTab & "style=Standard" & vbTab & "points=" & String.Join(";", pts),
             "SITE" & vbTab & "name=S", "POINTGROUP" & vbTab & "name=_All Points",
-            "LWPOLYLINE" & vbTab & "layer=0" & vbTab & "closed=1" & vbTab & "vertices=100,100,0;300,100,0;300,300,0;100,300,0",
-            "FEATURELINE" & vbTab & "name=B1" & vbTab & "site=S" & vbTab & "vertices=100,100,0;300,100,0;300,300,0;100,300,0;100,100,0", pad}))
+            "LWPOLYLINE" & vbTab & "layer=0" & vbTab & "closed=1" & vbTab & "vertices=" & bay,
+            "FEATURELINE" & vbTab & "name=B1" & vbTab & "site=S" & vbTab & "vertices=" & bay & ";" & bay.Split(";"c)(0), pad}))
     End Function
 
     ''' <summary>What BayVolumes runs behind its licence check, then New Bay (Feature Line) B1 as a user creates it.</summary>
-    Private Shared Function OpenBay(Optional valley As Double = 0, Optional pad As String = "") As AcadDocument
-        Dim doc = Drawing(valley, pad)
+    Private Shared Function OpenBay(Optional valley As Double = 0, Optional pad As String = "", Optional ground As Func(Of Double, Double, Double) = Nothing, Optional bay As String = "100,100,0;300,100,0;300,300,0;100,300,0") As AcadDocument
+        Dim doc = Drawing(valley, pad, ground, bay)
         Dialogs.Reset()
         Dialogs.Answer()
         BehindCheck.BayVolumes()
@@ -92,8 +93,7 @@ Public Class GradeBayTests
 
     ''' <summary>
     ''' J13: a level pad at 14 typed on the form, with bay elevations switched on. Cut and fill by
-    ''' hand: 200 * integral over x = 200..300 of (0.02x - 4) = 20000 each way; 4 ha. The program's
-    ''' own triangle split (vertices on the zero level are lowered by 0.0001) leaves it within 0.2%.
+    ''' hand: 200 * integral over x = 200..300 of (0.02x - 4) = 20000 each way; 4 ha.
     ''' </summary>
     <Test>
     Public Sub Calculate_bay_volumes()
@@ -125,6 +125,27 @@ Public Class GradeBayTests
         g.CommandButton5.PerformClick()
         Assert.That(g.Visible, [Is].False)
         Assert.That(IO.File.ReadAllText(TestDrawing.SL(doc, "B1.dat")), Does.Contain("""" & cut & """"))
+    End Sub
+
+    ''' <summary>
+    ''' J13 on a sloping plane z = 50 + 0.04x + 0.02y: a level pad at 54.5 on 40..140 x 40..100. Its zero
+    ''' line 2x + y = 225 crosses triangles, through no vertex. By hand, fill = integral over y = 40..100
+    ''' of (2.9 - 0.02y)^2 / 0.08 = 625 (2.1^3 - 0.9^3) / 3 = 1777.5; cut = fill + 6000 * 0.5 = 4777.5.
+    ''' </summary>
+    <Test>
+    Public Sub Calculate_bay_volumes_on_a_slope()
+        OpenBay(ground:=Function(x, y) 50 + 0.04 * x + 0.02 * y, bay:="40,40,0;140,40,0;140,100,0;40,100,0")
+        Dim g = frm_Grade_Feature_Line
+        g.Hinge_Point_Z.Text = "54.5"
+        g.a_Grade.Text = "0"
+        CivilHost.Picks.Add("40.5,40.5")
+        g.CommandButton3.PerformClick()
+        CivilHost.Picks.Add("140,40")
+        g.CommandButton10.PerformClick()
+        g.CommandButton4.PerformClick()
+        Assert.That(CDbl(g.To_CUT.Text), [Is].EqualTo(4777.5).Within(0.5).Percent)
+        Assert.That(CDbl(g.To_FILL.Text), [Is].EqualTo(1777.5).Within(0.5).Percent)
+        g.Hide()
     End Sub
 
     ''' <summary>

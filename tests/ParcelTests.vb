@@ -111,8 +111,9 @@ Public Class ParcelTests
         Assert.That(CDbl(txt(17)), [Is].EqualTo(40.02 * 0.005 * (x0 - 9.99) ^ 2).Within(0.5).Percent, "fill")
         Assert.That(CDbl(txt(16)) / CDbl(txt(17)), [Is].InRange(1.25, 1.35))
         Assert.That(doc.ModelSpace.Cast(Of Object).Count(Function(x) x.ObjectName = "AcDbBlockReference"), [Is].EqualTo(3), "bay arrows")
-        ' Labels at the group's points on a bay: (25,20) on B (1) at 100.4709 + 0.01 (25 - 9.99), (20,70) on Pad 3 at 101.994 - 0.02 (90.01 - 70).
-        Assert.That(doc.ModelSpace.Cast(Of Object).Where(Function(x) x.ObjectName = "AcDbMText").Select(Function(m) CStr(m.TextString)), [Is].EqualTo({"D=100.62", "D=101.59"}))
+        ' Labels at the group's points on a bay: (25,20) on B (1) at 100.4868 + 0.01 (25 - 9.99) (hinge z H = 100.787: design - natural =
+        ' (H - 100.4001) - 0.02 y, zero at y0 = 19.35; cut 30.02 * 0.01 (30.01 - y0)^2 = 34.15, fill 26.27, 1.30), (20,70) on Pad 3 at 101.994 - 0.02 (90.01 - 70).
+        Assert.That(doc.ModelSpace.Cast(Of Object).Where(Function(x) x.ObjectName = "AcDbMText").Select(Function(m) CStr(m.TextString)), [Is].EqualTo({"D=100.64", "D=101.59"}))
         Assert.That(Dialogs.Unanswered, [Is].Empty)
         f.CommandButton4.PerformClick()
         frm_Events.CommandButton4.PerformClick()

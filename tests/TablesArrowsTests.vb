@@ -159,7 +159,7 @@ Public Class TablesArrowsTests
         Return CivilHost.DrawingFile.Read(file)
     End Function
 
-    ''' <summary>The cuts are those grading saved for the bays (SL/B1.txt 0, SL/B2.txt 8.89, from the calculation grid).</summary>
+    ''' <summary>The cuts are those grading saved for the bays (SL/B1.txt 0.51, SL/B2.txt 21.33).</summary>
     <Test>
     Public Sub J27_bay_table_with_total_row_preview_and_override()
         Dim doc = OpenGraded()
@@ -182,7 +182,7 @@ Public Class TablesArrowsTests
         Click(f.Button1)                            ' Insert Table
         Dim p = FD.frm_Table_Preview
         Assert.That(p.Visible)
-        Assert.That({p.DataGridView1.Item(0, 1).Value, p.DataGridView1.Item(1, 2).Value}, [Is].EqualTo({"B2m3", "8.9 m3"}))
+        Assert.That({p.DataGridView1.Item(0, 1).Value, p.DataGridView1.Item(1, 2).Value}, [Is].EqualTo({"B2m3", "21.8 m3"}))
         p.DataGridView1.ClearSelection()
         p.DataGridView1.Item(0, 0).Selected = True
         p.tValue.Text = "Bay 1"
@@ -193,7 +193,7 @@ Public Class TablesArrowsTests
         Dim t = WrittenBack(doc).ModelSpace.Cast(Of AcadObject).OfType(Of AcadTable).Single()
         Assert.That({t.Layer, t.StyleName, CStr(t.Rows), CStr(t.Columns)}, [Is].EqualTo({Module1.Global_Settings.Table_Layers, "Bays", "5", "3"}))
         Assert.That(Enumerable.Range(0, 5).Select(Function(r) String.Join("|", Enumerable.Range(0, 3).Select(Function(c) t.GetText(r, c)))),
-                    [Is].EqualTo({"Bay volumes||", "Bay|Cut|Grade", "Bay 1|0.0m3|1.5m3", "B2m3|8.9m3|1.5m3", "|8.9 m3|1.5 m3"}))
+                    [Is].EqualTo({"Bay volumes||", "Bay|Cut|Grade", "Bay 1|0.5m3|1.5m3", "B2m3|21.3m3|1.5m3", "|21.8 m3|1.5 m3"}))
         Assert.That(Dialogs.Unanswered, [Is].Empty)
     End Sub
 

@@ -476,14 +476,15 @@ Public Class VolumesByTriangles
     ''' inside one triangle.
     ''' </summary>
     Public Sub fixTriangles(ByVal value As Double)
-        For q = 1 To Triangle_Count2
+        For q = 0 To Triangle_Count
             Dim NewPoint As Boolean = splitTriangles(value, q)
-            If NewPoint = True Then splitTriangles(value, q)
+            If NewPoint = True Then splitTriangles(value, Triangle_Count)
         Next
     End Sub
     ''' <summary>
-    ''' Checks each of the three edges. Any edge that reaches value gets a new point at Z = value,
-    ''' the triangle is cut in two there, and the second part is appended at Triangle_Count.
+    ''' Checks each of the three edges. Any edge that crosses value gets a new point at Z = value,
+    ''' the triangle is cut in two there, and the second part is appended at Triangle_Count. It
+    ''' returns True when it cut, as the appended part may still cross value.
     ''' </summary>
     Public Function splitTriangles(ByVal value As Object, ByVal triangleNumber As Object) As Boolean
         Dim p1 As Double
@@ -493,8 +494,7 @@ Public Class VolumesByTriangles
 
         Dim Pa As Double = New_Triangles(triangleNumber).P1
         Dim Pb As Double = New_Triangles(triangleNumber).P2
-        ' Pa, Pb and Pc keep the corners as they were before this call. Added triangles are
-        ' therefore built from the original corners even after an earlier edge has replaced one.
+        ' Pa, Pb and Pc are read again before each cut, so added triangles use the current corners.
         Dim Pc As Double = New_Triangles(triangleNumber).P3
         For n As Integer = 1 To 3
             Select Case n
@@ -508,16 +508,14 @@ Public Class VolumesByTriangles
                     p1 = New_Triangles(triangleNumber).P3
                     p2 = New_Triangles(triangleNumber).P1
             End Select
-            ' The comparisons are strict, so an edge with an endpoint exactly at value is treated
-            ' as crossing it.
-            If (New_Points(p1).Z < value And New_Points(p2).Z < value) Or
-                        (New_Points(p1).Z > value And New_Points(p2).Z > value) Then
+            ' An edge with an endpoint exactly at value does not cross it, so points made on the
+            ' level are not cut again.
+            If (New_Points(p1).Z <= value And New_Points(p2).Z <= value) Or
+                        (New_Points(p1).Z >= value And New_Points(p2).Z >= value) Then
                 New_Triangles(triangleNumber).aEdited = False
             Else
-                ' A vertex lying exactly on the level is lowered by 0.0001, so afterwards it
-                ' counts as below the level, not on it.
-                If New_Points(p1).Z = value Then New_Points(p1).Z = New_Points(p1).Z - 0.0001
-                If New_Points(p2).Z = value Then New_Points(p2).Z = New_Points(p2).Z - 0.0001
+                Pa = New_Triangles(triangleNumber).P1 : Pb = New_Triangles(triangleNumber).P2 : Pc = New_Triangles(triangleNumber).P3
+                splitTriangles = True
                 interpolateHeightZT(p1, p2, value, xNew, yNew)
                 Point_Count = Point_Count + 1
                 New_Points(Point_Count).X = xNew
@@ -528,13 +526,13 @@ Public Class VolumesByTriangles
                 Select Case n
                     Case 1
                         ' The new point is on edge Pa-Pb. This triangle becomes Pa, new, Pc and
-                        ' the added one is Pa, Pb, new.
+                        ' the added one is new, Pb, Pc.
                         New_Triangles(triangleNumber).P2 = Point_Count
                         New_Triangles(triangleNumber).aEdited = True
                         Triangle_Count = Triangle_Count + 1
-                        New_Triangles(Triangle_Count).P1 = Pa
+                        New_Triangles(Triangle_Count).P1 = Point_Count
                         New_Triangles(Triangle_Count).P2 = Pb
-                        New_Triangles(Triangle_Count).P3 = Point_Count
+                        New_Triangles(Triangle_Count).P3 = Pc
                         New_Triangles(Triangle_Count).aEdited = True
                     Case 2
                         ' The new point is on edge Pb-Pc. The added triangle is Pc, Pa, new.
