@@ -23,11 +23,11 @@ Namespace Autodesk.AutoCAD.Interop
             End Get
         End Property
 
-        ''' <summary>AeccXUiLand.AeccApplication.* gives the Civil application; AutoCAD.AcCmColor.* a colour.</summary>
+        ''' <summary>AeccXUiLand.AeccApplication.13.3 (the version served) gives the Civil application; AutoCAD.AcCmColor.* a colour; others fail as the host's do.</summary>
         Public Function GetInterfaceObject(ProgID As String) As Object
-            If ProgID.StartsWith("AeccXUiLand.AeccApplication.", StringComparison.OrdinalIgnoreCase) Then Return New Autodesk.AECC.Interop.UiLand.AeccApplication(Me)
+            If ProgID.Equals("AeccXUiLand.AeccApplication.13.3", StringComparison.OrdinalIgnoreCase) Then Return New Autodesk.AECC.Interop.UiLand.AeccApplication(Me)
             If ProgID.StartsWith("AutoCAD.AcCmColor.", StringComparison.OrdinalIgnoreCase) Then Return New AcadAcCmColor
-            Throw New ArgumentException("Unknown ProgID: " & ProgID)
+            Throw New System.Runtime.InteropServices.COMException("Problem in loading application", -2147467259)
         End Function
 
         Public Sub ZoomCenter(Center As Object, Magnify As Double)

@@ -103,6 +103,8 @@ Public Class BatchReportTests
         frm_Outputs.CommandButton61.PerformClick()
         Assert.That(r.Visible And r.Batch_Output.Items.Count = 8)
         r.Hide()
+        frm_Outputs.BR_List.Items.Clear() : frm_Outputs.BR_Site_List.Text = "S" : frm_Outputs.CommandButton65.PerformClick() ' Add Site
+        Assert.That(frm_Outputs.BR_List.Items.Cast(Of ListViewItem).Select(Function(i) i.Text), [Is].EqualTo({"B1", "B2"}))
         frm_Outputs.Hide()
     End Sub
 
@@ -173,6 +175,21 @@ Public Class BatchReportTests
         r.Batch_Output.Items(8).Selected = True
         r.Button4.PerformClick()
         Assert.That(r.Batch_Output.Items.Count, [Is].EqualTo(8))
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
+        r.Hide()
+        frm_Outputs.Hide()
+    End Sub
+
+    ''' <summary>J31 Add (New_Entry): the added row keeps its ABS figure (cut + fill) in column 12, as the other rows do.</summary>
+    <Test>
+    Public Sub An_added_entry_keeps_its_ABS()
+        GradedBays()
+        Dim r = RunBatch()
+        r.Button1.PerformClick()
+        frm_NewEntry.Bay_List.Text = "B2"
+        frm_NewEntry.a_Grade.Text = "1.5"
+        frm_NewEntry.CommandButton5.PerformClick()
+        Assert.That(Num(Row(r, 8)(12)), [Is].EqualTo(Num(Row(r, 8)(6)) + Num(Row(r, 8)(7))).Within(0.01).Percent, "cut + fill")
         Assert.That(Dialogs.Unanswered, [Is].Empty)
         r.Hide()
         frm_Outputs.Hide()

@@ -117,6 +117,28 @@ Public Class ParcelTests
         f.CommandButton4.PerformClick()
         frm_Events.CommandButton4.PerformClick()
     End Sub
+    ''' <summary>A row overridden to best fit off after one with best fit on: its hinge Z stays the ground's at its hinge (Lot 2: 80.01,9.99 at 100.9999).</summary>
+    <Test>
+    Public Sub A_row_without_best_fit_keeps_the_ground_hinge()
+        Dim doc = OpenParcels()
+        Dialogs.Reset()
+        Dialogs.Answer()
+        BehindCheck.BayParcelOffset()
+        Dim f = frm_Convert_Parcel_To_Bay
+        f.Parcel_List.Items(1).Selected = True
+        f.Button5.PerformClick()
+        Dim e = frm_Edit_Parcel_Entry
+        Dialogs.FindAll(Of RadioButton)(e).First(Function(c) c.Name = "Best_Fit_Set").Checked = True
+        Dialogs.FindAll(Of CheckBox)(e).First(Function(c) c.Name = "Best_Fit").Checked = False
+        e.CommandButton5.PerformClick()
+        Assert.That(Row(f, 1)(11), [Is].EqualTo("N"))
+        f.CommandButton5.PerformClick()
+        Dim dat = IO.File.ReadAllText(TestDrawing.SL(doc, Row(f, 1)(0) & ".dat")).Split(","c)
+        Assert.That(CDbl(dat(2).Trim(""""c)), [Is].EqualTo(101.0).Within(0.0005))
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
+        f.CommandButton4.PerformClick()
+        frm_Events.CommandButton4.PerformClick()
+    End Sub
     ''' <summary>An empty Offset_Distance: CDbl fails before Parcel_To_Bay, the handler swallows it, nothing is made and the log shows only the start.</summary>
     <Test>
     Public Sub An_empty_offset_converts_nothing()

@@ -79,6 +79,29 @@ Public Class TablesArrowsTests
         Assert.That(Dialogs.Seen.Count, [Is].EqualTo(2))
     End Sub
 
+    ''' <summary>J26, J27 move down: the moved row is left the only one selected, so each click moves it on.</summary>
+    <Test>
+    Public Sub Move_down_twice_takes_a_row_two_down()
+        TestDrawing.Open(Bays)
+        Dialogs.Reset()
+        Dialogs.Answer()
+        BehindCheck.BayOutputs()
+        Dim f = FD.frm_Outputs
+        AddColumn(f, "Bay Name", "Bay", f.Extra_None)
+        AddColumn(f, "Total Cut (VOL)", "Cut", f.Extra_Total)
+        AddColumn(f, "Grade %", "Grade", f.Extra_Average)
+        f.Cols_List.Items(0).Selected = True
+        Click(f.CommandButton30) : Click(f.CommandButton30)
+        Assert.That(f.Cols_List.Items.Cast(Of ListViewItem).Select(Function(i) i.Text), [Is].EqualTo({"Total Cut (VOL)", "Grade %", "Bay Name"}))
+        f.TBBayList.Text = "B1" : Click(f.Button3)
+        f.TBBayList.Text = "B2" : Click(f.Button3)
+        f.TableOutput.Items(0).Selected = True
+        Click(f.Button5) : Click(f.Button5)
+        Assert.That(f.TableOutput.Items.Cast(Of ListViewItem).Select(Function(i) i.Text), [Is].EqualTo({"B2", "B1"}))
+        f.Hide()
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
+    End Sub
+
     <Test>
     Public Sub J28_flow_rates_apply_close_and_reopen()
         Dim doc = TestDrawing.Open(Bays)
@@ -214,6 +237,8 @@ Public Class TablesArrowsTests
                     """Slope"",""ARROW"",") AndAlso IO.File.ReadAllText(IO.Path.Combine(Module1.Settings_Path, "Bay_Arrow_Styles.dat")).Contains(
                     """GRADE"","""",""Grade %"",""%"",2" & vbCrLf & """BAY"",""Bay "",""Bay Name"","""",0"), "style saved")
         f.Bay_Arrow_List.Text = "Slope"
+        f.BA_Site_List.Text = "Site 1" : Click(f.CommandButton62)   ' Add Site lists its bays; Add keeps each once
+        Assert.That(f.BA_List.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & " " & i.SubItems(1).Text), [Is].EqualTo({"B1 Slope", "B2 Slope"}))
         f.BA_Bay_List.Text = "B1" : Click(f.CommandButton47)
         f.BA_Bay_List.Text = "B2" : Click(f.CommandButton47)
         Click(f.CommandButton49)                    ' Apply Bay Arrows

@@ -460,11 +460,11 @@ Partial Public Class Convert_Parcel_To_Bay
 
                             TempGen = frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Calc_Settings.CG_X, Calc_Settings.CG_Y, DUp, CShort("1"), Base_Surface.Text)
 
+                            cups = 0
                             Try
                                 If Parcel_List.Items.Item(n).SubItems.Item(11).Text = "Y" Then
 
                                     frm_Create_Edit_Bay.Build_Volume_Surface()
-                                    cups = 0
 
                                     ' Searches the bay's "_Volume" surface for a value within
                                     ' CF_Ratio plus or minus CF_Buffer. Each later pass runs only

@@ -166,8 +166,6 @@ Public Class New_Entry
             itmX.SubItems.Add("")
             itmX.SubItems.Add("")
 
-            frm_Batch_Report.Batch_Output.Items(frm_Batch_Report.Batch_Output.Items.Count - 1).SubItems(12).Text = frm_Grade_Feature_Line.a_Grade.Text & "%"
-
             frm_Batch_Report.Batch_Output.Items(frm_Batch_Report.Batch_Output.Items.Count - 1).SubItems(13).Text = "Added"
 
             frm_Grade_Feature_Line.a_Grade.Text = CStr(Grade)

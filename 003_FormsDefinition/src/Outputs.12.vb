@@ -120,9 +120,10 @@ Partial Public Class Outputs
             .Items.Item(.SelectedItems(0).Index + 1).SubItems(5).Text = tCondition
             .Items.Item(.SelectedItems(0).Index + 1).SubItems(6).Text = tFactor
 
-            ' This must stay last, because it changes the selection that every earlier line reads.
-            ' It leaves the moved entry selected, so repeated clicks keep moving it down.
+            ' These must stay last, because they change the selection that every earlier line reads.
+            ' They leave the moved entry alone selected, so repeated clicks keep moving it down.
             .Items.Item(.SelectedItems(0).Index + 1).Selected = True
+            .Items.Item(.SelectedItems(1).Index - 1).Selected = False
         End With
     End Sub
 
@@ -307,9 +308,9 @@ Partial Public Class Outputs
     Private Sub CommandButton62_Click(sender As Object, e As EventArgs) Handles CommandButton62.Click
         Dim aecc As AcadApplication = ThisDrawing.Application
         ' Returns Nothing on failure, which gives the message below instead of an exception.
-        Dim o As Object = aecc.GetInterfaceObject("AeccXUiLand.AeccApplication.10.3")
+        Dim o As Object = aecc.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3")
         If o Is Nothing Then
-            MsgBox("Error creating AeccXUiLand.AeccApplication.10.3, exit.")
+            MsgBox("Error creating AeccXUiLand.AeccApplication.13.3, exit.")
         Else
             Dim d As Object = o.ActiveDocument
             Dim db As Object = d.Database
@@ -352,9 +353,9 @@ Partial Public Class Outputs
 
     Private Sub CommandButton65_Click(sender As Object, e As EventArgs) Handles CommandButton65.Click
         Dim aecc As AcadApplication = ThisDrawing.Application
-        Dim o As Object = aecc.GetInterfaceObject("AeccXUiLand.AeccApplication.10.3")
+        Dim o As Object = aecc.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3")
         If o Is Nothing Then
-            MsgBox("Error creating AeccXUiLand.AeccApplication.10.3, exit.")
+            MsgBox("Error creating AeccXUiLand.AeccApplication.13.3, exit.")
         Else
             Dim d As Object = o.ActiveDocument
             Dim db As Object = d.Database
@@ -573,5 +574,6 @@ Partial Public Class Outputs
         TableOutput.Items.Item(TableOutput.SelectedItems(0).Index).Text = TableOutput.Items.Item(TableOutput.SelectedItems(0).Index + 1).Text
         TableOutput.Items.Item(TableOutput.SelectedItems(0).Index + 1).Text = T
         TableOutput.Items.Item(TableOutput.SelectedItems(0).Index + 1).Selected = True
+        TableOutput.Items.Item(TableOutput.SelectedItems(1).Index - 1).Selected = False
     End Sub
 End Class

@@ -162,13 +162,13 @@ Partial Class Settings
 		Try
 			' The ProgID names one specific release. Both a Nothing result and an exception end
 			' the fill with a message.
-			iaxapp = Acad.GetInterfaceObject("AeccXUiLand.AeccApplication.10.3")
+			iaxapp = Acad.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3")
 			If iaxapp Is Nothing Then
-				MsgBox("Error creating AeccXUiLand.AeccApplication.10.3, exit.")
+				MsgBox("Error creating AeccXUiLand.AeccApplication.13.3, exit.")
 				Exit Function
 			End If
 		Catch ex As Exception
-			MsgBox("Error creating AeccXUiLand.AeccApplication.10.3, exit. Message: " & ex.Message & " Inner: " & If(ex.InnerException IsNot Nothing, ex.InnerException.ToString, ""))
+			MsgBox("Error creating AeccXUiLand.AeccApplication.13.3, exit. Message: " & ex.Message & " Inner: " & If(ex.InnerException IsNot Nothing, ex.InnerException.ToString, ""))
 			Exit Function
 		End Try
 
