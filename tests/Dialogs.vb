@@ -25,6 +25,7 @@ Public Module Dialogs
         _answers.Clear()
         Unanswered.Clear()
         Seen.Clear()
+        _handled.Clear()
     End Sub
 
     ''' <summary>Clicks the button whose text (without the accelerator) is the one given.</summary>

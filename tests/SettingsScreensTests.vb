@@ -16,7 +16,7 @@ Public Class SettingsScreensTests
         Next
     End Sub
 
-    ''' <summary>J2: SITELEVELLERSTARTED, Setup Drawing, Yes: default blocks and styles come in, settings saved.</summary>
+    ''' <summary>J2: SITELEVELLERSTARTED, Setup Drawing, Yes: default blocks and styles come in, settings saved; a second Setup Drawing misses nothing.</summary>
     <Test>
     Public Sub J2_Setup_drawing_inserts_default_blocks()
         Dim doc = TestDrawing.Open(Tables)
@@ -37,6 +37,21 @@ Public Class SettingsScreensTests
         Assert.That(saved, Does.Contain("""No Display"",""No Display"",""No Display"""))
         Assert.That(Module1.Global_Settings.MaxMin_Block4, [Is].EqualTo("Bay_Elevation"))
         Assert.That(frm_Settings.Design_Surface_Styles.Items, Does.Contain("No Display"))
+        ' A second Setup Drawing finds everything and asks nothing.
+        Dialogs.Reset()
+        Dialogs.Answer(Sub(f) f.BeginInvoke(Sub()
+                                                Dialogs.FindButton(f, "Setup Drawing").PerformClick()
+                                                report = CType(f, GettingStarted).TextBox1.Text
+                                            End Sub))
+        Call New Module1.SL_Commands().SLGettingSTarted()
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
+        Assert.That(report, Does.Not.Contain("not found"))
+    End Sub
+
+    ''' <summary>J6: SITELEVELLEROPENTUTORIALS hands the tutorial folder to the system's folder opener.</summary>
+    <Test>
+    Public Sub J6_Open_tutorials()
+        Assert.DoesNotThrow(Sub() Call New Module1.SL_Commands().aTutorial())
     End Sub
 
     ''' <summary>J3: Check_NS finds no "N-" surface, Define_NS lists the untagged ones, Define tags the choice.</summary>

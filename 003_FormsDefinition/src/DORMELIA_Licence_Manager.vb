@@ -263,17 +263,17 @@ Public Class DORMELIA_Licence_Manager
 
     Private Sub PictureBox1_Click(sender As Object, e As EventArgs) Handles picDORMELIAWebsite.Click
         Dim Url As String = "http://www.vendor.example"
-        System.Diagnostics.Process.Start(Url)
+        System.Diagnostics.Process.Start("xdg-open", Url)
     End Sub
 
     Private Sub LinkLabel2_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
         Dim Url As String = "http://support.vendor.example/"
-        System.Diagnostics.Process.Start(Url)
+        System.Diagnostics.Process.Start("xdg-open", Url)
     End Sub
 
     Private Sub LinkLabel1_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         Dim Url As String = "http://www.vendor.example/downloads/licensing/Licensing_Installation_Guide.pdf"
-        System.Diagnostics.Process.Start(Url)
+        System.Diagnostics.Process.Start("xdg-open", Url)
     End Sub
 
 

@@ -32,13 +32,13 @@ Public Class LicenseSelectForm
     Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel1.LinkClicked
         ' Send the URL to the operating system.
         Dim uri As String = "http://www.vendor.example/downloads/licensing/Installation_Guide.pdf"
-        System.Diagnostics.Process.Start(uri)
+        System.Diagnostics.Process.Start("xdg-open", uri)
     End Sub
 
     Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
         ' Send the URL to the operating system.
         Dim uri As String = "http://support.vendor.example/"
-        System.Diagnostics.Process.Start(uri)
+        System.Diagnostics.Process.Start("xdg-open", uri)
     End Sub
 
     ''' <summary>

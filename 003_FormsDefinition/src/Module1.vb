@@ -1455,7 +1455,7 @@ Public Module Module1
                 Settings = System.IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "DORMELIA", "Site Leveller", "Tutorial Files")
 
             End If
-            Call System.Diagnostics.Process.Start(Settings)
+            Call System.Diagnostics.Process.Start("xdg-open", """" & Settings & """")
         End Sub
 
         <Autodesk.AutoCAD.Runtime.CommandMethod("SITELEVELLERVERSIONDETAILS")>

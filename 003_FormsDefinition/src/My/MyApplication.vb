@@ -109,7 +109,7 @@ Namespace My
             If SuppressNetworkLicCheck AndAlso _floatingLicense Is Nothing Then
                 Dim useFloating As Boolean = False
                 Try
-                    useFloating = XMLHelper.Read_XML_Value(LocalLicenseProvider._appDataPath & "\ConfigSettings.xml", "/userSettings/FloatingLicenseApp/UseFloatingLicense", "value")
+                    useFloating = XMLHelper.Read_XML_Value(LocalLicenseProvider._appDataPath & System.IO.Path.DirectorySeparatorChar & "ConfigSettings.xml", "/userSettings/FloatingLicenseApp/UseFloatingLicense", "value")
                 Catch ex As Exception
                 End Try
                 If useFloating Then Exit Sub
