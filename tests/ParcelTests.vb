@@ -118,6 +118,7 @@ Public Class ParcelTests
         f.CommandButton4.PerformClick()
         frm_Events.CommandButton4.PerformClick()
     End Sub
+
     ''' <summary>A row overridden to best fit off after one with best fit on: its hinge Z stays the ground's at its hinge (Lot 2: 80.01,9.99 at 100.9999).</summary>
     <Test>
     Public Sub A_row_without_best_fit_keeps_the_ground_hinge()
