@@ -44,19 +44,18 @@ public partial class Create_Edit_Bay : Form
             UD_TotalCut += point.Total_CUT_Volume;
             UD_TotalFILL += point.Total_FILL_Volume;
 
-            // Each bay total is the running sum plus the current point again, so after the loop it
-            // holds the full sum plus the last point's value. The UD_ locals hold the plain sums
-            // and feed the display below.
-            Module1.Bays[bay_index].Total_SC = UD_SC + point.Standard_Cut_Volume;
-            Module1.Bays[bay_index].Total_SF = UD_SF + point.Standard_Fill_Volume;
-            Module1.Bays[bay_index].Total_TC = UD_TC + point.Topsoil_Cut_Volume;
-            Module1.Bays[bay_index].Total_RT = UD_RT + point.Topsoil_Reinst_Volume;
-            Module1.Bays[bay_index].Total_NC = UD_NC + point.Natural_Cut_Volume;
-            Module1.Bays[bay_index].Total_STC = UD_STC + point.Straight_Cut_Volume;
-            Module1.Bays[bay_index].Total_TTC = UD_TTC + point.Topsoil_inCUT_Volume;
-            Module1.Bays[bay_index].Total_TTF = UD_TTF + point.Topsoil_inFILL_Volume;
-            Module1.Bays[bay_index].Total_Cut = UD_TotalCut + point.Total_CUT_Volume;
-            Module1.Bays[bay_index].Total_Fill = UD_TotalFILL + point.Total_FILL_Volume;
+            // Each bay total is the running sum, so after the loop it holds the full sum. The UD_
+            // locals hold the plain sums and feed the display below.
+            Module1.Bays[bay_index].Total_SC = UD_SC;
+            Module1.Bays[bay_index].Total_SF = UD_SF;
+            Module1.Bays[bay_index].Total_TC = UD_TC;
+            Module1.Bays[bay_index].Total_RT = UD_RT;
+            Module1.Bays[bay_index].Total_NC = UD_NC;
+            Module1.Bays[bay_index].Total_STC = UD_STC;
+            Module1.Bays[bay_index].Total_TTC = UD_TTC;
+            Module1.Bays[bay_index].Total_TTF = UD_TTF;
+            Module1.Bays[bay_index].Total_Cut = UD_TotalCut;
+            Module1.Bays[bay_index].Total_Fill = UD_TotalFILL;
             // These are read from the grading form on every pass, so they throw when a_Grade or
             // Import_Export is not numeric. That happens before the IsNumeric reset below, so the
             // reset cannot prevent it.
