@@ -95,6 +95,7 @@ public partial class Grade_Feature_Line : System.Windows.Forms.Form
         }
         catch (Exception ex)
         {
+            Interaction.MsgBox(ex.Message, MsgBoxStyle.Exclamation, null);
         }
     }
 
@@ -238,7 +239,7 @@ public partial class Grade_Feature_Line : System.Windows.Forms.Form
         double[] BoxPoints = new double[10];
         short FLPointsCount = 0;
         short WhichPoint = 0;
-        Autodesk.AutoCAD.Interop.Common.AcadLWPolyline OBJECT_FEA_LAND_FLIP_MODEL;
+        Autodesk.AutoCAD.Interop.Common.AcadLWPolyline OBJECT_FEA_LAND_FLIP_MODEL = null;
         object CheckPts;
         double[] TempArray = new double[3];
         var ed0 = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Editor;
@@ -297,7 +298,7 @@ public partial class Grade_Feature_Line : System.Windows.Forms.Form
                 }
 
                 WhichPoint = 0;
-                P = checked((short)(GetFLHP.PointsCount - 1));
+                P = checked((short)(FLPointsCount - 1));
                 for (I = 0; I <= P; I = checked((short)(I + 1)))
                 {
                     try
@@ -321,12 +322,17 @@ public partial class Grade_Feature_Line : System.Windows.Forms.Form
                     }
                 }
 
-                OBJECT_FEA_LAND_FLIP_MODEL.Delete();
                 No_Update.Text = Conversions.ToString(1);
-                Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(Forms_Definition.frm_Grade_Feature_Line);
+            }
+            catch (System.Runtime.InteropServices.COMException)
+            {
+                // The pick was cancelled.
             }
             finally
             {
+                if (OBJECT_FEA_LAND_FLIP_MODEL is not null)
+                    OBJECT_FEA_LAND_FLIP_MODEL.Delete();
+                Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(Forms_Definition.frm_Grade_Feature_Line);
                 if (withBlock is not null)
                     withBlock.Dispose();
             }
@@ -356,6 +362,9 @@ public partial class Grade_Feature_Line : System.Windows.Forms.Form
             DF1Y.Text = Conversions.ToString(NewLateBinding.LateIndexGet(intellipoint, new object[] { 1 }, null));
             DF2X.Text = Conversions.ToString(NewLateBinding.LateIndexGet(intellipoint1, new object[] { 0 }, null));
             DF2Y.Text = Conversions.ToString(NewLateBinding.LateIndexGet(intellipoint1, new object[] { 1 }, null));
+        }
+        catch (Exception ex)
+        {
         }
         finally
         {
