@@ -79,8 +79,8 @@ Partial Public Class Grade_Feature_Line
                 acSSet = Nothing
                 acSSet = setSelection("*FEATURE*")
                 ' If several feature lines share the name, the last one wins. If none match,
-                ' Point_Center stays Nothing, the indexing below throws, and the empty Catch
-                ' resumes at skiptitle1 without grading.
+                ' Point_Center stays Nothing, the indexing below throws, and the Catch shows why
+                ' and resumes at skiptitle1 without grading.
                 For count = 0 To acSSet.Count - 1
 
                     Obj = acSSet.Item(count)
@@ -150,7 +150,10 @@ Partial Public Class Grade_Feature_Line
                 temp1 = Grade_Bay(FL_Field, Hinge_PointF, GA_XF, GA_YF, Hinge_Point_Ch_ListCount, a_GradeF, Hinge_Point_ZF, Design_SurfaceF)
                 temp1 = Save_Grade_Form()
             End Using
+        Catch ex As System.Runtime.InteropServices.COMException
+            ' The pick was cancelled.
         Catch ex As System.Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
 skiptitle1:
 
@@ -273,7 +276,7 @@ skiptitle1:
             temp1 = Grade_Bay(FL_Field, Hinge_PointF, GA_XF, GA_YF, Hinge_Point_Ch_ListCount, a_GradeF, Hinge_Point_ZF, Design_SurfaceF)
             temp1 = Save_Grade_Form()
         Catch ex As System.Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
 
     End Sub
@@ -480,87 +483,89 @@ skiptitle1:
         Using EUI As EditorUserInteraction = ed.StartUserInteraction(frm_Grade_Feature_Line.Handle)
 
             Me.Hide()
+            Try
 
-            ' A square of side 2*Tolerance is built around the pick, and the fifth corner repeats
-            ' the first to close it. For example, tolerance 0.5 at (100, 200) spans 99.5 to 100.5
-            ' and 199.5 to 200.5.
-            Boundary = ThisDrawing.Utility.GetPoint(, "Select Hinge Point: ")
-            X = Boundary(0) - Tolerance
-            Y = Boundary(1) - Tolerance
-            coords(0) = X
-            coords(1) = Y
-            X = Boundary(0) - Tolerance
-            Y = Boundary(1) + Tolerance
-            coords(2) = X
-            coords(3) = Y
-            X = Boundary(0) + Tolerance
-            Y = Boundary(1) + Tolerance
-            coords(4) = X
-            coords(5) = Y
-            X = Boundary(0) + Tolerance
-            Y = Boundary(1) - Tolerance
-            coords(6) = X
-            coords(7) = Y
-            X = Boundary(0) - Tolerance
-            Y = Boundary(1) - Tolerance
-            coords(8) = X
-            coords(9) = Y
+                ' A square of side 2*Tolerance is built around the pick, and the fifth corner repeats
+                ' the first to close it. For example, tolerance 0.5 at (100, 200) spans 99.5 to 100.5
+                ' and 199.5 to 200.5.
+                Boundary = ThisDrawing.Utility.GetPoint(, "Select Hinge Point: ")
+                X = Boundary(0) - Tolerance
+                Y = Boundary(1) - Tolerance
+                coords(0) = X
+                coords(1) = Y
+                X = Boundary(0) - Tolerance
+                Y = Boundary(1) + Tolerance
+                coords(2) = X
+                coords(3) = Y
+                X = Boundary(0) + Tolerance
+                Y = Boundary(1) + Tolerance
+                coords(4) = X
+                coords(5) = Y
+                X = Boundary(0) + Tolerance
+                Y = Boundary(1) - Tolerance
+                coords(6) = X
+                coords(7) = Y
+                X = Boundary(0) - Tolerance
+                Y = Boundary(1) - Tolerance
+                coords(8) = X
+                coords(9) = Y
 
-            ' Add a lightweight polyline in ModelSpace
+                ' Add a lightweight polyline in ModelSpace
 
-            acadPLineObj = ThisDrawing.ModelSpace.AddLightWeightPolyline(coords)
+                acadPLineObj = ThisDrawing.ModelSpace.AddLightWeightPolyline(coords)
 
 
-            acSSet = Nothing
-            acSSet = setSelection("*FEATURE*")
-            For count = 0 To acSSet.Count - 1
+                acSSet = Nothing
+                acSSet = setSelection("*FEATURE*")
+                For count = 0 To acSSet.Count - 1
 
-                Obj = acSSet.Item(count)
-                Obj_Dname = Obj.ObjectName
+                    Obj = acSSet.Item(count)
+                    Obj_Dname = Obj.ObjectName
 
-                If Obj_Dname = "AeccDbFeatureLine" Then
+                    If Obj_Dname = "AeccDbFeatureLine" Then
 
-                    objFeatureLine = Obj
+                        objFeatureLine = Obj
 
-                    ' This matches against FL_Display, not Feature_Line. The loop after it needs a
-                    ' match, because objFeatureLine is read outside any Try.
-                    If objFeatureLine.DisplayName = FL_Display.Text Then
+                        ' This matches against FL_Display, not Feature_Line.
+                        If objFeatureLine.DisplayName = FL_Display.Text Then
 
-                        Point_Center = objFeatureLine.GetPoints(Autodesk.AECC.Interop.Land.AeccLandFeatureLinePointType.aeccLandFeatureLinePointAll)
+                            Point_Center = objFeatureLine.GetPoints(Autodesk.AECC.Interop.Land.AeccLandFeatureLinePointType.aeccLandFeatureLinePointAll)
 
-                        Num_of_Points = objFeatureLine.PointsCount
+                            Num_of_Points = objFeatureLine.PointsCount
+
+                        End If
 
                     End If
 
-                End If
+                Next
 
-            Next
+                cntr1 = 0
+                ' cntr counts vertices while cntr1 steps 3 through the flat point array.
+                ' Hinge_Point_Ch must list one item per vertex in the same order. If several vertices
+                ' fall inside, the last one is selected.
+                For cntr = 0 To Num_of_Points - 1
+                    Try
+                        grid_point(0) = Point_Center(cntr1)
+                        grid_point(1) = Point_Center(cntr1 + 1)
 
-            cntr1 = 0
-            ' cntr counts vertices while cntr1 steps 3 through the flat point array.
-            ' Hinge_Point_Ch must list one item per vertex in the same order. If several vertices
-            ' fall inside, the last one is selected.
-            For cntr = 0 To objFeatureLine.PointsCount - 1
-                Try
-                    grid_point(0) = Point_Center(cntr1)
-                    grid_point(1) = Point_Center(cntr1 + 1)
+                        If frm_Create_Edit_Bay.PtIsInsideLWP(grid_point, acadPLineObj) Then
+                            Hinge_Point_Ch.Text = Hinge_Point_Ch.Items.Item(cntr).ToString
+                            jHP.Text = cntr
+                        End If
 
-                    If frm_Create_Edit_Bay.PtIsInsideLWP(grid_point, acadPLineObj) Then
-                        Hinge_Point_Ch.Text = Hinge_Point_Ch.Items.Item(cntr).ToString
-                        jHP.Text = cntr
-                    End If
+                        cntr1 = cntr1 + 3
+                    Catch ex As System.Exception
 
-                    cntr1 = cntr1 + 3
-                Catch ex As System.Exception
+                    End Try
+                Next cntr
+                No_Update.Text = 1
+            Finally
+                ' The square is only a temporary test boundary and is removed after the check, also
+                ' when the pick is cancelled, and the form comes back.
+                If acadPLineObj IsNot Nothing Then acadPLineObj.Delete()
 
-                End Try
-            Next cntr
-            ' The square is only a temporary test boundary and is removed after the check.
-            acadPLineObj.Delete()
-
-            No_Update.Text = 1
-
-            acadApp.ShowModelessDialog(frm_Grade_Feature_Line)
+                acadApp.ShowModelessDialog(frm_Grade_Feature_Line)
+            End Try
         End Using
 
     End Sub
@@ -582,19 +587,22 @@ skiptitle1:
         Using EUI As EditorUserInteraction = ed.StartUserInteraction(frm_Grade_Feature_Line.Handle)
 
             Me.Hide()
+            ' Esc on either pick leaves the extents as they were; the form comes back below.
+            Try
+                Point1 = ThisDrawing.Utility.GetPoint(, "Select Bottom Left Surface Extent: ")
+                Point2 = ThisDrawing.Utility.GetPoint(, "Select Top Right Surface Extent: ")
 
-            Point1 = ThisDrawing.Utility.GetPoint(, "Select Bottom Left Surface Extent: ")
-            Point2 = ThisDrawing.Utility.GetPoint(, "Select Top Right Surface Extent: ")
+                ' Flag marking that user-picked extents are stored in DF1 and DF2.
+                Defined_BDY.Text = 1
 
-            ' Flag marking that user-picked extents are stored in DF1 and DF2.
-            Defined_BDY.Text = 1
+                DF1X.Text = Point1(0)
 
-            DF1X.Text = Point1(0)
+                DF1Y.Text = Point1(1)
 
-            DF1Y.Text = Point1(1)
-
-            DF2X.Text = Point2(0)
-            DF2Y.Text = Point2(1)
+                DF2X.Text = Point2(0)
+                DF2Y.Text = Point2(1)
+            Catch ex As System.Exception
+            End Try
         End Using
         ' The state is saved both before and after the form is re-shown.
         Save_Grade_Form()
