@@ -40,17 +40,17 @@ Partial Public Class Create_Edit_Bay
             Sum_FILL = Sum_FILL + Temp_Bay_Points(i).Total_FILL_Volume
 
 
-            Bays(bay_index).Total_SC = Total_SC + Temp_Bay_Points(i).Standard_Cut_Volume
-            Bays(bay_index).Total_SF = Total_SF + Temp_Bay_Points(i).Standard_Fill_Volume
-            Bays(bay_index).Total_TC = Total_TC + Temp_Bay_Points(i).Topsoil_Cut_Volume
-            Bays(bay_index).Total_RT = Total_RT + Temp_Bay_Points(i).Topsoil_Reinst_Volume
-            Bays(bay_index).Total_NC = Total_NC + Temp_Bay_Points(i).Natural_Cut_Volume
-            Bays(bay_index).Total_STC = Total_STC + Temp_Bay_Points(i).Straight_Cut_Volume
-            Bays(bay_index).Total_TTC = Total_TTC + Temp_Bay_Points(i).Topsoil_inCUT_Volume
-            Bays(bay_index).Total_TTF = Total_TTF + Temp_Bay_Points(i).Topsoil_inFILL_Volume
+            Bays(bay_index).Total_SC = Total_SC
+            Bays(bay_index).Total_SF = Total_SF
+            Bays(bay_index).Total_TC = Total_TC
+            Bays(bay_index).Total_RT = Total_RT
+            Bays(bay_index).Total_NC = Total_NC
+            Bays(bay_index).Total_STC = Total_STC
+            Bays(bay_index).Total_TTC = Total_TTC
+            Bays(bay_index).Total_TTF = Total_TTF
 
-            Bays(bay_index).Total_Cut = Sum_CUT + Temp_Bay_Points(i).Total_CUT_Volume
-            Bays(bay_index).Total_Fill = Sum_FILL + Temp_Bay_Points(i).Total_FILL_Volume
+            Bays(bay_index).Total_Cut = Sum_CUT
+            Bays(bay_index).Total_Fill = Sum_FILL
 
             Bays(bay_index).aGrade = CDbl(frm_Grade_Feature_Line.a_Grade.Text)
             Bays(bay_index).Natural_Surface = frm_Grade_Feature_Line.Natural_Surface.Text
