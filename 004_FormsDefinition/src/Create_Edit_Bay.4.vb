@@ -60,22 +60,22 @@ Partial Public Class Create_Edit_Bay
 
             ' Each per-point sum is on a different line, so a new volume field needs its own
             ' running total here and its own bay total below.
-            Bays(bay_index).Total_SC = SCT + Temp_Bay_Points(n).Standard_Cut_Volume
-            Bays(bay_index).Total_SF = SFT + Temp_Bay_Points(n).Standard_Fill_Volume
+            Bays(bay_index).Total_SC = SCT
+            Bays(bay_index).Total_SF = SFT
 
-            Bays(bay_index).Total_TC = TCT + Temp_Bay_Points(n).Topsoil_Cut_Volume
-            Bays(bay_index).Total_RT = TRT + Temp_Bay_Points(n).Topsoil_Reinst_Volume
+            Bays(bay_index).Total_TC = TCT
+            Bays(bay_index).Total_RT = TRT
 
-            Bays(bay_index).Total_NC = NCT + Temp_Bay_Points(n).Natural_Cut_Volume
+            Bays(bay_index).Total_NC = NCT
 
-            Bays(bay_index).Total_STC = STC + Temp_Bay_Points(n).Straight_Cut_Volume
+            Bays(bay_index).Total_STC = STC
 
-            Bays(bay_index).Total_TTC = TTC + Temp_Bay_Points(n).Topsoil_inCUT_Volume
-            Bays(bay_index).Total_TTF = TTF + Temp_Bay_Points(n).Topsoil_inFILL_Volume
+            Bays(bay_index).Total_TTC = TTC
+            Bays(bay_index).Total_TTF = TTF
 
 
-            Bays(bay_index).Total_Cut = CT + Temp_Bay_Points(n).Total_CUT_Volume
-            Bays(bay_index).Total_Fill = FT + Temp_Bay_Points(n).Total_FILL_Volume
+            Bays(bay_index).Total_Cut = CT
+            Bays(bay_index).Total_Fill = FT
 
             Bays(bay_index).aGrade = CDbl(frm_Grade_Feature_Line.a_Grade.Text)
             Bays(bay_index).Natural_Surface = frm_Grade_Feature_Line.Natural_Surface.Text
