@@ -244,6 +244,7 @@ Partial Public Class Grade_Feature_Line
 				sName = Save_Grade_Form()
 			End If
 		Catch eventExceptionName As System.Exception
+			MsgBox(eventExceptionName.Message, MsgBoxStyle.Exclamation)
 		End Try
 	End Sub
 
@@ -326,7 +327,10 @@ Partial Public Class Grade_Feature_Line
 					If Not Prompt0 Is Nothing Then Prompt0.Dispose()
 				End Try
 			End If
+		Catch eventExceptionName As System.Runtime.InteropServices.COMException
+			' The pick was cancelled.
 		Catch eventExceptionName As System.Exception
+			MsgBox(eventExceptionName.Message, MsgBoxStyle.Exclamation)
 		End Try
 		' This runs whether or not grading succeeded, and it shows the dialog again.
 		Calc_Button()
