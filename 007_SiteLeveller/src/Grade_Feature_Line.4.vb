@@ -163,91 +163,96 @@ Partial Public Class Grade_Feature_Line
         Using pStartUserInteraction As EditorUserInteraction = ed.StartUserInteraction(Forms_Definition.frm_Grade_Feature_Line.Handle)
             Me.Hide()
 
-            AcadPoint = ThisDrawing.Utility.GetPoint(, "Select Hinge Point: ")
+            Try
+                AcadPoint = ThisDrawing.Utility.GetPoint(, "Select Hinge Point: ")
 
-            '*******Create Polygon*************
+                '*******Create Polygon*************
 
-            BF_Point(0) = AcadPoint(0) - lngt 'X-
-            BF_Point(1) = AcadPoint(1) - lngt 'Y-
+                BF_Point(0) = AcadPoint(0) - lngt 'X-
+                BF_Point(1) = AcadPoint(1) - lngt 'Y-
 
-            ' Five corners are stored in ten values; the fifth repeats the first to close the
-            ' square. For example, a pick at (100, 200) with tolerance 0.5 starts at (99.5,
-            ' 199.5).
-            tmpVertices(0) = BF_Point(0)
-            tmpVertices(1) = BF_Point(1)
+                ' Five corners are stored in ten values; the fifth repeats the first to close the
+                ' square. For example, a pick at (100, 200) with tolerance 0.5 starts at (99.5,
+                ' 199.5).
+                tmpVertices(0) = BF_Point(0)
+                tmpVertices(1) = BF_Point(1)
 
-            BF_Point(0) = AcadPoint(0) - lngt 'X-
-            BF_Point(1) = AcadPoint(1) + lngt 'Y+
+                BF_Point(0) = AcadPoint(0) - lngt 'X-
+                BF_Point(1) = AcadPoint(1) + lngt 'Y+
 
-            tmpVertices(2) = BF_Point(0)
-            tmpVertices(3) = BF_Point(1)
+                tmpVertices(2) = BF_Point(0)
+                tmpVertices(3) = BF_Point(1)
 
-            BF_Point(0) = AcadPoint(0) + lngt 'X+
-            BF_Point(1) = AcadPoint(1) + lngt 'Y+
+                BF_Point(0) = AcadPoint(0) + lngt 'X+
+                BF_Point(1) = AcadPoint(1) + lngt 'Y+
 
-            tmpVertices(4) = BF_Point(0)
-            tmpVertices(5) = BF_Point(1)
+                tmpVertices(4) = BF_Point(0)
+                tmpVertices(5) = BF_Point(1)
 
-            BF_Point(0) = AcadPoint(0) + lngt 'X+
-            BF_Point(1) = AcadPoint(1) - lngt 'Y-
+                BF_Point(0) = AcadPoint(0) + lngt 'X+
+                BF_Point(1) = AcadPoint(1) - lngt 'Y-
 
-            tmpVertices(6) = BF_Point(0)
-            tmpVertices(7) = BF_Point(1)
+                tmpVertices(6) = BF_Point(0)
+                tmpVertices(7) = BF_Point(1)
 
-            BF_Point(0) = AcadPoint(0) - lngt 'X-
-            BF_Point(1) = AcadPoint(1) - lngt 'Y-
+                BF_Point(0) = AcadPoint(0) - lngt 'X-
+                BF_Point(1) = AcadPoint(1) - lngt 'Y-
 
-            tmpVertices(8) = BF_Point(0)
-            tmpVertices(9) = BF_Point(1)
+                tmpVertices(8) = BF_Point(0)
+                tmpVertices(9) = BF_Point(1)
 
-            NewFLine = ThisDrawing.ModelSpace.AddLightWeightPolyline(tmpVertices)
-            '*******************************************
+                NewFLine = ThisDrawing.ModelSpace.AddLightWeightPolyline(tmpVertices)
+                '*******************************************
 
-            Dim objFL As AeccLandFeatureLine
-            Dim selectionSet As AcadSelectionSet
-            Dim obj As Object
-            Dim objCollection As Object = Nothing
+                Dim objFL As AeccLandFeatureLine
+                Dim selectionSet As AcadSelectionSet
+                Dim obj As Object
+                Dim objCollection As Object = Nothing
 
-            selectionSet = SetSelection("*FEATURE*")
+                selectionSet = SetSelection("*FEATURE*")
 
-            ' When several feature lines share the display name, the points come from the last
-            ' match.
-            For Small_Item = 0 To selectionSet.Count - 1
-                obj = selectionSet.Item(Small_Item)
-                tempType = obj.ObjectName
+                ' When several feature lines share the display name, the points come from the last
+                ' match.
+                For Small_Item = 0 To selectionSet.Count - 1
+                    obj = selectionSet.Item(Small_Item)
+                    tempType = obj.ObjectName
 
-                If tempType = "AeccDbFeatureLine" Then
-                    objFL = obj
-                    If objFL.DisplayName = FL_Display.Text Then
-                        objCollection = objFL.GetPoints(AeccLandFeatureLinePointType.aeccLandFeatureLinePointAll)
-                        PIPointcount = objFL.PointsCount
+                    If tempType = "AeccDbFeatureLine" Then
+                        objFL = obj
+                        If objFL.DisplayName = FL_Display.Text Then
+                            objCollection = objFL.GetPoints(AeccLandFeatureLinePointType.aeccLandFeatureLinePointAll)
+                            PIPointcount = objFL.PointsCount
+                        End If
                     End If
-                End If
-            Next
+                Next
 
-            counter = 0
+                counter = 0
 
-            ' GetPoints gives a flat X, Y, Z list, so counter steps by 3 per vertex and only X and
-            ' Y are tested. If several vertices fall in the square, the last one wins.
-            For arr_Point = 0 To PIPointcount - 1
-                Try
-                    BF_Point(0) = objCollection(counter)
-                    BF_Point(1) = objCollection(counter + 1)
+                ' GetPoints gives a flat X, Y, Z list, so counter steps by 3 per vertex and only X and
+                ' Y are tested. If several vertices fall in the square, the last one wins.
+                For arr_Point = 0 To PIPointcount - 1
+                    Try
+                        BF_Point(0) = objCollection(counter)
+                        BF_Point(1) = objCollection(counter + 1)
 
-                    If Forms_Definition.frm_Create_Edit_Bay.PtIsInsideLWP(BF_Point, NewFLine) = True Then
-                        Hinge_Point_Ch.Text = Hinge_Point_Ch.Items(arr_Point).ToString
-                        jHP.Text = arr_Point
-                    End If
-                    counter = counter + 3
-                Catch ex As Exception
-                End Try
-            Next
+                        If Forms_Definition.frm_Create_Edit_Bay.PtIsInsideLWP(BF_Point, NewFLine) = True Then
+                            Hinge_Point_Ch.Text = Hinge_Point_Ch.Items(arr_Point).ToString
+                            jHP.Text = arr_Point
+                        End If
+                        counter = counter + 3
+                    Catch ex As Exception
+                    End Try
+                Next
 
-            ' The temporary square is removed so it does not remain in model space.
-            NewFLine.Delete()
-
-            No_Update.Text = 1
-            Application.ShowModelessDialog(Forms_Definition.frm_Grade_Feature_Line)
+                No_Update.Text = 1
+            Catch ex As System.Runtime.InteropServices.COMException
+                ' The pick was cancelled.
+            Finally
+                ' The temporary square is removed so it does not remain in model space, also when
+                ' something fails, and the form comes back.
+                If NewFLine IsNot Nothing Then NewFLine.Delete()
+                Application.ShowModelessDialog(Forms_Definition.frm_Grade_Feature_Line)
+            End Try
         End Using
 
     End Sub
@@ -269,14 +274,18 @@ Partial Public Class Grade_Feature_Line
         Using pStartUserInteraction As EditorUserInteraction = ed.StartUserInteraction(Forms_Definition.frm_Grade_Feature_Line.Handle)
 
             Me.Hide()
-            objSurfaceMin = ThisDrawing.Utility.GetPoint(, "Select Bottom Left Surface Extent: ")
-            objSurfaceMax = ThisDrawing.Utility.GetPoint(, "Select Top Right Surface Extent: ")
+            ' Esc on either pick leaves the extents as they were; the form comes back below.
+            Try
+                objSurfaceMin = ThisDrawing.Utility.GetPoint(, "Select Bottom Left Surface Extent: ")
+                objSurfaceMax = ThisDrawing.Utility.GetPoint(, "Select Top Right Surface Extent: ")
 
-            Defined_BDY.Text = "1"
-            DF1X.Text = objSurfaceMin(0)
-            DF1Y.Text = objSurfaceMin(1)
-            DF2X.Text = objSurfaceMax(0)
-            DF2Y.Text = objSurfaceMax(1)
+                Defined_BDY.Text = "1"
+                DF1X.Text = objSurfaceMin(0)
+                DF1Y.Text = objSurfaceMin(1)
+                DF2X.Text = objSurfaceMax(0)
+                DF2Y.Text = objSurfaceMax(1)
+            Catch ex As Exception
+            End Try
 
         End Using
 
