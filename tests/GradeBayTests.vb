@@ -64,6 +64,9 @@ Public Class GradeBayTests
         Dim doc = OpenBay()
         Dim g = frm_Grade_Feature_Line
         Assert.That(g.Visible, "grading form open")
+        CivilHost.Picks.Add("ESC")
+        g.CommandButton3.PerformClick()
+        Assert.That(g.Visible, "grading form back after a cancelled hinge pick")
         CivilHost.Picks.Add("300.5,100.5")
         g.CommandButton3.PerformClick()
         Assert.That(g.Hinge_Point_Ch.Text, [Is].EqualTo("200.000"))
@@ -88,6 +91,11 @@ Public Class GradeBayTests
         Assert.That(IO.File.ReadAllText(TestDrawing.SL(doc, "B1.dat")), Does.StartWith("""B1"",""200.000"",""16.000"",""-2.000"",""Set"""))
         ' Fill = 200 * integral over x = 100..300 of (22 - 0.02x) - (10 + 0.02x) = 160000.
         Assert.That(CDbl(g.To_FILL.Text), [Is].EqualTo(160000).Within(1))
+        ' A shorter feature line drawn after B1: the hinge is still looked for among all of B1's points.
+        doc.Sites.Item("S").FeatureLines.AddFromPolyline(doc.ModelSpace.AddLightWeightPolyline(New Double() {0, 0, 50, 0}).ObjectID, "Standard")
+        CivilHost.Picks.Add("100.5,300.5")
+        g.CommandButton3.PerformClick()
+        Assert.That(g.Hinge_Point_Ch.Text, [Is].EqualTo("600.000"))
         g.Hide()
     End Sub
 
@@ -303,6 +311,13 @@ Public Class GradeBayTests
         ' Falling 2.5% westwards from 16 at x = 300: 11 at x = 100.
         Assert.That(Z(g), [Is].EqualTo({11, 16, 16, 11, 11}).Within(0.01))
         Assert.That(CDbl(g.GA_X.Text), [Is].EqualTo(250).Within(0.001))
+        ' A blank grade: the bay is left as it was and the user is told why before "New bearing set.".
+        g.a_Grade.Text = ""
+        Dim shown = Dialogs.Seen.Count
+        Dialogs.Answer(Dialogs.Click("OK"), Dialogs.Click("OK"))
+        g.Button2.PerformClick()
+        Assert.That(Dialogs.Seen.Count - shown, [Is].EqualTo(2))
+        Assert.That(Z(g), [Is].EqualTo({11, 16, 16, 11, 11}).Within(0.01))
         Assert.That(Dialogs.Unanswered, [Is].Empty)
         g.Hide()
     End Sub

@@ -666,8 +666,7 @@ Partial Public Class Grade_Feature_Line
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
 
-        ' If setting the bearing fails, both the message and the recalculation are skipped without
-        ' notice.
+        ' aSet_Bearing tells the user itself when the grading fails.
         Try
             aSet_Bearing()
             MsgBox("New bearing set.", vbInformation)

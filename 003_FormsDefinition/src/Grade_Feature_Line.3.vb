@@ -559,9 +559,11 @@ skiptitle1:
                     End Try
                 Next cntr
                 No_Update.Text = 1
+            Catch ex As System.Runtime.InteropServices.COMException
+                ' The pick was cancelled.
             Finally
                 ' The square is only a temporary test boundary and is removed after the check, also
-                ' when the pick is cancelled, and the form comes back.
+                ' when something fails, and the form comes back.
                 If acadPLineObj IsNot Nothing Then acadPLineObj.Delete()
 
                 acadApp.ShowModelessDialog(frm_Grade_Feature_Line)
