@@ -174,16 +174,20 @@ Partial Public Class Grade_Feature_Line
         ed = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Editor
         Using sUserInteractionSE As EditorUserInteraction = ed.StartUserInteraction(frm_Grade_Feature_Line.Handle)
             ' The form is hidden while the user picks in the drawing and is shown again once the
-            ' interaction scope ends.
+            ' interaction scope ends, also when the pick is cancelled.
             Me.Hide()
 
-            Pick_Point = Me.ThisDrawing.Utility.GetPoint(System.Reflection.Missing.Value, "Select Point From Surface: ")
-            Pick_Elevation = Nat_Surface.FindElevationAtXY(Pick_Point(0), Pick_Point(1))
-            jElevation.Text = Pick_Elevation
-            ' jElevation keeps the unrounded elevation, while the hinge box shows it to 3
-            ' decimals.
-            Hinge_Point_Z.Text = FormatNumber(Pick_Elevation, 3)
-            No_Update.Text = 1
+            Try
+                Pick_Point = Me.ThisDrawing.Utility.GetPoint(System.Reflection.Missing.Value, "Select Point From Surface: ")
+                Pick_Elevation = Nat_Surface.FindElevationAtXY(Pick_Point(0), Pick_Point(1))
+                jElevation.Text = Pick_Elevation
+                ' jElevation keeps the unrounded elevation, while the hinge box shows it to 3
+                ' decimals.
+                Hinge_Point_Z.Text = FormatNumber(Pick_Elevation, 3)
+                No_Update.Text = 1
+            Catch ex As System.Runtime.InteropServices.COMException
+                ' The pick was cancelled: the elevation stays as it was.
+            End Try
         End Using
 
         Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Grade_Feature_Line)
