@@ -48,12 +48,18 @@ Partial Public Class Outputs
 
         Dim oPtVar As Object
         Dim Ed = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Editor
-        ' Hides the form while the point is picked. The form is shown again only at the end of
-        ' this method.
-        Using Ed.StartUserInteraction(frm_Outputs.Handle)
-            Me.Hide()
-            oPtVar = ThisDrawing.Utility.GetPoint(Type.Missing, "Pick a point to position table...")
-        End Using
+        ' Hides the form while the point is picked. The form is shown again at the end of this
+        ' method, or straight away when the pick is cancelled.
+        Try
+            Using Ed.StartUserInteraction(frm_Outputs.Handle)
+                Me.Hide()
+                oPtVar = ThisDrawing.Utility.GetPoint(Type.Missing, "Pick a point to position table...")
+            End Using
+        Catch ex As System.Runtime.InteropServices.COMException
+            ' No table is placed.
+            Me.Show()
+            Exit Sub
+        End Try
 
 
         ' The preview form may have been closed and disposed since the last run, so it is rebuilt
