@@ -628,6 +628,10 @@ Partial Public Class Bay_Selection
                     End If
                 Next
 
+            Catch ex As System.Runtime.InteropServices.COMException
+                ' The pick was cancelled: no bay is combined and the temporary surface goes.
+                tempsurf.Delete()
+                Exit Sub
             Finally
                 If Not edUt1 Is Nothing Then
                     edUt1.Dispose()
