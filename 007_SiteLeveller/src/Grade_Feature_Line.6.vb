@@ -235,20 +235,25 @@ Partial Class Grade_Feature_Line
         Dim ed As Editor = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Editor
 
         Dim vEnt As Object
-        ' The form is hidden during the pick and shown again modeless afterwards.
+        ' The form is hidden during the pick and shown again modeless afterwards, also when the
+        ' pick is cancelled.
         Using ed.StartUserInteraction(frm_Grade_Feature_Line.Handle)
             'hide the form so we can pick a point for STA
             Me.Hide()
 
-            vEnt = ThisDrawing.Utility.GetPoint(, "Select Point From Surface: ")
-            ' Only X and Y of the picked point are used. Elevation always comes from the natural
-            ' surface.
-            tempGrade = oSurface.FindElevationAtXY(vEnt(0), vEnt(1))
+            Try
+                vEnt = ThisDrawing.Utility.GetPoint(, "Select Point From Surface: ")
+                ' Only X and Y of the picked point are used. Elevation always comes from the natural
+                ' surface.
+                tempGrade = oSurface.FindElevationAtXY(vEnt(0), vEnt(1))
 
-            jElevation.Text = tempGrade
-            ' The text box gets 3 decimals, while jElevation keeps full precision.
-            Hinge_Point_Z.Text = FormatNumber(tempGrade, 3)
-            No_Update.Text = 1
+                jElevation.Text = tempGrade
+                ' The text box gets 3 decimals, while jElevation keeps full precision.
+                Hinge_Point_Z.Text = FormatNumber(tempGrade, 3)
+                No_Update.Text = 1
+            Catch ex As System.Runtime.InteropServices.COMException
+                ' The pick was cancelled: the elevation stays as it was.
+            End Try
         End Using
 
         Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Grade_Feature_Line)
