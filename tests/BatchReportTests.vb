@@ -1,7 +1,7 @@
 Imports Autodesk.AutoCAD.Interop
 Imports Forms_Definition.Forms_Definition
 
-''' <summary>Issue 12: the batch report over alternative grades (J30) and its review and apply (J31).</summary>
+''' <summary>The batch report over alternative grades and its review and apply.</summary>
 Public Class BatchReportTests
 
     ''' <summary>
@@ -72,7 +72,7 @@ Public Class BatchReportTests
     End Function
 
     ''' <summary>
-    ''' J30: a row for Current, Best Fit and each alternate grade of each bay, the bays put back
+    ''' A row for Current, Best Fit and each alternate grade of each bay, the bays put back
     ''' afterwards, View Report shows the report again. By hand, NS z = 10 + 0.02 x over x 100..200:
     ''' Current (14 at x = 200, rising 2 % westwards) is all fill, 2 m on average over 10,000 m2 =
     ''' 20,000; Best Fit is the NS plane's own 2 %; at 1 % with hinge Z h the design less NS runs from
@@ -109,7 +109,7 @@ Public Class BatchReportTests
     End Sub
 
     ''' <summary>
-    ''' J31: rows ticked by Bay_Select, the report saved to a .lev and opened equal, an entry added
+    ''' Rows ticked by Bay_Select, the report saved to a .lev and opened equal, an entry added
     ''' (New_Entry), the B1 1 % row applied to its bay (its volumes then match the bay calculated on
     ''' its own), the report exported '*'-delimited, a row deleted.
     ''' </summary>
@@ -180,7 +180,7 @@ Public Class BatchReportTests
         frm_Outputs.Hide()
     End Sub
 
-    ''' <summary>J31 Add (New_Entry): the added row keeps its ABS figure (cut + fill) in column 12, as the other rows do.</summary>
+    ''' <summary>Add (New_Entry): the added row keeps its ABS figure (cut + fill) in column 12, as the other rows do.</summary>
     <Test>
     Public Sub An_added_entry_keeps_its_ABS()
         GradedBays()

@@ -1,7 +1,7 @@
 Imports Autodesk.AutoCAD.Interop
 Imports Forms_Definition.Forms_Definition
 
-''' <summary>Issue 6: the bay manager (J8) and opening (J9) and creating (J10, J11) bays.</summary>
+''' <summary>The bay manager and opening and creating bays.</summary>
 Public Class BayManagerTests
 
     ''' <summary>A plane natural surface z = 100 + 0.01x + 0.02y and two square bays, B1 (10..30) and B2 (50..70).</summary>
@@ -21,7 +21,7 @@ Public Class BayManagerTests
         form.GetType().GetMethod(handler, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {Nothing, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0)})
     End Sub
 
-    ''' <summary>J8: BayVolumes lists the surfaces described B-/b- (not N-, not others) in the modeless manager.</summary>
+    ''' <summary>BayVolumes lists the surfaces described B-/b- (not N-, not others) in the modeless manager.</summary>
     <Test>
     Public Sub Bay_manager_lists_the_bays()
         OpenBays("TINSURFACE	handle=106	name=Pad	layer=0	description=design	style=Standard	points=80,80,102;95,80,102;95,95,102")
@@ -34,7 +34,7 @@ Public Class BayManagerTests
     End Sub
 
     ''' <summary>
-    ''' J9: a bay opens into Grade_Feature_Line from the list, from a pick, from the form's own combo
+    ''' A bay opens into Grade_Feature_Line from the list, from a pick, from the form's own combo
     ''' and pick, and from a batch report row; the zoom centres on the bay's stored centre.
     ''' </summary>
     <Test>
@@ -96,7 +96,7 @@ Public Class BayManagerTests
         Assert.That(IO.Directory.GetFiles(TestDrawing.SL(doc, ""), "B*.dat"), [Is].Empty)
     End Sub
 
-    ''' <summary>J10: a feature line picked in Select_Object becomes a bay: its file is written and the grading form opens on it.</summary>
+    ''' <summary>A feature line picked in Select_Object becomes a bay: its file is written and the grading form opens on it.</summary>
     <Test>
     Public Sub New_bay_from_a_feature_line()
         Dim doc = OpenBays("FEATURELINE	handle=106	name=B3	layer=0	site=Site 1	vertices=10,50,0;40,50,0;40,70,0;10,70,0;10,50,0")
@@ -116,7 +116,7 @@ Public Class BayManagerTests
         g.Hide()
     End Sub
 
-    ''' <summary>J11: every surface under the pick but the natural one is described "b-"; the grading form, even one closed before, opens in surface mode on it.</summary>
+    ''' <summary>Every surface under the pick but the natural one is described "b-"; the grading form, even one closed before, opens in surface mode on it.</summary>
     <Test>
     Public Sub New_bay_from_a_surface()
         Dim doc = OpenBays("TINSURFACE	handle=106	name=Pad	layer=0	description=design	style=Standard	points=80,80,102;95,80,102;95,95,102;80,95,102")

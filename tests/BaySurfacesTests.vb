@@ -1,7 +1,7 @@
 Imports Autodesk.AutoCAD.Interop
 Imports Forms_Definition.Forms_Definition
 
-''' <summary>Issue 8: final surface (J17), combine (J18), split (J19) and delete (J20) bays, from the bay manager.</summary>
+''' <summary>Final surface, combine, split and delete bays, from the bay manager.</summary>
 Public Class BaySurfacesTests
 
     ''' <summary>
@@ -31,7 +31,7 @@ Public Class BaySurfacesTests
     End Function
 
     ''' <summary>
-    ''' J17: Add Site lists Site 1's bays, Remove and Add put B1 back at the end; the built "Final"
+    ''' Add Site lists Site 1's bays, Remove and Add put B1 back at the end; the built "Final"
     ''' (f-, the final surface style) holds every listed bay, the later one winning where B2 and B3 overlap.
     ''' </summary>
     <Test>
@@ -76,7 +76,7 @@ Public Class BaySurfacesTests
         frm_Grade_Feature_Line.Hide()
     End Sub
 
-    ''' <summary>The bays graded as a user grades them (J12): natural surface chosen, grade direction picked north of the hinge.</summary>
+    ''' <summary>The bays graded as a user grades them: natural surface chosen, grade direction picked north of the hinge.</summary>
     Private Sub GradeBays(ParamArray bays As String())
         SaveBayFiles(bays(0))
         Dim g = frm_Grade_Feature_Line
@@ -91,7 +91,7 @@ Public Class BaySurfacesTests
     End Sub
 
     ''' <summary>
-    ''' J20: "Delete Selected Bay" answered No keeps B1, answered Yes removes its feature line, label,
+    ''' "Delete Selected Bay" answered No keeps B1, answered Yes removes its feature line, label,
     ''' blocks, MAX/MIN blocks, file and surface (B2's label stays); "Delete Bays in Site" then removes
     ''' B2, B3 and Site 1, and B4 in Site 2 stays.
     ''' </summary>
@@ -148,7 +148,7 @@ Public Class BaySurfacesTests
     End Sub
 
     ''' <summary>
-    ''' J18: Site 1, two bays, a pick in B2 and one in B3: their outline (40..70 x 10..30) becomes the
+    ''' Site 1, two bays, a pick in B2 and one in B3: their outline (40..70 x 10..30) becomes the
     ''' feature line B2 in Site 1; B3 with its file and the temporary SLTEMP go; B2 is loaded, calculated and shown.
     ''' </summary>
     <Test>
@@ -179,7 +179,7 @@ Public Class BaySurfacesTests
     End Sub
 
     ''' <summary>
-    ''' J19: B2 (40..60) split by a closed polyline over 50..80: the part inside keeps the name B2
+    ''' B2 (40..60) split by a closed polyline over 50..80: the part inside keeps the name B2
     ''' (50..60), the rest becomes B2a (40..50.01, the hide boundary lying 0.01 inside the polyline);
     ''' both are graded and calculated.
     ''' </summary>

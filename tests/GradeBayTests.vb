@@ -2,7 +2,7 @@ Imports Autodesk.AutoCAD.Interop
 Imports Autodesk.AECC.Interop.Land
 Imports Forms_Definition.Forms_Definition
 
-''' <summary>Issue 7: grading a bay, its volumes, best fit and trial elevation (J12-J15).</summary>
+''' <summary>Grading a bay, its volumes, best fit and trial elevation.</summary>
 Public Class GradeBayTests
 
     ''' <summary>
@@ -58,7 +58,7 @@ Public Class GradeBayTests
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(l, {EventArgs.Empty})
     End Sub
 
-    ''' <summary>J12: hinge, hinge elevation, grade and direction picked; the bay is graded (locks ticked, as the form opens).</summary>
+    ''' <summary>Hinge, hinge elevation, grade and direction picked; the bay is graded (locks ticked, as the form opens).</summary>
     <Test>
     Public Sub Grade_a_bay()
         Dim doc = OpenBay()
@@ -100,7 +100,7 @@ Public Class GradeBayTests
     End Sub
 
     ''' <summary>
-    ''' J13: a level pad at 14 typed on the form, with bay elevations switched on. Cut and fill by
+    ''' A level pad at 14 typed on the form, with bay elevations switched on. Cut and fill by
     ''' hand: 200 * integral over x = 200..300 of (0.02x - 4) = 20000 each way; 4 ha.
     ''' </summary>
     <Test>
@@ -136,7 +136,7 @@ Public Class GradeBayTests
     End Sub
 
     ''' <summary>
-    ''' J13 on a sloping plane z = 50 + 0.04x + 0.02y: a level pad at 54.5 on 40..140 x 40..100. Its zero
+    ''' On a sloping plane z = 50 + 0.04x + 0.02y: a level pad at 54.5 on 40..140 x 40..100. Its zero
     ''' line 2x + y = 225 crosses triangles, through no vertex. By hand, fill = integral over y = 40..100
     ''' of (2.9 - 0.02y)^2 / 0.08 = 625 (2.1^3 - 0.9^3) / 3 = 1777.5; cut = fill + 6000 * 0.5 = 4777.5.
     ''' </summary>
@@ -157,7 +157,7 @@ Public Class GradeBayTests
     End Sub
 
     ''' <summary>
-    ''' J13: labels, arrow, grid, cut/fill centroids, max/min, extra labels and bay text as Global_Settings
+    ''' Labels, arrow, grid, cut/fill centroids, max/min, extra labels and bay text as Global_Settings
     ''' asks, on the level pad at 14 (cut east of x = 200). Calc_Button looks up the outputs form's point
     ''' group, here the drawing's "_All Points".
     ''' </summary>
@@ -225,7 +225,7 @@ Public Class GradeBayTests
     End Sub
 
     ''' <summary>
-    ''' J14: with both locks off, the grade comes from the natural surface along the grade
+    ''' With both locks off, the grade comes from the natural surface along the grade
     ''' direction (2%) and the hinge elevation from the balance search, which leaves cut/fill
     ''' within CF_Ratio +- CF_Buffer; the labels copy into the fields.
     ''' </summary>
@@ -255,7 +255,7 @@ Public Class GradeBayTests
     End Sub
 
     ''' <summary>
-    ''' J14 surface mode: a level pad Pad at 12.5 over x = 100..300, y = 100..150. The balance grid (GS 50)
+    ''' Surface mode: a level pad Pad at 12.5 over x = 100..300, y = 100..150. The balance grid (GS 50)
     ''' samples cell corners x = 100, 150, 200 (the program's count leaves out the last, 250): natural
     ''' 12, 13, 14. Least cut + fill with cut/fill within aBalanced (15%) is at 13, cut = fill: +0.5.
     ''' </summary>
@@ -270,7 +270,7 @@ Public Class GradeBayTests
         g.Hide()
     End Sub
 
-    ''' <summary>J15: a trial elevation of 13.5 under the level pad at 14 exports (31250 + 20000 - 11250 - 20000) * 1.3.</summary>
+    ''' <summary>A trial elevation of 13.5 under the level pad at 14 exports (31250 + 20000 - 11250 - 20000) * 1.3.</summary>
     <Test>
     Public Sub Trial_elevation()
         Dim doc = OpenBay()

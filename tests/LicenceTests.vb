@@ -1,7 +1,7 @@
 Public Class LicenceTests
 
     ''' <summary>
-    ''' J1: a licensed command opens the licence manager, with no evaluation to continue; a serial
+    ''' A licensed command opens the licence manager, with no evaluation to continue; a serial
     ''' key, a licence server on this machine and Close each leave the command shut.
     ''' </summary>
     <Test>

@@ -2,7 +2,7 @@ Imports Autodesk.AutoCAD.Interop
 Imports Forms_Definition.Forms_Definition
 Imports Autodesk.AutoCAD.Interop.Common
 
-''' <summary>Issue 10: the Outputs window, label styles and labels (J22..J25).</summary>
+''' <summary>The Outputs window, label styles and labels.</summary>
 Public Class OutputsLabelsTests
 
     ' Natural ground: a plane z = 100 + 0.01 x + 0.02 y over 0..100; two bays B1 and B2 in Site 1, feature lines
@@ -24,7 +24,7 @@ Public Class OutputsLabelsTests
         "TINSURFACE" & vbTab & "handle=105" & vbTab & "name=B2" & vbTab & "layer=0" & vbTab & "description=b-" & vbTab & "style=Standard" & vbTab & "points=60,60,102;80,60,102;80,80,102;60,80,102")
 
     <Test>
-    Public Sub J22_Outputs_window_lists_come_back_after_Close()
+    Public Sub Outputs_window_lists_come_back_after_Close()
         Dim doc = TestDrawing.Open(Drawing)
         Dialogs.Reset()
         Dialogs.Answer()
@@ -55,7 +55,7 @@ Public Class OutputsLabelsTests
     End Sub
 
     <Test>
-    Public Sub J23_Label_style_saved_renamed_and_deleted()
+    Public Sub Label_style_saved_renamed_and_deleted()
         Dim doc = TestDrawing.Open(Drawing)
         Dialogs.Reset()
         Dialogs.Answer()
@@ -110,7 +110,7 @@ Public Class OutputsLabelsTests
 
     ''' <summary>A style saved with no name goes, unasked, into the first free slot, which stays unnamed and unlisted.</summary>
     <Test>
-    Public Sub J23_Style_saved_with_no_name_is_not_listed()
+    Public Sub Style_saved_with_no_name_is_not_listed()
         TestDrawing.Open(Drawing)
         Dialogs.Reset()
         Dialogs.Answer()
@@ -148,7 +148,7 @@ Public Class OutputsLabelsTests
     End Sub
 
     <Test>
-    Public Sub J24_Apply_labels_writes_grid_labels_from_the_bay_surfaces()
+    Public Sub Apply_labels_writes_grid_labels_from_the_bay_surfaces()
         Dim doc = TestDrawing.Open(Ground)
         Dialogs.Reset()
         Dialogs.Answer()
@@ -189,7 +189,7 @@ Public Class OutputsLabelsTests
     End Sub
 
     <Test>
-    Public Sub J25_Labels_at_picked_points()
+    Public Sub Labels_at_picked_points()
         Dim doc = TestDrawing.Open(Ground)
         Dialogs.Reset()
         Dialogs.Answer()

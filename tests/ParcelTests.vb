@@ -1,7 +1,7 @@
 Imports Autodesk.AutoCAD.Interop
 Imports Forms_Definition.Forms_Definition
 
-''' <summary>Issue 9: converting parcels to bays (J21).</summary>
+''' <summary>Converting parcels to bays.</summary>
 Public Class ParcelTests
 
     ''' <summary>A plane natural surface z = 100 + 0.01x + 0.02y (points every 5) and a site of three rectangular parcels.</summary>
@@ -40,7 +40,7 @@ Public Class ParcelTests
     End Function
 
     ''' <summary>
-    ''' J21: the form lists the choices and the site's parcels, each offset 0.01 outwards, hinge at
+    ''' The form lists the choices and the site's parcels, each offset 0.01 outwards, hinge at
     ''' the higher end of its longest side (by hand: Lot 1 hinge 40.01,9.99 at 100.5999, low end
     ''' 9.99,9.99 at 100.2997, bearing 180, grade 0.3002/30.02 = 1 %, nearest alternate 1, slope
     ''' 1:100; Lot 3 hinge 30.01,90.01 at 102.1003, bearing 270, grade 2 %, alternate 1.5, 1:50);

@@ -1,7 +1,7 @@
 Imports Autodesk.AutoCAD.Interop
 Imports Forms_Definition.Forms_Definition
 
-''' <summary>Issue 5: Getting Started, global settings, calculation settings, natural surface.</summary>
+''' <summary>Getting Started, global settings, calculation settings, natural surface.</summary>
 Public Class SettingsScreensTests
 
     Private Const Tables As String = "LAYER	name=0" & vbLf & "LAYER	name=BAYS" & vbLf & "LINETYPE	name=Continuous" & vbLf &
@@ -16,9 +16,9 @@ Public Class SettingsScreensTests
         Next
     End Sub
 
-    ''' <summary>J2: SITELEVELLERSTARTED, Setup Drawing, Yes: default blocks and styles come in, settings saved; a second Setup Drawing misses nothing.</summary>
+    ''' <summary>SITELEVELLERSTARTED, Setup Drawing, Yes: default blocks and styles come in, settings saved; a second Setup Drawing misses nothing.</summary>
     <Test>
-    Public Sub J2_Setup_drawing_inserts_default_blocks()
+    Public Sub Setup_drawing_inserts_default_blocks()
         Dim doc = TestDrawing.Open(Tables)
         InstallBlocks()
         Dialogs.Reset()
@@ -48,15 +48,15 @@ Public Class SettingsScreensTests
         Assert.That(report, Does.Not.Contain("not found"))
     End Sub
 
-    ''' <summary>J6: SITELEVELLEROPENTUTORIALS hands the tutorial folder to the system's folder opener.</summary>
+    ''' <summary>SITELEVELLEROPENTUTORIALS hands the tutorial folder to the system's folder opener.</summary>
     <Test>
-    Public Sub J6_Open_tutorials()
+    Public Sub Open_tutorials()
         Assert.DoesNotThrow(Sub() Call New Module1.SL_Commands().aTutorial())
     End Sub
 
-    ''' <summary>J3: Check_NS finds no "N-" surface, Define_NS lists the untagged ones, Define tags the choice.</summary>
+    ''' <summary>Check_NS finds no "N-" surface, Define_NS lists the untagged ones, Define tags the choice.</summary>
     <Test>
-    Public Sub J3_Define_natural_surface()
+    Public Sub Define_natural_surface()
         Dim doc = TestDrawing.Open(Tables &
             "TINSURFACE	name=EG	layer=0	description=Existing	style=Standard	points=0,0,10;50,0,11;50,50,12" & vbLf &
             "TINSURFACE	name=B1	layer=0	description=B-	style=Standard	points=0,0,10;50,0,10;50,50,10" & vbLf)
@@ -73,9 +73,9 @@ Public Class SettingsScreensTests
         Assert.That(doc.Surfaces.Item("B1").Description, [Is].EqualTo("B-"))
     End Sub
 
-    ''' <summary>J4: BaySettings (after its licence check) shows the drawing's lists; grade lists and Close write Global_Settings.dat.</summary>
+    ''' <summary>BaySettings (after its licence check) shows the drawing's lists; grade lists and Close write Global_Settings.dat.</summary>
     <Test>
-    Public Sub J4_Global_settings_edit_and_close()
+    Public Sub Global_settings_edit_and_close()
         TestDrawing.Open(Tables)
         Dialogs.Reset()
         Module1.Open_Settings_File()
@@ -115,9 +115,9 @@ Public Class SettingsScreensTests
         Assert.That(Module1.Global_Settings.DG_Layer, [Is].EqualTo("BAYS"))
     End Sub
 
-    ''' <summary>J5: Calculation Settings from the bay form's button shows Calc_Settings.dat; Close writes the edits back.</summary>
+    ''' <summary>Calculation Settings from the bay form's button shows Calc_Settings.dat; Close writes the edits back.</summary>
     <Test>
-    Public Sub J5_Calculation_settings_edit_and_close()
+    Public Sub Calculation_settings_edit_and_close()
         Dim doc = TestDrawing.Open(Tables)
         Dialogs.Reset()
         Module1.Open_Settings_File()
@@ -140,9 +140,9 @@ Public Class SettingsScreensTests
         Assert.That(Dialogs.Unanswered, [Is].Empty)
     End Sub
 
-    ''' <summary>J5: an empty field takes the code's path: CDbl throws, nothing is saved, the form stays open.</summary>
+    ''' <summary>An empty field takes the code's path: CDbl throws, nothing is saved, the form stays open.</summary>
     <Test>
-    Public Sub J5_Empty_field_is_not_saved()
+    Public Sub Empty_field_is_not_saved()
         Dim doc = TestDrawing.Open(Tables)
         Module1.Open_Settings_File()
         Module1.Save_Settings_File()

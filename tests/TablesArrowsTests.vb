@@ -2,7 +2,7 @@ Imports FD = Forms_Definition.Forms_Definition
 Imports Autodesk.AutoCAD.Interop
 Imports Autodesk.AutoCAD.Interop.Common
 
-''' <summary>Issue 11: table styles (J26), bay tables (J27), flow rates (J28), bay arrows (J29).</summary>
+''' <summary>Table styles, bay tables, flow rates, bay arrows.</summary>
 Public Class TablesArrowsTests
 
     ''' <summary>Two bay surfaces over a natural surface, for the lists (no grading needed).</summary>
@@ -41,7 +41,7 @@ Public Class TablesArrowsTests
     End Sub
 
     <Test>
-    Public Sub J26_table_style_add_move_save_rename_delete()
+    Public Sub table_style_add_move_save_rename_delete()
         Dim doc = TestDrawing.Open(Bays)
         Dialogs.Reset()
         Dialogs.Answer()
@@ -79,7 +79,7 @@ Public Class TablesArrowsTests
         Assert.That(Dialogs.Seen.Count, [Is].EqualTo(2))
     End Sub
 
-    ''' <summary>J26, J27 move down: the moved row is left the only one selected, so each click moves it on.</summary>
+    ''' <summary>Table styles and bay tables, move down: the moved row is left the only one selected, so each click moves it on.</summary>
     <Test>
     Public Sub Move_down_twice_takes_a_row_two_down()
         TestDrawing.Open(Bays)
@@ -103,7 +103,7 @@ Public Class TablesArrowsTests
     End Sub
 
     <Test>
-    Public Sub J28_flow_rates_apply_close_and_reopen()
+    Public Sub flow_rates_apply_close_and_reopen()
         Dim doc = TestDrawing.Open(Bays)
         Dialogs.Reset()
         Dialogs.Answer()
@@ -184,7 +184,7 @@ Public Class TablesArrowsTests
 
     ''' <summary>The cuts are those grading saved for the bays (SL/B1.txt 0.51, SL/B2.txt 21.33).</summary>
     <Test>
-    Public Sub J27_bay_table_with_total_row_preview_and_override()
+    Public Sub bay_table_with_total_row_preview_and_override()
         Dim doc = OpenGraded()
         BehindCheck.BayOutputs()
         Dim f = FD.frm_Outputs
@@ -221,7 +221,7 @@ Public Class TablesArrowsTests
     End Sub
 
     <Test>
-    Public Sub J29_bay_arrows_from_a_new_style()
+    Public Sub bay_arrows_from_a_new_style()
         Dim doc = OpenGraded()
         BehindCheck.BayOutputs()
         Dim f = FD.frm_Outputs

@@ -35,7 +35,7 @@ Public Module TestDrawing
     End Function
 
     ''' <summary>
-    ''' Grades a bay as a user does (J12): New Bay (Feature Line) in the bay manager, natural surface
+    ''' Grades a bay as a user does: New Bay (Feature Line) in the bay manager, natural surface
     ''' "Natural", hinge at the first vertex, hinge Z and grade typed, then the grade direction picked.
     ''' </summary>
     Public Sub Grade(bay As String, hingeZ As String, grade As String, direction As String)
@@ -51,7 +51,7 @@ Public Module TestDrawing
         g.Hinge_Point_Ch.SelectedIndex = 0
         g.Hinge_Point_Z.Text = hingeZ
         g.a_Grade.Text = grade
-        ' A bay opened from the batch report (J31) leaves this button disabled in the shared form.
+        ' A bay opened from the batch report leaves this button disabled in the shared form.
         g.CommandButton10.Enabled = True
         CivilHost.Picks.Add(direction)
         g.CommandButton10.PerformClick()

@@ -2,7 +2,7 @@ Imports Autodesk.AutoCAD.Interop.Common
 
 Public Class TextToPointsTests
 
-    ''' <summary>J7: ContentsToHeight puts a point under each numeric text of the layer, Z read from the text.</summary>
+    ''' <summary>ContentsToHeight puts a point under each numeric text of the layer, Z read from the text.</summary>
     <Test>
     Public Sub Text_on_the_layer_becomes_points()
         Dim doc = TestDrawing.Open(String.Join(vbLf,
