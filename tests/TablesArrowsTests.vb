@@ -41,7 +41,7 @@ Public Class TablesArrowsTests
     End Sub
 
     <Test>
-    Public Sub table_style_add_move_save_rename_delete()
+    Public Sub Table_style_add_move_save_rename_delete()
         Dim doc = TestDrawing.Open(Bays)
         Dialogs.Reset()
         Dialogs.Answer()
@@ -103,7 +103,7 @@ Public Class TablesArrowsTests
     End Sub
 
     <Test>
-    Public Sub flow_rates_apply_close_and_reopen()
+    Public Sub Flow_rates_apply_close_and_reopen()
         Dim doc = TestDrawing.Open(Bays)
         Dialogs.Reset()
         Dialogs.Answer()
@@ -184,7 +184,7 @@ Public Class TablesArrowsTests
 
     ''' <summary>The cuts are those grading saved for the bays (SL/B1.txt 0.51, SL/B2.txt 21.33).</summary>
     <Test>
-    Public Sub bay_table_with_total_row_preview_and_override()
+    Public Sub Bay_table_with_total_row_preview_and_override()
         Dim doc = OpenGraded()
         BehindCheck.BayOutputs()
         Dim f = FD.frm_Outputs
@@ -221,7 +221,7 @@ Public Class TablesArrowsTests
     End Sub
 
     <Test>
-    Public Sub bay_arrows_from_a_new_style()
+    Public Sub Bay_arrows_from_a_new_style()
         Dim doc = OpenGraded()
         BehindCheck.BayOutputs()
         Dim f = FD.frm_Outputs
