@@ -13,16 +13,16 @@ public partial class Create_Edit_Bay : Form
     /// </summary>
     public object Volume_Output(ref short bay_index, ref string aName, ref string aType)
     {
-        double UD_TotalCut = 0;
-        double UD_TotalFILL = 0;
-        double UD_NC = 0;
-        double UD_RT = 0;
-        double UD_SC = 0;
-        double UD_SF = 0;
-        double UD_STC = 0;
-        double UD_TC = 0;
-        double UD_TTC = 0;
-        double UD_TTF = 0;
+        double totalCut = 0;
+        double totalFill = 0;
+        double totalNC = 0;
+        double totalRT = 0;
+        double totalSC = 0;
+        double totalSF = 0;
+        double totalSTC = 0;
+        double totalTC = 0;
+        double totalTTC = 0;
+        double totalTTF = 0;
         var frm = Forms_Definition.frm_Grade_Feature_Line;
 
         // Total_Points comes from Bays, but the points are read from Temp_Bay_Points, so that
@@ -33,29 +33,29 @@ public partial class Create_Edit_Bay : Form
         for (short b = 0; b <= lastPoint; b++)
         {
             var point = Module1.Temp_Bay_Points[b];
-            UD_SC += point.Standard_Cut_Volume;
-            UD_SF += point.Standard_Fill_Volume;
-            UD_TC += point.Topsoil_Cut_Volume;
-            UD_RT += point.Topsoil_Reinst_Volume;
-            UD_NC += point.Natural_Cut_Volume;
-            UD_STC += point.Straight_Cut_Volume;
-            UD_TTC += point.Topsoil_inCUT_Volume;
-            UD_TTF += point.Topsoil_inFILL_Volume;
-            UD_TotalCut += point.Total_CUT_Volume;
-            UD_TotalFILL += point.Total_FILL_Volume;
+            totalSC += point.Standard_Cut_Volume;
+            totalSF += point.Standard_Fill_Volume;
+            totalTC += point.Topsoil_Cut_Volume;
+            totalRT += point.Topsoil_Reinst_Volume;
+            totalNC += point.Natural_Cut_Volume;
+            totalSTC += point.Straight_Cut_Volume;
+            totalTTC += point.Topsoil_inCUT_Volume;
+            totalTTF += point.Topsoil_inFILL_Volume;
+            totalCut += point.Total_CUT_Volume;
+            totalFill += point.Total_FILL_Volume;
 
-            // Each bay total is the running sum, so after the loop it holds the full sum. The UD_
-            // locals hold the plain sums and feed the display below.
-            Module1.Bays[bay_index].Total_SC = UD_SC;
-            Module1.Bays[bay_index].Total_SF = UD_SF;
-            Module1.Bays[bay_index].Total_TC = UD_TC;
-            Module1.Bays[bay_index].Total_RT = UD_RT;
-            Module1.Bays[bay_index].Total_NC = UD_NC;
-            Module1.Bays[bay_index].Total_STC = UD_STC;
-            Module1.Bays[bay_index].Total_TTC = UD_TTC;
-            Module1.Bays[bay_index].Total_TTF = UD_TTF;
-            Module1.Bays[bay_index].Total_Cut = UD_TotalCut;
-            Module1.Bays[bay_index].Total_Fill = UD_TotalFILL;
+            // Each bay total is the running sum, so after the loop it holds the full sum. The local
+            // totals hold the plain sums and feed the display below.
+            Module1.Bays[bay_index].Total_SC = totalSC;
+            Module1.Bays[bay_index].Total_SF = totalSF;
+            Module1.Bays[bay_index].Total_TC = totalTC;
+            Module1.Bays[bay_index].Total_RT = totalRT;
+            Module1.Bays[bay_index].Total_NC = totalNC;
+            Module1.Bays[bay_index].Total_STC = totalSTC;
+            Module1.Bays[bay_index].Total_TTC = totalTTC;
+            Module1.Bays[bay_index].Total_TTF = totalTTF;
+            Module1.Bays[bay_index].Total_Cut = totalCut;
+            Module1.Bays[bay_index].Total_Fill = totalFill;
             // These are read from the grading form on every pass, so they throw when a_Grade or
             // Import_Export is not numeric. That happens before the IsNumeric reset below, so the
             // reset cannot prevent it.
@@ -80,42 +80,42 @@ public partial class Create_Edit_Bay : Form
         // cut, FFT for topsoil in fill), whatever bay_index is. Each value is rounded to
         // Decimal_Places through a formatted string, so with 2 places, 10.456 becomes 10.46 and is
         // stored back on the bay.
-        UD_TC = Conversions.ToDouble(Strings.FormatNumber(Module1.Bays[1].Total_TC * Module1.Calc_Settings.CFT, places));
-        UD_TTF = Conversions.ToDouble(Strings.FormatNumber(Module1.Bays[1].Total_TTF * Module1.Calc_Settings.FFT, places));
-        UD_TTC = Conversions.ToDouble(Strings.FormatNumber(Module1.Bays[1].Total_TTC * Module1.Calc_Settings.CFT, places));
-        Module1.Bays[1].Total_TC = UD_TC;
-        Module1.Bays[1].Total_TTF = UD_TTF;
-        Module1.Bays[1].Total_TTC = UD_TTC;
+        totalTC = Conversions.ToDouble(Strings.FormatNumber(Module1.Bays[1].Total_TC * Module1.Calc_Settings.CFT, places));
+        totalTTF = Conversions.ToDouble(Strings.FormatNumber(Module1.Bays[1].Total_TTF * Module1.Calc_Settings.FFT, places));
+        totalTTC = Conversions.ToDouble(Strings.FormatNumber(Module1.Bays[1].Total_TTC * Module1.Calc_Settings.CFT, places));
+        Module1.Bays[1].Total_TC = totalTC;
+        Module1.Bays[1].Total_TTF = totalTTF;
+        Module1.Bays[1].Total_TTC = totalTTC;
 
-        frm.SC_Text.Text = Strings.FormatNumber(UD_SC, places);
-        frm.SF_Text.Text = Strings.FormatNumber(UD_SF, places);
+        frm.SC_Text.Text = Strings.FormatNumber(totalSC, places);
+        frm.SF_Text.Text = Strings.FormatNumber(totalSF, places);
         // A positive net (fill greater than cut) is labelled FILL in OLE colour 32768. A zero or
         // negative net is labelled CUT in OLE colour 128.
-        if (UD_SF - UD_SC > 0)
+        if (totalSF - totalSC > 0)
         {
-            frm.NSV_Text.Text = Strings.FormatNumber(UD_SF - UD_SC, places) + "   (FILL)";
+            frm.NSV_Text.Text = Strings.FormatNumber(totalSF - totalSC, places) + "   (FILL)";
             frm.NSV_Text.ForeColor = ColorTranslator.FromOle(32768);
         }
         else
         {
-            frm.NSV_Text.Text = Strings.FormatNumber(UD_SF - UD_SC, places) + "   (CUT)";
+            frm.NSV_Text.Text = Strings.FormatNumber(totalSF - totalSC, places) + "   (CUT)";
             frm.NSV_Text.ForeColor = ColorTranslator.FromOle(128);
         }
 
-        frm.TC_Text.Text = Strings.FormatNumber(UD_TC, places);
+        frm.TC_Text.Text = Strings.FormatNumber(totalTC, places);
         // Reinstated topsoil is shown as the sum of the factored topsoil in cut and topsoil in
-        // fill. The net on line 92 uses the unfactored UD_RT with the factored UD_TC.
-        frm.RT_Text.Text = Strings.FormatNumber(UD_TTC + UD_TTF, places);
-        frm.TTC.Text = Strings.FormatNumber(UD_TTC, places);
-        frm.TTF.Text = Strings.FormatNumber(UD_TTF, places);
-        if (UD_RT - UD_TC > 0)
+        // fill. The net below uses the unfactored totalRT with the factored totalTC.
+        frm.RT_Text.Text = Strings.FormatNumber(totalTTC + totalTTF, places);
+        frm.TTC.Text = Strings.FormatNumber(totalTTC, places);
+        frm.TTF.Text = Strings.FormatNumber(totalTTF, places);
+        if (totalRT - totalTC > 0)
         {
-            frm.NV_Text.Text = Strings.FormatNumber(UD_RT - UD_TC, places) + "   (FILL)";
+            frm.NV_Text.Text = Strings.FormatNumber(totalRT - totalTC, places) + "   (FILL)";
             frm.NV_Text.ForeColor = ColorTranslator.FromOle(32768);
         }
         else
         {
-            frm.NV_Text.Text = Strings.FormatNumber(UD_RT - UD_TC, places) + "   (CUT)";
+            frm.NV_Text.Text = Strings.FormatNumber(totalRT - totalTC, places) + "   (CUT)";
             frm.NV_Text.ForeColor = ColorTranslator.FromOle(128);
         }
 
@@ -134,7 +134,7 @@ public partial class Create_Edit_Bay : Form
         frm.aCenter_Y.Text = Conversions.ToString(Center_Y);
 
         Module1.Bays[bay_index].Haulage_DIST = Haulage_Distance;
-        Module1.Bays[bay_index].CutHA = UD_SC / Module1.Bays[bay_index].Total_ACRE;
+        Module1.Bays[bay_index].CutHA = totalSC / Module1.Bays[bay_index].Total_ACRE;
         Module1.Bays[bay_index].Total_CutHA = Module1.Bays[bay_index].Total_Cut / Module1.Bays[bay_index].Total_ACRE;
         frm.aCFRatio.Text = Conversions.ToString(Module1.Calc_Settings.CF_Ratio);
         // The round trip through a string keeps the stored centre equal to the value shown in the
@@ -160,16 +160,14 @@ public partial class Create_Edit_Bay : Form
 
     private void CommandButton11_Click(object eventSender, EventArgs eventArgs)
     {
-        string result;
         short bayIndex = Conversions.ToShort("1");
         string surfaceName = Design_Surface.Text;
         string surfaceType = "A";
-        result = Conversions.ToString(Volume_Output(ref bayIndex, ref surfaceName, ref surfaceType));
+        Volume_Output(ref bayIndex, ref surfaceName, ref surfaceType);
     }
 
     private void CommandButton13_Click(object eventSender, EventArgs eventArgs)
     {
-        string result;
         double gridX = Conversions.ToDouble(GS_X.Text);
         double gridY = Conversions.ToDouble(GS_Y.Text);
         string designName = Design_Surface.Text;
@@ -177,35 +175,34 @@ public partial class Create_Edit_Bay : Form
         string naturalName = Natural_Surface.Text;
         // The grid must be built before Volume_Output, which reads the Temp_Bay_Points this call
         // produces. All steps here work on bay 1.
-        result = Conversions.ToString(Create_Grid_For_Calc_FASTER(ref gridX, ref gridY, ref designName, ref bayIndex, ref naturalName));
+        Create_Grid_For_Calc_FASTER(ref gridX, ref gridY, ref designName, ref bayIndex, ref naturalName);
 
         bayIndex = Conversions.ToShort("1");
         string surfaceName = Design_Surface.Text;
         string surfaceType = "A";
-        result = Conversions.ToString(Volume_Output(ref bayIndex, ref surfaceName, ref surfaceType));
+        Volume_Output(ref bayIndex, ref surfaceName, ref surfaceType);
 
         if (AutoCAD_Markers.CheckState == CheckState.Checked)
         {
             designName = Design_Surface.Text;
             naturalName = Natural_Surface.Text;
-            result = Conversions.ToString(AutoCAD_Label_Output(ref designName, ref naturalName));
+            AutoCAD_Label_Output(ref designName, ref naturalName);
         }
 
         if (Balanced_Design_Surface.CheckState == CheckState.Checked)
         {
             // Balancing runs before the balance surface is built from the design surface name.
-            result = Conversions.ToString(Balance_Earthworks());
+            Balance_Earthworks();
             designName = Design_Surface.Text;
-            result = Conversions.ToString(Build_Balance_Surface(ref designName));
+            Build_Balance_Surface(ref designName);
         }
     }
 
     private void CommandButton16_Click(object eventSender, EventArgs eventArgs)
     {
-        string result;
         string designName = Design_Surface.Text;
         string naturalName = Natural_Surface.Text;
-        result = Conversions.ToString(AutoCAD_Label_Output(ref designName, ref naturalName));
+        AutoCAD_Label_Output(ref designName, ref naturalName);
     }
 
     private void CommandButton17_Click()
@@ -293,8 +290,8 @@ public partial class Create_Edit_Bay : Form
     {
         // The settings must be loaded before the factor comparison at the end, which decides the
         // SEP_FA state.
-        string a = Conversions.ToString(Module1.Open_Settings_File());
-        AutoCadApp acadApp = (AutoCadApp)ThisDrawing.Application;
+        Module1.Open_Settings_File();
+        AutoCadApp acadApp = ThisDrawing.Application;
         // A specific Civil 3D UI Land interface version is requested by name.
         g_oCivilApp = (Autodesk.AECC.Interop.UiLand.AeccApplication)acadApp.GetInterfaceObject("AeccXUiLand.AeccApplication.10.5");
 
