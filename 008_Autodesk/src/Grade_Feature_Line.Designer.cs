@@ -20,16 +20,16 @@ public partial class Grade_Feature_Line : System.Windows.Forms.Form
             }
 
             if (Operators.CompareString(Design_Surface.Text, "", false) == 0)
-                Conversions.ToString((int)Interaction.MsgBox("Please enter a name for the Bay.", MsgBoxStyle.Exclamation, null));
+                Interaction.MsgBox("Please enter a name for the Bay.", MsgBoxStyle.Exclamation, null);
             else
             {
                 Temp2.Text = Hinge_Point_Ch.Text;
                 Temp3.Text = Feature_Line.Text;
 
-                string argstrFolder = Conversions.ToString(Save_Grade_Form());
+                Save_Grade_Form();
 
-                double GA_X = default;
-                double GA_Y = default;
+                double DirectionX = default;
+                double DirectionY = default;
                 object Ordinates = null;
 
                 var SSet = SetSelection("*FEATURE*");
@@ -42,10 +42,10 @@ public partial class Grade_Feature_Line : System.Windows.Forms.Form
                         object ThisObname = RuntimeHelpers.GetObjectValue(NewLateBinding.LateGet(Item, null, "ObjectName", new object[0], null, null, null));
                         if (Operators.ConditionalCompareObjectEqual(ThisObname, "AeccDbFeatureLine", false))
                         {
-                            var FL = (Autodesk.AECC.Interop.Land.AeccLandFeatureLine)Item;
-                            if (Operators.CompareString(FL.DisplayName, Feature_Line.Text, false) == 0)
+                            var FeatureLine = (Autodesk.AECC.Interop.Land.AeccLandFeatureLine)Item;
+                            if (Operators.CompareString(FeatureLine.DisplayName, Feature_Line.Text, false) == 0)
                             {
-                                oFeature = FL;
+                                oFeature = FeatureLine;
                                 Ordinates = RuntimeHelpers.GetObjectValue(((Autodesk.AECC.Interop.Land.IAeccLandFeatureLine)oFeature).GetPoints(Autodesk.AECC.Interop.Land.AeccLandFeatureLinePointType.aeccLandFeatureLinePointAll));
                             }
                         }
@@ -55,42 +55,42 @@ public partial class Grade_Feature_Line : System.Windows.Forms.Form
                     }
                 }
 
-                object Point2;
+                object HingeOffset;
                 if (Hinge_Point_Ch.SelectedIndex == 0)
-                    Point2 = 0;
+                    HingeOffset = 0;
                 else
-                    Point2 = checked(Hinge_Point_Ch.SelectedIndex * 3);
+                    HingeOffset = checked(Hinge_Point_Ch.SelectedIndex * 3);
 
-                double[] HPC = new double[3];
-                HPC[0] = Conversions.ToDouble(NewLateBinding.LateIndexGet(Ordinates, new object[] { RuntimeHelpers.GetObjectValue(Point2) }, null));
-                HPC[1] = Conversions.ToDouble(NewLateBinding.LateIndexGet(Ordinates, new object[] { Operators.AddObject(Point2, 1) }, null));
-                HPC[2] = Conversions.ToDouble(NewLateBinding.LateIndexGet(Ordinates, new object[] { Operators.AddObject(Point2, 2) }, null));
+                double[] HingePoint = new double[3];
+                HingePoint[0] = Conversions.ToDouble(NewLateBinding.LateIndexGet(Ordinates, new object[] { RuntimeHelpers.GetObjectValue(HingeOffset) }, null));
+                HingePoint[1] = Conversions.ToDouble(NewLateBinding.LateIndexGet(Ordinates, new object[] { Operators.AddObject(HingeOffset, 1) }, null));
+                HingePoint[2] = Conversions.ToDouble(NewLateBinding.LateIndexGet(Ordinates, new object[] { Operators.AddObject(HingeOffset, 2) }, null));
 
                 if (Operators.CompareString(Grade_Angle.Text, "Not Set", false) == 0 || Operators.CompareString(Grade_Angle.Text, "", false) == 0)
                     Grade_Angle.Text = "Set";
 
-                double HX = HPC[0];
-                double HY = HPC[1];
+                double HX = HingePoint[0];
+                double HY = HingePoint[1];
 
-                Find_Bearing_Coords(Conversions.ToDouble(Bearing.Text), HX, HY, ref GA_X, ref GA_Y);
+                Find_Bearing_Coords(Conversions.ToDouble(Bearing.Text), HX, HY, ref DirectionX, ref DirectionY);
 
-                this.GA_X.Text = Conversions.ToString(GA_X);
-                this.GA_Y.Text = Conversions.ToString(GA_Y);
+                GA_X.Text = Conversions.ToString(DirectionX);
+                GA_Y.Text = Conversions.ToString(DirectionY);
 
-                string argstrFolder1 = Conversions.ToString(Save_Grade_Form());
+                Save_Grade_Form();
 
                 string FeatureName = Feature_Line.Text;
                 short HingeIndex = checked((short)Hinge_Point_Ch.SelectedIndex);
-                double BearingX = Conversions.ToDouble(this.GA_X.Text);
-                double BearingY = Conversions.ToDouble(this.GA_Y.Text);
+                double BearingX = Conversions.ToDouble(GA_X.Text);
+                double BearingY = Conversions.ToDouble(GA_Y.Text);
                 short HingeCount = checked((short)Hinge_Point_Ch.Items.Count);
                 double Grade = Conversions.ToDouble(a_Grade.Text);
                 double HingeZ = Conversions.ToDouble(Hinge_Point_Z.Text);
                 string DesignName = Design_Surface.Text;
 
-                string argstrFolder2 = Conversions.ToString(Grade_Bay(ref FeatureName, ref HingeIndex, ref BearingX, ref BearingY, ref HingeCount, ref Grade, ref HingeZ, ref DesignName));
+                Grade_Bay(ref FeatureName, ref HingeIndex, ref BearingX, ref BearingY, ref HingeCount, ref Grade, ref HingeZ, ref DesignName);
 
-                string argstrFolder3 = Conversions.ToString(Save_Grade_Form());
+                Save_Grade_Form();
             }
         }
         catch (Exception ex)
@@ -107,10 +107,10 @@ public partial class Grade_Feature_Line : System.Windows.Forms.Form
     {
         string DesignString1 = Design_Surface.Text;
         string NaturalString1 = Natural_Surface.Text;
-        string argstrFolder = Conversions.ToString(Calculate_Volumes(ref DesignString1, ref NaturalString1));
+        Calculate_Volumes(ref DesignString1, ref NaturalString1);
         string DesignString = Design_Surface.Text;
         string NaturalString = Natural_Surface.Text;
-        string argstrFolder1 = Conversions.ToString(Forms_Definition.frm_Create_Edit_Bay.AutoCAD_Label_Output(ref DesignString, ref NaturalString));
+        Forms_Definition.frm_Create_Edit_Bay.AutoCAD_Label_Output(ref DesignString, ref NaturalString);
         ThisDrawing.Regen(Autodesk.AutoCAD.Interop.Common.AcRegenType.acActiveViewport);
     }
 
@@ -124,7 +124,7 @@ public partial class Grade_Feature_Line : System.Windows.Forms.Form
 
     private void CommandButton20_Click()
     {
-        string argstrFolder = Conversions.ToString(Save_Grade_Form());
+        Save_Grade_Form();
     }
 
     private void CommandButton21_Click(object eventSender, EventArgs eventArgs)
@@ -140,8 +140,7 @@ public partial class Grade_Feature_Line : System.Windows.Forms.Form
         {
             Save_Grade_Form();
             Module1.Open_Global_Settings();
-            double TotalCr = default;
-            object objSelectionSets = ThisDrawing.Application;
+            double Adjustment = default;
             if (Operators.CompareString(Change_GS.Text, "Slope           -1:", false) == 0)
             {
                 a_Grade.Text = Conversions.ToString(1d / Conversions.ToDouble(a_Slope1.Text) * 100d);
@@ -154,40 +153,40 @@ public partial class Grade_Feature_Line : System.Windows.Forms.Form
             Forms_Definition.frm_Create_Edit_Bay.Design_Surface.Items.Add(Design_Surface.Text);
             Forms_Definition.frm_Create_Edit_Bay.Design_Surface.Text = Design_Surface.Text;
             string DesignName = Design_Surface.Text;
-            short CalcMode = Conversions.ToShort("1");
+            short BayIndex = Conversions.ToShort("1");
             string NaturalName = Natural_Surface.Text;
-            TotalCr = Conversions.ToDouble(Forms_Definition.frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(ref Module1.Global_Settings.GS, ref Module1.Global_Settings.GS, ref DesignName, ref CalcMode, ref NaturalName));
-            TotalCr = Conversions.ToDouble(Save_Grade_Form());
-            CalcMode = Conversions.ToShort("1");
+            Forms_Definition.frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(ref Module1.Global_Settings.GS, ref Module1.Global_Settings.GS, ref DesignName, ref BayIndex, ref NaturalName);
+            Save_Grade_Form();
+            BayIndex = Conversions.ToShort("1");
             DesignName = Design_Surface.Text;
             string VolumeType = "A";
-            TotalCr = Conversions.ToDouble(Forms_Definition.frm_Create_Edit_Bay.Volume_Output(ref CalcMode, ref DesignName, ref VolumeType));
-            TotalCr = Conversions.ToDouble(Save_Grade_Form());
+            Forms_Definition.frm_Create_Edit_Bay.Volume_Output(ref BayIndex, ref DesignName, ref VolumeType);
+            Save_Grade_Form();
             Text = "Calculating Balance...";
-            TotalCr = Conversions.ToDouble(Forms_Definition.frm_Create_Edit_Bay.Balance_Earthworks());
-            TotalCr = Conversions.ToDouble(Strings.FormatNumber(TotalCr, 2));
-            if (TotalCr == 0d)
+            Adjustment = Conversions.ToDouble(Forms_Definition.frm_Create_Edit_Bay.Balance_Earthworks());
+            Adjustment = Conversions.ToDouble(Strings.FormatNumber(Adjustment, 2));
+            if (Adjustment == 0d)
                 Surface_Adjust.Text = "Surface is balanced.";
             else
             {
-                Surface_Adjust.Text = "Adjust Surface by " + Conversions.ToString(TotalCr) + " to achieve best fit.";
+                Surface_Adjust.Text = "Adjust Surface by " + Conversions.ToString(Adjustment) + " to achieve best fit.";
             }
 
-            TotalCr = Conversions.ToDouble(Save_Grade_Form());
+            Save_Grade_Form();
             Text = "Re-calculating Volumes...";
             Forms_Definition.frm_Create_Edit_Bay.Natural_Surface.Text = Natural_Surface.Text;
             Forms_Definition.frm_Create_Edit_Bay.Design_Surface.Items.Clear();
             Forms_Definition.frm_Create_Edit_Bay.Design_Surface.Items.Add(Design_Surface.Text);
             Forms_Definition.frm_Create_Edit_Bay.Design_Surface.Text = Design_Surface.Text;
             DesignName = Design_Surface.Text;
-            CalcMode = Conversions.ToShort("1");
+            BayIndex = Conversions.ToShort("1");
             NaturalName = Natural_Surface.Text;
-            TotalCr = Conversions.ToDouble(Forms_Definition.frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(ref Module1.Calc_Settings.CG_X, ref Module1.Calc_Settings.CG_Y, ref DesignName, ref CalcMode, ref NaturalName));
-            CalcMode = Conversions.ToShort("1");
+            Forms_Definition.frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(ref Module1.Calc_Settings.CG_X, ref Module1.Calc_Settings.CG_Y, ref DesignName, ref BayIndex, ref NaturalName);
+            BayIndex = Conversions.ToShort("1");
             DesignName = Design_Surface.Text;
             VolumeType = "A";
-            TotalCr = Conversions.ToDouble(Forms_Definition.frm_Create_Edit_Bay.Volume_Output(ref CalcMode, ref DesignName, ref VolumeType));
-            TotalCr = Conversions.ToDouble(Save_Grade_Form());
+            Forms_Definition.frm_Create_Edit_Bay.Volume_Output(ref BayIndex, ref DesignName, ref VolumeType);
+            Save_Grade_Form();
             Text = "Create/Edit Bay";
         }
     }
@@ -196,15 +195,14 @@ public partial class Grade_Feature_Line : System.Windows.Forms.Form
     {
         double[] MyCenter = new double[3];
 
-        var oAcadApp = (Autodesk.AutoCAD.Interop.AcadApplication)ThisDrawing.Application;
+        var oAcadApp = ThisDrawing.Application;
         g_oCivilApp = (Autodesk.AECC.Interop.UiLand.AeccApplication)oAcadApp.GetInterfaceObject("AeccXUiLand.AeccApplication.10.5");
         if (g_oCivilApp == null)
             Interaction.MsgBox("Error creating AeccXUiLand.AeccApplication.10.5, exit.", MsgBoxStyle.OkOnly);
         else
         {
             g_oDocument = (Autodesk.AECC.Interop.UiLand.AeccDocument)g_oCivilApp.ActiveDocument;
-            var aeccSurfaces = g_oDocument.Surfaces;
-            var Surface = g_oDocument.Surfaces[Design_Surface.Text];
+            var DesignSurface = g_oDocument.Surfaces[Design_Surface.Text];
 
             if (FL.Checked)
             {
@@ -216,7 +214,7 @@ public partial class Grade_Feature_Line : System.Windows.Forms.Form
             }
             else
             {
-                object SurfaceOrdinates = RuntimeHelpers.GetObjectValue(Surface.Points);
+                object SurfaceOrdinates = RuntimeHelpers.GetObjectValue(DesignSurface.Points);
                 MyCenter[0] = Conversions.ToDouble(NewLateBinding.LateIndexGet(SurfaceOrdinates, new object[] { 0 }, null));
                 MyCenter[1] = Conversions.ToDouble(NewLateBinding.LateIndexGet(SurfaceOrdinates, new object[] { 1 }, null));
                 MyCenter[2] = 0d;
@@ -234,88 +232,87 @@ public partial class Grade_Feature_Line : System.Windows.Forms.Form
     {
         double X;
         double Y;
-        Autodesk.AECC.Interop.Land.AeccLandFeatureLine GetFLHP = default;
-        object intellipoint1 = 0d;
+        Autodesk.AECC.Interop.Land.AeccLandFeatureLine FeatureLine = default;
+        object Tolerance = 0d;
         double[] BoxPoints = new double[10];
-        short FLPointsCount = 0;
-        short WhichPoint = 0;
-        Autodesk.AutoCAD.Interop.Common.AcadLWPolyline OBJECT_FEA_LAND_FLIP_MODEL = null;
-        object CheckPts;
-        double[] TempArray = new double[3];
+        short PointCount = 0;
+        short OrdinateIndex = 0;
+        Autodesk.AutoCAD.Interop.Common.AcadLWPolyline PickSquare = null;
+        object CheckPoint;
+        double[] VertexPoint = new double[3];
         var ed0 = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Editor;
-        object intellipoint = null;
-        object FL_Ord = null;
+        object PickedPoint = null;
+        object FeaturePoints = null;
         {
             Module1.Open_Global_Settings();
             short I;
-            short P;
+            short LastVertex;
 
-            intellipoint1 = Module1.Global_Settings.Pick_Tolerance;
+            Tolerance = Module1.Global_Settings.Pick_Tolerance;
             Find_Hinge.Text = Conversions.ToString(1);
             var withBlock = ed0.StartUserInteraction(Forms_Definition.frm_Grade_Feature_Line.Handle);
             try
             {
                 Hide();
-                intellipoint = RuntimeHelpers.GetObjectValue(ThisDrawing.Utility.GetPoint(System.Reflection.Missing.Value, "Select Hinge Point: "));
-                X = Conversions.ToDouble(Operators.SubtractObject(NewLateBinding.LateIndexGet(intellipoint, new object[] { 0 }, null), intellipoint1));
-                Y = Conversions.ToDouble(Operators.SubtractObject(NewLateBinding.LateIndexGet(intellipoint, new object[] { 1 }, null), intellipoint1));
+                PickedPoint = RuntimeHelpers.GetObjectValue(ThisDrawing.Utility.GetPoint(System.Reflection.Missing.Value, "Select Hinge Point: "));
+                X = Conversions.ToDouble(Operators.SubtractObject(NewLateBinding.LateIndexGet(PickedPoint, new object[] { 0 }, null), Tolerance));
+                Y = Conversions.ToDouble(Operators.SubtractObject(NewLateBinding.LateIndexGet(PickedPoint, new object[] { 1 }, null), Tolerance));
                 BoxPoints[0] = X;
                 BoxPoints[1] = Y;
-                X = Conversions.ToDouble(Operators.SubtractObject(NewLateBinding.LateIndexGet(intellipoint, new object[] { 0 }, null), intellipoint1));
-                Y = Conversions.ToDouble(Operators.AddObject(NewLateBinding.LateIndexGet(intellipoint, new object[] { 1 }, null), intellipoint1));
+                X = Conversions.ToDouble(Operators.SubtractObject(NewLateBinding.LateIndexGet(PickedPoint, new object[] { 0 }, null), Tolerance));
+                Y = Conversions.ToDouble(Operators.AddObject(NewLateBinding.LateIndexGet(PickedPoint, new object[] { 1 }, null), Tolerance));
                 BoxPoints[2] = X;
                 BoxPoints[3] = Y;
-                X = Conversions.ToDouble(Operators.AddObject(NewLateBinding.LateIndexGet(intellipoint, new object[] { 0 }, null), intellipoint1));
-                Y = Conversions.ToDouble(Operators.AddObject(NewLateBinding.LateIndexGet(intellipoint, new object[] { 1 }, null), intellipoint1));
+                X = Conversions.ToDouble(Operators.AddObject(NewLateBinding.LateIndexGet(PickedPoint, new object[] { 0 }, null), Tolerance));
+                Y = Conversions.ToDouble(Operators.AddObject(NewLateBinding.LateIndexGet(PickedPoint, new object[] { 1 }, null), Tolerance));
                 BoxPoints[4] = X;
                 BoxPoints[5] = Y;
-                X = Conversions.ToDouble(Operators.AddObject(NewLateBinding.LateIndexGet(intellipoint, new object[] { 0 }, null), intellipoint1));
-                Y = Conversions.ToDouble(Operators.SubtractObject(NewLateBinding.LateIndexGet(intellipoint, new object[] { 1 }, null), intellipoint1));
+                X = Conversions.ToDouble(Operators.AddObject(NewLateBinding.LateIndexGet(PickedPoint, new object[] { 0 }, null), Tolerance));
+                Y = Conversions.ToDouble(Operators.SubtractObject(NewLateBinding.LateIndexGet(PickedPoint, new object[] { 1 }, null), Tolerance));
                 BoxPoints[6] = X;
                 BoxPoints[7] = Y;
-                X = Conversions.ToDouble(Operators.SubtractObject(NewLateBinding.LateIndexGet(intellipoint, new object[] { 0 }, null), intellipoint1));
-                Y = Conversions.ToDouble(Operators.SubtractObject(NewLateBinding.LateIndexGet(intellipoint, new object[] { 1 }, null), intellipoint1));
+                X = Conversions.ToDouble(Operators.SubtractObject(NewLateBinding.LateIndexGet(PickedPoint, new object[] { 0 }, null), Tolerance));
+                Y = Conversions.ToDouble(Operators.SubtractObject(NewLateBinding.LateIndexGet(PickedPoint, new object[] { 1 }, null), Tolerance));
                 BoxPoints[8] = X;
                 BoxPoints[9] = Y;
 
-                OBJECT_FEA_LAND_FLIP_MODEL = ThisDrawing.ModelSpace.AddLightWeightPolyline(BoxPoints);
+                PickSquare = ThisDrawing.ModelSpace.AddLightWeightPolyline(BoxPoints);
 
                 var SSet = SetSelection("*FEATURE*");
                 var loopTo = checked(SSet.Count - 1);
                 for (int I1 = 0; I1 <= loopTo; I1++)
                 {
-                    object Point = SSet.Item(I1);
-                    string ThisObname = Conversions.ToString(NewLateBinding.LateGet(Point, null, "ObjectName", new object[0], null, null, null));
+                    object Entity = SSet.Item(I1);
+                    string ThisObname = Conversions.ToString(NewLateBinding.LateGet(Entity, null, "ObjectName", new object[0], null, null, null));
                     if (Operators.CompareString(ThisObname, "AeccDbFeatureLine", false) == 0)
                     {
-                        GetFLHP = (Autodesk.AECC.Interop.Land.AeccLandFeatureLine)Point;
-                        if (Operators.CompareString(GetFLHP.DisplayName, FL_Display.Text, false) == 0)
+                        FeatureLine = (Autodesk.AECC.Interop.Land.AeccLandFeatureLine)Entity;
+                        if (Operators.CompareString(FeatureLine.DisplayName, FL_Display.Text, false) == 0)
                         {
-                            FL_Ord = RuntimeHelpers.GetObjectValue(((Autodesk.AECC.Interop.Land.IAeccLandFeatureLine)GetFLHP).GetPoints(Autodesk.AECC.Interop.Land.AeccLandFeatureLinePointType.aeccLandFeatureLinePointAll));
-                            FLPointsCount = checked((short)GetFLHP.PointsCount);
+                            FeaturePoints = RuntimeHelpers.GetObjectValue(((Autodesk.AECC.Interop.Land.IAeccLandFeatureLine)FeatureLine).GetPoints(Autodesk.AECC.Interop.Land.AeccLandFeatureLinePointType.aeccLandFeatureLinePointAll));
+                            PointCount = checked((short)FeatureLine.PointsCount);
                         }
                     }
                 }
 
-                WhichPoint = 0;
-                P = checked((short)(FLPointsCount - 1));
-                for (I = 0; I <= P; I = checked((short)(I + 1)))
+                OrdinateIndex = 0;
+                LastVertex = checked((short)(PointCount - 1));
+                for (I = 0; I <= LastVertex; I = checked((short)(I + 1)))
                 {
                     try
                     {
-                        TempArray[0] = Conversions.ToDouble(NewLateBinding.LateIndexGet(FL_Ord, new object[] { WhichPoint }, null));
-                        TempArray[1] = Conversions.ToDouble(NewLateBinding.LateIndexGet(FL_Ord, new object[] { checked(WhichPoint + 1) }, null));
-                        CheckPts = TempArray;
-                        var withBlock1 = Forms_Definition.frm_Create_Edit_Bay;
-                        bool IsInside = withBlock1.PtIsInsideLWP(ref CheckPts, ref OBJECT_FEA_LAND_FLIP_MODEL);
-                        TempArray = (double[])CheckPts;
+                        VertexPoint[0] = Conversions.ToDouble(NewLateBinding.LateIndexGet(FeaturePoints, new object[] { OrdinateIndex }, null));
+                        VertexPoint[1] = Conversions.ToDouble(NewLateBinding.LateIndexGet(FeaturePoints, new object[] { checked(OrdinateIndex + 1) }, null));
+                        CheckPoint = VertexPoint;
+                        bool IsInside = Forms_Definition.frm_Create_Edit_Bay.PtIsInsideLWP(ref CheckPoint, ref PickSquare);
+                        VertexPoint = (double[])CheckPoint;
                         if (IsInside)
                         {
-                            Hinge_Point_Ch.Text = Hinge_Point_Ch.Items[(int)I].ToString();
-                            jHP.Text = Conversions.ToString((int)I);
+                            Hinge_Point_Ch.Text = Hinge_Point_Ch.Items[I].ToString();
+                            jHP.Text = Conversions.ToString(I);
                         }
 
-                        WhichPoint = checked((short)(WhichPoint + 3));
+                        OrdinateIndex = checked((short)(OrdinateIndex + 3));
                     }
                     catch (Exception ex)
                     {
@@ -330,8 +327,8 @@ public partial class Grade_Feature_Line : System.Windows.Forms.Form
             }
             finally
             {
-                if (OBJECT_FEA_LAND_FLIP_MODEL is not null)
-                    OBJECT_FEA_LAND_FLIP_MODEL.Delete();
+                if (PickSquare is not null)
+                    PickSquare.Delete();
                 Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(Forms_Definition.frm_Grade_Feature_Line);
                 if (withBlock is not null)
                     withBlock.Dispose();
@@ -350,18 +347,18 @@ public partial class Grade_Feature_Line : System.Windows.Forms.Form
     private void CommandButton32_Click(object eventSender, EventArgs eventArgs)
     {
         var ed0 = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Editor;
-        object intellipoint;
+        object BottomLeft;
         var withBlock = ed0.StartUserInteraction(Forms_Definition.frm_Grade_Feature_Line.Handle);
         try
         {
             Hide();
-            intellipoint = RuntimeHelpers.GetObjectValue(ThisDrawing.Utility.GetPoint(System.Reflection.Missing.Value, "Select Bottom Left Surface Extent: "));
-            object intellipoint1 = RuntimeHelpers.GetObjectValue(ThisDrawing.Utility.GetPoint(System.Reflection.Missing.Value, "Select Top Right Surface Extent: "));
+            BottomLeft = RuntimeHelpers.GetObjectValue(ThisDrawing.Utility.GetPoint(System.Reflection.Missing.Value, "Select Bottom Left Surface Extent: "));
+            object TopRight = RuntimeHelpers.GetObjectValue(ThisDrawing.Utility.GetPoint(System.Reflection.Missing.Value, "Select Top Right Surface Extent: "));
             Defined_BDY.Text = "1";
-            DF1X.Text = Conversions.ToString(NewLateBinding.LateIndexGet(intellipoint, new object[] { 0 }, null));
-            DF1Y.Text = Conversions.ToString(NewLateBinding.LateIndexGet(intellipoint, new object[] { 1 }, null));
-            DF2X.Text = Conversions.ToString(NewLateBinding.LateIndexGet(intellipoint1, new object[] { 0 }, null));
-            DF2Y.Text = Conversions.ToString(NewLateBinding.LateIndexGet(intellipoint1, new object[] { 1 }, null));
+            DF1X.Text = Conversions.ToString(NewLateBinding.LateIndexGet(BottomLeft, new object[] { 0 }, null));
+            DF1Y.Text = Conversions.ToString(NewLateBinding.LateIndexGet(BottomLeft, new object[] { 1 }, null));
+            DF2X.Text = Conversions.ToString(NewLateBinding.LateIndexGet(TopRight, new object[] { 0 }, null));
+            DF2Y.Text = Conversions.ToString(NewLateBinding.LateIndexGet(TopRight, new object[] { 1 }, null));
         }
         catch (Exception ex)
         {
