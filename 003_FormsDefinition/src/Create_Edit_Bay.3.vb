@@ -174,12 +174,11 @@ Partial Class Create_Edit_Bay
         Dim Current_Row As Integer = 1
         Counter_Active = True
 
-        ' Above 20000 points the user must confirm. Button style 4 is Yes/No and 6 is Yes; No
-        ' skips the whole grid.
+        ' Above 20000 points the user must confirm; No skips the whole grid.
         If num > 20000 Then
             '1538 ROUTINE TO DEAL WITH LARGER GRIDS - whole next section
-            i_Response = MsgBox("It may take a few minutes to process a grid with the spacing currently specified. Do you want to continue?", 4, "WARNING!")
-            If i_Response = 6 Then
+            i_Response = MsgBox("It may take a few minutes to process a grid with the spacing currently specified. Do you want to continue?", MsgBoxStyle.YesNo, "WARNING!")
+            If i_Response = MsgBoxResult.Yes Then
                 'They say yes let them extend the time. QC/QA is complete at this point in the application (in theory)
                 Counter_Active = True
             Else

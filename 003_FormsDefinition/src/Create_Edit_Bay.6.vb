@@ -355,13 +355,13 @@ Partial Public Class Create_Edit_Bay
             Catch ex As Exception
 
             End Try
-            ' Above 50000 samples the user is asked first; a MsgBox result of 6 is Yes. Declining
-            ' leaves Show_Array False, so no points are sampled.
+            ' Above 50000 samples the user is asked first. Declining leaves Show_Array False, so no
+            ' points are sampled.
             If Multi_Pt_Total > 50000 Then
 
                 ans_str = MsgBox("It may take a few minutes to process a grid with the spacing currently specified. Do you want to continue?", MsgBoxStyle.YesNo, "WARNING!")
 
-                If ans_str = 6 Then
+                If ans_str = MsgBoxResult.Yes Then
                     Show_Array = True
 
                 Else

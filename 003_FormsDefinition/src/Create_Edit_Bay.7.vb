@@ -207,8 +207,7 @@ Partial Class Create_Edit_Bay
 
         If Total_Points > 200000 Then
             Answer = MsgBox("It may take a few minutes to process a grid with the spacing currently specified. Do you want to continue?", MsgBoxStyle.YesNo, "WARNING!")
-            ' 6 is the Yes result of a Yes/No message box.
-            If Answer = 6 Then
+            If Answer = MsgBoxResult.Yes Then
                 Continue_Process = True
             Else
                 Continue_Process = False

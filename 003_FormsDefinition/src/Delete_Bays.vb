@@ -246,8 +246,8 @@ Partial Public Class Delete_Bays
         Dim response As String
         Dim LineCnt As Integer
 
-        ' Style 4 shows Yes and No buttons. Anything other than Yes leaves the drawing unchanged.
-        response = MsgBox("Are you 'sure you want to delete Bay: " & frm_Bay_Selection.Bay_List.Text & "?", 4)
+        ' Anything other than Yes leaves the drawing unchanged.
+        response = MsgBox("Are you 'sure you want to delete Bay: " & frm_Bay_Selection.Bay_List.Text & "?", vbYesNo)
         If response = vbYes Then
             For LineCnt = 2 To Me.ThisDrawing.ModelSpace.Count - 1
                 objEnt = Me.ThisDrawing.ModelSpace.Item(LineCnt)
@@ -303,7 +303,7 @@ Partial Public Class Delete_Bays
         Dim Found As Boolean
         Dim response As String
 
-        response = MsgBox("Are you sure you want to delete Bays in Site: " & Site_List.Text & "?", 4)
+        response = MsgBox("Are you sure you want to delete Bays in Site: " & Site_List.Text & "?", vbYesNo)
         If response = vbYes Then
 
             Dim t As Integer

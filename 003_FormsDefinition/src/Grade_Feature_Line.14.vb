@@ -44,8 +44,7 @@ Partial Public Class Grade_Feature_Line
                 Dim Result1 As Double = (CDbl(To_CUT.Text) + To_filling - CDbl(To_FILL.Text) - To_cutting) * Calc_Settings.CF_Ratio
                 Result1 = Result1 * -1
                 aResult = MsgBox("Exported material required = " & Result1 & ". Do you want to add this value to the import/export field?", MsgBoxStyle.YesNo)
-                ' 6 is MsgBoxResult.Yes.
-                If aResult = 6 Then
+                If aResult = MsgBoxResult.Yes Then
                     Import_Export.Text = Result1
                 Else
                     Hinge_Point_Z.Text = Hinge
@@ -60,7 +59,7 @@ Partial Public Class Grade_Feature_Line
                 Result1 = Abs(Result1)
                 aResult = MsgBox("Imported material required = " & Result1 & ". Do you want to add this value to the import/export field?", MsgBoxStyle.YesNo)
 
-                If aResult = 6 Then
+                If aResult = MsgBoxResult.Yes Then
                     Import_Export.Text = Result1
                 Else
                     Hinge_Point_Z.Text = Hinge

@@ -1189,7 +1189,7 @@ Public Module Module1
             ' command carries on while it is open.
             If aFound = False Then
                 Dim Result As String
-                Result = MsgBox("A Natural Surface has not yet been defined, please define the Natural Surface.", 64, "Site Leveller")
+                Result = MsgBox("A Natural Surface has not yet been defined, please define the Natural Surface.", vbInformation, "Site Leveller")
                 If frm_Define_NS.IsDisposed Then frm_Define_NS = New Define_NS()
                 Call frm_Define_NS.Init()
                 Call Application.ShowModelessDialog(frm_Define_NS)

@@ -412,9 +412,7 @@ Partial Public Class Outputs
             For aa = 0 To Bay_Arrows_List.Items.Count - 1
                 If Bay_Arrows_List.Text = Bay_Arrows_List.Items(aa) Then
                     X = MsgBox("Are you sure you want to replace existing style?", vbYesNo)
-                    ' MsgBox returns vbYes, which is 6; X is a String, so the result is compared
-                    ' as "6".
-                    If X = "6" Then
+                    If X = vbYes Then
                         For i = 0 To 122
                             ' If several slots carry this name, the last one is overwritten.
                             If LForm_Bay_Arrow_Styles(i).Bay_Arrow_Name = Bay_Arrows_List.Text Then

@@ -136,8 +136,7 @@ Partial Public Class Outputs
 		Dim i As Integer
 		
 		myreply = CStr(MsgBox("Are you sure you want to delete the style " & Object_List.Text & "?", MsgBoxStyle.YesNo))
-		' MsgBox returns 6 for Yes.
-		If CDbl(myreply) = 6 Then
+		If CDbl(myreply) = MsgBoxResult.Yes Then
 			Dim [nothing] As Object
 			For i = 0 To 122
 				' bCanDelete stops the loop after the first slot whose name matches, so only that

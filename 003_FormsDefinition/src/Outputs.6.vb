@@ -156,10 +156,10 @@ Partial Public Class Outputs
 
             For i = 0 To Object_List.Items.Count - 1
                 If Object_List.Text = Object_List.Items(i) Then
-                    ' Button style 4 is Yes/No and 6 is the Yes result. Any other answer leaves
-                    ' the method before anything is saved or cleared.
-                    Local_Message = CStr(MsgBox("Are you sure you want to replace existing style?", 4))
-                    If Local_Message = "6" Then
+                    ' Any answer other than Yes leaves the method before anything is saved or
+                    ' cleared.
+                    Local_Message = CStr(MsgBox("Are you sure you want to replace existing style?", MsgBoxStyle.YesNo))
+                    If Local_Message = MsgBoxResult.Yes Then
                         ' When the name already exists, the last slot holding that name is
                         ' overwritten instead of the empty one.
                         For TEMPY = 0 To 122

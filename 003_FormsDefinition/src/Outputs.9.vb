@@ -247,7 +247,7 @@ Partial Class Outputs
         For LX = 0 To Table_List.Items.Count - 1
             If Table_List.Text = Table_List.Items.Item(LX) Then
                 LZ2 = MsgBox("Are you sure you want to replace existing style?", MsgBoxStyle.YesNo)
-                If LZ2 = "6" Then
+                If LZ2 = vbYes Then
                     For LY = 0 To 122
                         If LForm_Table_Styles(LY).Table_Name = Table_List.Text Then LZ1 = LY
                     Next

@@ -97,9 +97,9 @@ Partial Class Settings
 		For aLoop = 0 To aGrade_List.Items.Count - 1
 			If (aGrade_List.Text = aGrade_List.Items(aLoop)) Then
 				sResponse = MsgBox("Are you sure you want to replace Alternate Grade List: " & aGrade_List.Text & " ?", MsgBoxStyle.YesNo)
-				' 6 is the Yes result of the message box. Answering No leaves aReplace False, so
-				' the same name is added again as a new entry.
-				If sResponse = "6" Then
+				' Answering No leaves aReplace False, so the same name is added again as a new
+				' entry.
+				If sResponse = MsgBoxResult.Yes Then
 					aReplace = True
 					aDelete = aLoop
 				End If
