@@ -288,9 +288,9 @@ Partial Class Settings
 		Pick_Tolerance.Text = Global_Settings.Pick_Tolerance
 		' Any nonzero stored value, including an indeterminate state of 2, shows as checked.
 		If Global_Settings.VCS Then
-			VCS.CheckState = 1
+			VCS.CheckState = CheckState.Checked
 		Else
-			VCS.CheckState = 0
+			VCS.CheckState = CheckState.Unchecked
 		End If
 		Bay_Labels.Checked = Global_Settings.Bay_Labels
 		Bay_Arrow.Checked = Global_Settings.Bay_Arrow
@@ -310,9 +310,9 @@ Partial Class Settings
 		Cut_Block.Text = Global_Settings.Cut_Block
 		Fill_Block.Text = Global_Settings.Fill_Block
 		If Global_Settings.Display_Grid Then
-			Display_Grid.CheckState = 1
+			Display_Grid.CheckState = CheckState.Checked
 		Else
-			Display_Grid.CheckState = 0
+			Display_Grid.CheckState = CheckState.Unchecked
 		End If
 		GD_Layer.Text = Global_Settings.DG_Layer
 		GD_Linetype.Text = Global_Settings.DG_Linetype
@@ -322,9 +322,9 @@ Partial Class Settings
 		Cut_Fill_Layers.Text = Global_Settings.Cut_Fill_Layers
 		aBalanced.Text = Global_Settings.aBalanced
 		If Global_Settings.Extra_Labels Then
-			aExtra_Labels.CheckState = 1
+			aExtra_Labels.CheckState = CheckState.Checked
 		Else
-			aExtra_Labels.CheckState = 0
+			aExtra_Labels.CheckState = CheckState.Unchecked
 		End If
 		Decimal_Places.Text = Global_Settings.Decimal_Places
 		ExtraLabel_Style.Text = Global_Settings.ExtraLabel_Style
@@ -332,9 +332,9 @@ Partial Class Settings
 		Extra_Label_F2.Text = Global_Settings.Extra_Label_F2
 
 		If Global_Settings.aMaxMin_Labels Then
-			aMaxMin_Labels.CheckState = 1
+			aMaxMin_Labels.CheckState = CheckState.Checked
 		Else
-			aMaxMin_Labels.CheckState = 0
+			aMaxMin_Labels.CheckState = CheckState.Unchecked
 		End If
 		MaxMin_Block.Text = Global_Settings.MaxMin_Block
 		MaxMin_Block2.Text = Global_Settings.MaxMin_Block2
@@ -350,14 +350,14 @@ Partial Class Settings
 		STR_7.Text = Global_Settings.STR_7
 		STR_8.Text = Global_Settings.STR_8
 		If Global_Settings.aMaxMin_Labels Then
-			aMaxMin_Labels.CheckState = 1
+			aMaxMin_Labels.CheckState = CheckState.Checked
 		Else
-			aMaxMin_Labels.CheckState = 0
+			aMaxMin_Labels.CheckState = CheckState.Unchecked
 		End If
 		If Global_Settings.aBayText Then
-			aBayText.CheckState = 1
+			aBayText.CheckState = CheckState.Checked
 		Else
-			aBayText.CheckState = 0
+			aBayText.CheckState = CheckState.Unchecked
 		End If
 		BText_Style.Text = Global_Settings.BText_Style
 		BTextSize.Text = Global_Settings.BText_Height
