@@ -105,7 +105,7 @@ Partial Public Class Outputs
 
 			Table_One.Layer = Global_Settings.Table_Layers
 
-			Table_One.SetAlignment(1, AcCellAlignment.acMiddleLeft)
+			Table_One.SetAlignment(AcRowType.acDataRow, AcCellAlignment.acMiddleLeft)
 			Table_One.SetText(0, 0, LForm_Table_Styles(Table_Type).Table_Title)
 
 			Dim Col_Heading As String
@@ -277,7 +277,7 @@ Partial Public Class Outputs
 			Next LB_Row
 
 			Table_One.StyleName = LForm_Table_Styles(Table_Type).ACAD_Style
-			Table_One.SetAlignment(1, AcCellAlignment.acMiddleCenter)
+			Table_One.SetAlignment(AcRowType.acDataRow, AcCellAlignment.acMiddleCenter)
 
 			Table_One.Update()
 			''''RECOMPUTE TABLE
