@@ -155,8 +155,8 @@ Partial Public Class Create_Edit_Bay
             End If
 
             'Attach XDATA
-            GroupCode(0) = 1001
-            GroupCode(1) = 1000
+            GroupCode(0) = DxfCode.ExtendedDataRegAppName
+            GroupCode(1) = DxfCode.ExtendedDataAsciiString
             DataValue(0) = "Land Form"
             DataValue(1) = frm_Grade_Feature_Line.Design_Surface.Text & "MAX"
             newSnapped_Part1.SetXData(GroupCode, DataValue)
@@ -240,8 +240,8 @@ Partial Public Class Create_Edit_Bay
             End If
 
             'Attach XDATA
-            GroupCode(0) = 1001
-            GroupCode(1) = 1000
+            GroupCode(0) = DxfCode.ExtendedDataRegAppName
+            GroupCode(1) = DxfCode.ExtendedDataAsciiString
             DataValue(0) = "Land Form"
             DataValue(1) = frm_Grade_Feature_Line.Design_Surface.Text & "MIN"
             newSnapped_Part1.SetXData(GroupCode, DataValue)

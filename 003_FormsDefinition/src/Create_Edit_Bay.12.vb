@@ -602,8 +602,8 @@ ByRef Single_Point As Boolean, ByRef Apply_Extra_Labels As Boolean, ByVal Delete
                             LPt(1) = Ldr_Y + Calc_Settings.Y_Offset
                             Step_Start = Step_Start + (LForm_Label_Styles(LSI).Text_Height)
 
-                            oType(0) = 1001 'AcXdataAppName
-                            oType(1) = 1000 'AcXdataString
+                            oType(0) = Autodesk.AutoCAD.DatabaseServices.DxfCode.ExtendedDataRegAppName 'AcXdataAppName
+                            oType(1) = Autodesk.AutoCAD.DatabaseServices.DxfCode.ExtendedDataAsciiString 'AcXdataString
                             DXFCodes(0) = "Land Form"
                             DXFCodes(1) = aDesign_Surface
 
@@ -755,8 +755,8 @@ ByRef Single_Point As Boolean, ByRef Apply_Extra_Labels As Boolean, ByVal Delete
                     Bay_Text_Point(2) = 0
 
 
-                    oType(0) = 1001 'AcXdataAppName
-                    oType(1) = 1000 'AcXdataString
+                    oType(0) = Autodesk.AutoCAD.DatabaseServices.DxfCode.ExtendedDataRegAppName 'AcXdataAppName
+                    oType(1) = Autodesk.AutoCAD.DatabaseServices.DxfCode.ExtendedDataAsciiString 'AcXdataString
                     DXFCodes(0) = "Land Form"
                     DXFCodes(1) = Design_Surface.Text + "BTEXT"
 

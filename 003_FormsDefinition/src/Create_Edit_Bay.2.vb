@@ -245,7 +245,7 @@ Partial Public Class Create_Edit_Bay
                                     ' This XData tag of "Land Form" plus the surface name is what
                                     ' the clean-up at 134 matches on, so both places must keep the
                                     ' same layout.
-                                    dxfCODES(0) = 1001 : dxfCODES(1) = 1000 : dxfDATA(0) = "Land Form" : dxfDATA(1) = bay_surface
+                                    dxfCODES(0) = DxfCode.ExtendedDataRegAppName : dxfCODES(1) = DxfCode.ExtendedDataAsciiString : dxfDATA(0) = "Land Form" : dxfDATA(1) = bay_surface
                                     ' The extra parentheses pass the arrays by value to the COM
                                     ' call.
                                     vDummyLine.SetXData((dxfCODES), (dxfDATA))
@@ -267,7 +267,7 @@ Partial Public Class Create_Edit_Bay
                                 agdPoint(0) = x - X_Spacing / 2 : agdPoint(1) = y - Y_Spacing / 2 : agdPoint(2) = 0
                                 aZPoint(0) = x - X_Spacing / 2 : aZPoint(1) = ymax - Y_Spacing / 2 : aZPoint(2) = 0
                                 vDummyLine = ThisDrawing.ModelSpace.AddLine(agdPoint, aZPoint)
-                                dxfCODES(0) = 1001 : dxfCODES(1) = 1000 : dxfDATA(0) = "Land Form" : dxfDATA(1) = bay_surface
+                                dxfCODES(0) = DxfCode.ExtendedDataRegAppName : dxfCODES(1) = DxfCode.ExtendedDataAsciiString : dxfDATA(0) = "Land Form" : dxfDATA(1) = bay_surface
                                 vDummyLine.SetXData((dxfCODES), (dxfDATA))
                                 vDummyLine.Linetype = Global_Settings.DG_Linetype
                                 vDummyLine.Layer = Global_Settings.DG_Layer
