@@ -495,7 +495,7 @@ Partial Public Class Grade_Feature_Line
 
     Public Function PathExists(ByVal Pathname As String, Optional ByVal IsFolder As Boolean = False) As Boolean
         ' Dir returns "" when nothing matches. Folders count only when IsFolder is set.
-        PathExists = (Dir(Pathname, vbReadOnly + vbHidden + vbSystem + vbArchive + IIf(IsFolder, vbDirectory, 0)) <> "")
+        PathExists = (Dir(Pathname, vbReadOnly + vbHidden + vbSystem + vbArchive + IIf(IsFolder, vbDirectory, vbNormal)) <> "")
     End Function
 
     '----------------------------------------------------
