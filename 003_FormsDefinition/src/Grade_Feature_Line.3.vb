@@ -30,9 +30,8 @@ Partial Public Class Grade_Feature_Line
         Dim Point_Start As Object
         Dim Obj As Object
         Dim objFeatureLine As Autodesk.AECC.Interop.Land.AeccLandFeatureLine
-        Dim Point_Center As Object
+        Dim FL_Points As Object
         Dim temp As Object
-        Dim temp1 As String
         Dim count As Integer
         Dim Obj_Dname As Object
 
@@ -58,7 +57,7 @@ Partial Public Class Grade_Feature_Line
             ' The bay name is required. The jump skips grading, but the form is still
             ' recalculated, re-shown and reloaded below.
             If Design_Surface.Text = "" Then
-                temp1 = MsgBox("Please enter a name for the Bay.", MsgBoxStyle.Exclamation)
+                MsgBox("Please enter a name for the Bay.", MsgBoxStyle.Exclamation)
                 GoTo skiptitle1
             End If
 
@@ -67,7 +66,7 @@ Partial Public Class Grade_Feature_Line
             Temp2.Text = Hinge_Point_Ch.Text
             ' Update the bay name field with the content from the Feature line field
             Temp3.Text = Feature_Line.Text
-            temp1 = Save_Grade_Form()
+            Save_Grade_Form()
 
             ' Picking in the drawing needs the modeless form out of the way. Editor interaction
             ' ends when the Using block is disposed.
@@ -79,7 +78,7 @@ Partial Public Class Grade_Feature_Line
                 acSSet = Nothing
                 acSSet = setSelection("*FEATURE*")
                 ' If several feature lines share the name, the last one wins. If none match,
-                ' Point_Center stays Nothing, the indexing below throws, and the Catch shows why
+                ' FL_Points stays Nothing, the indexing below throws, and the Catch shows why
                 ' and resumes at skiptitle1 without grading.
                 For count = 0 To acSSet.Count - 1
 
@@ -93,7 +92,7 @@ Partial Public Class Grade_Feature_Line
                         If objFeatureLine.DisplayName = Feature_Line.Text Then
 
                             oFeature = objFeatureLine
-                            Point_Center = oFeature.GetPoints(Autodesk.AECC.Interop.Land.AeccLandFeatureLinePointType.aeccLandFeatureLinePointAll)
+                            FL_Points = oFeature.GetPoints(Autodesk.AECC.Interop.Land.AeccLandFeatureLinePointType.aeccLandFeatureLinePointAll)
 
                         End If
 
@@ -112,9 +111,9 @@ Partial Public Class Grade_Feature_Line
 
                 Dim pt(2) As Double
 
-                pt(0) = Point_Center(Point_Start)
-                pt(1) = Point_Center(Point_Start + 1)
-                pt(2) = Point_Center(Point_Start + 2)
+                pt(0) = FL_Points(Point_Start)
+                pt(1) = FL_Points(Point_Start + 1)
+                pt(2) = FL_Points(Point_Start + 2)
 
                 ' Passing the hinge point as the base point draws a rubber band from it while the
                 ' direction is picked.
@@ -126,7 +125,7 @@ Partial Public Class Grade_Feature_Line
                 GA_X.Text = Point3(0)
                 GA_Y.Text = Point3(1)
 
-                temp1 = Save_Grade_Form()
+                Save_Grade_Form()
 
                 ' Form values are copied into typed locals so Grade_Bay receives numbers rather
                 ' than control text.
@@ -147,8 +146,8 @@ Partial Public Class Grade_Feature_Line
                 Dim Design_SurfaceF As String
                 Design_SurfaceF = Design_Surface.Text
 
-                temp1 = Grade_Bay(FL_Field, Hinge_PointF, GA_XF, GA_YF, Hinge_Point_Ch_ListCount, a_GradeF, Hinge_Point_ZF, Design_SurfaceF)
-                temp1 = Save_Grade_Form()
+                Grade_Bay(FL_Field, Hinge_PointF, GA_XF, GA_YF, Hinge_Point_Ch_ListCount, a_GradeF, Hinge_Point_ZF, Design_SurfaceF)
+                Save_Grade_Form()
             End Using
         Catch ex As System.Runtime.InteropServices.COMException
             ' The pick was cancelled.
@@ -177,9 +176,8 @@ skiptitle1:
         Dim Point_Start As Object
         Dim Obj As Object
         Dim objFeatureLine As Autodesk.AECC.Interop.Land.AeccLandFeatureLine
-        Dim Point_Center As Object
+        Dim FL_Points As Object
         Dim temp As Object
-        Dim temp1 As String
         Dim count As Integer
         Dim Obj_Dname As Object
 
@@ -195,7 +193,7 @@ skiptitle1:
             End If
 
             If Design_Surface.Text = "" Then
-                temp1 = MsgBox("Please enter a name for the Bay.", MsgBoxStyle.Exclamation)
+                MsgBox("Please enter a name for the Bay.", MsgBoxStyle.Exclamation)
                 ' Leaves the Try and so ends the routine with nothing saved or graded.
                 Exit Try
             End If
@@ -203,7 +201,7 @@ skiptitle1:
             Temp2.Text = Hinge_Point_Ch.Text
             ' Update the bay name field with the content from the Feature line field
             Temp3.Text = Feature_Line.Text
-            temp1 = Save_Grade_Form()
+            Save_Grade_Form()
 
             Dim acSSet As AcadSelectionSet
             acSSet = Nothing
@@ -221,7 +219,7 @@ skiptitle1:
                         If objFeatureLine.DisplayName = Feature_Line.Text Then
 
                             oFeature = objFeatureLine
-                            Point_Center = oFeature.GetPoints(Autodesk.AECC.Interop.Land.AeccLandFeatureLinePointType.aeccLandFeatureLinePointAll)
+                            FL_Points = oFeature.GetPoints(Autodesk.AECC.Interop.Land.AeccLandFeatureLinePointType.aeccLandFeatureLinePointAll)
 
                         End If
 
@@ -239,9 +237,9 @@ skiptitle1:
 
             Dim pt(2) As Double
 
-            pt(0) = Point_Center(Point_Start)
-            pt(1) = Point_Center(Point_Start + 1)
-            pt(2) = Point_Center(Point_Start + 2)
+            pt(0) = FL_Points(Point_Start)
+            pt(1) = FL_Points(Point_Start + 1)
+            pt(2) = FL_Points(Point_Start + 2)
 
             If Grade_Angle.Text = "Not Set" Or Grade_Angle.Text = "" Then
                 Grade_Angle.Text = "Set"
@@ -254,7 +252,7 @@ skiptitle1:
 
             GA_X.Text = x_end
             GA_Y.Text = y_end
-            temp1 = Save_Grade_Form()
+            Save_Grade_Form()
 
             Dim FL_Field As String
             FL_Field = Feature_Line.Text
@@ -273,8 +271,8 @@ skiptitle1:
             Dim Design_SurfaceF As String
             Design_SurfaceF = Design_Surface.Text
 
-            temp1 = Grade_Bay(FL_Field, Hinge_PointF, GA_XF, GA_YF, Hinge_Point_Ch_ListCount, a_GradeF, Hinge_Point_ZF, Design_SurfaceF)
-            temp1 = Save_Grade_Form()
+            Grade_Bay(FL_Field, Hinge_PointF, GA_XF, GA_YF, Hinge_Point_Ch_ListCount, a_GradeF, Hinge_Point_ZF, Design_SurfaceF)
+            Save_Grade_Form()
         Catch ex As System.Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation)
         End Try
@@ -288,13 +286,12 @@ skiptitle1:
     End Sub
 
     Private Sub CommandButton12_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles CommandButton12.Click
-        Dim result As String
 
         ' Labels are written after the volumes, and the regen makes them visible in the active
         ' viewport.
-        result = Calculate_Volumes((Design_Surface.Text), (Natural_Surface.Text))
+        Calculate_Volumes((Design_Surface.Text), (Natural_Surface.Text))
 
-        result = frm_Create_Edit_Bay.AutoCAD_Label_Output((Design_Surface.Text), (Natural_Surface.Text))
+        frm_Create_Edit_Bay.AutoCAD_Label_Output((Design_Surface.Text), (Natural_Surface.Text))
 
         ThisDrawing.Regen(AcRegenType.acActiveViewport)
 
@@ -312,8 +309,7 @@ skiptitle1:
 
 
     Private Sub CommandButton20_Click()
-        Dim temp1 As String
-        temp1 = Save_Grade_Form()
+        Save_Grade_Form()
 
     End Sub
 
@@ -331,7 +327,6 @@ skiptitle1:
 
     Private Sub CommandButton27_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles CommandButton27.Click
 
-        Dim result As Double
         Save_Grade_Form()
 
         Open_Global_Settings()
@@ -354,15 +349,15 @@ skiptitle1:
         frm_Create_Edit_Bay.Design_Surface.Text = Design_Surface.Text
         ' The first pass uses the global grid spacing for both axes. The pass after balancing uses
         ' the calculation settings' X and Y spacing.
-        result = frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Global_Settings.GS, Global_Settings.GS, (Design_Surface.Text), "1", (Natural_Surface.Text))
+        frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Global_Settings.GS, Global_Settings.GS, (Design_Surface.Text), "1", (Natural_Surface.Text))
 
-        result = Save_Grade_Form()
+        Save_Grade_Form()
         frm_Create_Edit_Bay.Build_Volume_Surface()
-        result = frm_Create_Edit_Bay.Volume_Output("1", (Design_Surface.Text), "A")
+        frm_Create_Edit_Bay.Volume_Output("1", (Design_Surface.Text), "A")
         frm_Create_Edit_Bay.Delete_Volume_Surface(Feature_Line.Text & "_Volume")
 
 
-        result = Save_Grade_Form()
+        Save_Grade_Form()
 
         Dim updated_result As Double
         Text = "Calculating Balance..."
@@ -378,19 +373,19 @@ skiptitle1:
             Surface_Adjust.Text = "Adjust Surface by " & updated_result & " to achieve best fit."
         End If
 
-        result = Save_Grade_Form()
+        Save_Grade_Form()
 
         Text = "Re-calculating Volumes..."
         frm_Create_Edit_Bay.Natural_Surface.Text = Natural_Surface.Text
         frm_Create_Edit_Bay.Design_Surface.Items.Clear()
         frm_Create_Edit_Bay.Design_Surface.Items.Add(Design_Surface.Text)
         frm_Create_Edit_Bay.Design_Surface.Text = Design_Surface.Text
-        result = frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Calc_Settings.CG_X, Calc_Settings.CG_Y, (Design_Surface.Text), "1", (Natural_Surface.Text))
+        frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Calc_Settings.CG_X, Calc_Settings.CG_Y, (Design_Surface.Text), "1", (Natural_Surface.Text))
         frm_Create_Edit_Bay.Build_Volume_Surface()
-        result = frm_Create_Edit_Bay.Volume_Output("1", (Design_Surface.Text), "A")
+        frm_Create_Edit_Bay.Volume_Output("1", (Design_Surface.Text), "A")
         frm_Create_Edit_Bay.Delete_Volume_Surface(Feature_Line.Text & "_Volume")
 
-        result = Save_Grade_Form()
+        Save_Grade_Form()
 
         Text = "Create/Edit Bay"
 
@@ -457,22 +452,22 @@ skiptitle1:
 
     Private Sub CommandButton3_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles CommandButton3.Click
         Dim acSSet As AcadSelectionSet
-        Dim Boundary As Object
+        Dim Hinge_Pick As Object
         Dim Obj As Object
         Dim Obj_Dname As String
         Dim objFeatureLine As Autodesk.AECC.Interop.Land.AeccLandFeatureLine
-        Dim Point_Center As Object
+        Dim FL_Points As Object
         Dim Num_of_Points As Integer
         Dim AcadPoint1 As AcadPoint
-        Dim grid_point(2) As Double
-        Dim acadPLineObj As AcadLWPolyline
+        Dim FL_Vertex(2) As Double
+        Dim Pick_Square As AcadLWPolyline
         Dim count, count1 As Integer
         Dim X, Y As Double
         Dim Tolerance As Object
         Dim coords(9) As Double
         Dim cntr, cntr1 As Integer
         Dim ed As Editor = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Editor
-        Point_Center = Nothing
+        FL_Points = Nothing
 
         Open_Global_Settings()
         Tolerance = Global_Settings.Pick_Tolerance
@@ -488,31 +483,31 @@ skiptitle1:
                 ' A square of side 2*Tolerance is built around the pick, and the fifth corner repeats
                 ' the first to close it. For example, tolerance 0.5 at (100, 200) spans 99.5 to 100.5
                 ' and 199.5 to 200.5.
-                Boundary = ThisDrawing.Utility.GetPoint(, "Select Hinge Point: ")
-                X = Boundary(0) - Tolerance
-                Y = Boundary(1) - Tolerance
+                Hinge_Pick = ThisDrawing.Utility.GetPoint(, "Select Hinge Point: ")
+                X = Hinge_Pick(0) - Tolerance
+                Y = Hinge_Pick(1) - Tolerance
                 coords(0) = X
                 coords(1) = Y
-                X = Boundary(0) - Tolerance
-                Y = Boundary(1) + Tolerance
+                X = Hinge_Pick(0) - Tolerance
+                Y = Hinge_Pick(1) + Tolerance
                 coords(2) = X
                 coords(3) = Y
-                X = Boundary(0) + Tolerance
-                Y = Boundary(1) + Tolerance
+                X = Hinge_Pick(0) + Tolerance
+                Y = Hinge_Pick(1) + Tolerance
                 coords(4) = X
                 coords(5) = Y
-                X = Boundary(0) + Tolerance
-                Y = Boundary(1) - Tolerance
+                X = Hinge_Pick(0) + Tolerance
+                Y = Hinge_Pick(1) - Tolerance
                 coords(6) = X
                 coords(7) = Y
-                X = Boundary(0) - Tolerance
-                Y = Boundary(1) - Tolerance
+                X = Hinge_Pick(0) - Tolerance
+                Y = Hinge_Pick(1) - Tolerance
                 coords(8) = X
                 coords(9) = Y
 
                 ' Add a lightweight polyline in ModelSpace
 
-                acadPLineObj = ThisDrawing.ModelSpace.AddLightWeightPolyline(coords)
+                Pick_Square = ThisDrawing.ModelSpace.AddLightWeightPolyline(coords)
 
 
                 acSSet = Nothing
@@ -529,7 +524,7 @@ skiptitle1:
                         ' This matches against FL_Display, not Feature_Line.
                         If objFeatureLine.DisplayName = FL_Display.Text Then
 
-                            Point_Center = objFeatureLine.GetPoints(Autodesk.AECC.Interop.Land.AeccLandFeatureLinePointType.aeccLandFeatureLinePointAll)
+                            FL_Points = objFeatureLine.GetPoints(Autodesk.AECC.Interop.Land.AeccLandFeatureLinePointType.aeccLandFeatureLinePointAll)
 
                             Num_of_Points = objFeatureLine.PointsCount
 
@@ -545,10 +540,10 @@ skiptitle1:
                 ' fall inside, the last one is selected.
                 For cntr = 0 To Num_of_Points - 1
                     Try
-                        grid_point(0) = Point_Center(cntr1)
-                        grid_point(1) = Point_Center(cntr1 + 1)
+                        FL_Vertex(0) = FL_Points(cntr1)
+                        FL_Vertex(1) = FL_Points(cntr1 + 1)
 
-                        If frm_Create_Edit_Bay.PtIsInsideLWP(grid_point, acadPLineObj) Then
+                        If frm_Create_Edit_Bay.PtIsInsideLWP(FL_Vertex, Pick_Square) Then
                             Hinge_Point_Ch.Text = Hinge_Point_Ch.Items.Item(cntr).ToString
                             jHP.Text = cntr
                         End If
@@ -564,7 +559,7 @@ skiptitle1:
             Finally
                 ' The square is only a temporary test boundary and is removed after the check, also
                 ' when something fails, and the form comes back.
-                If acadPLineObj IsNot Nothing Then acadPLineObj.Delete()
+                If Pick_Square IsNot Nothing Then Pick_Square.Delete()
 
                 acadApp.ShowModelessDialog(frm_Grade_Feature_Line)
             End Try
