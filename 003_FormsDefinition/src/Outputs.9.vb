@@ -4,27 +4,25 @@ Partial Class Outputs
     Inherits System.Windows.Forms.Form
 
     Private Sub Button7_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button7.Click
-        Dim LTableFeatureLine As ListViewItem
-
-        Dim LeveAAcApp, LVar As Object
-        Dim LeveAApsBlock As Object
+        Dim LCivilApp, LDoc As Object
+        Dim LDatabase As Object
         Dim LA As Integer
         Dim LObject_Name As String
 
         ' The Civil 3D Land application is reached through its COM ProgID. When it is Nothing,
         ' nothing is listed.
-        LeveAAcApp = ThisDrawing.application.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3")
-        If IsNothing(LeveAAcApp) Then
+        LCivilApp = ThisDrawing.application.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3")
+        If IsNothing(LCivilApp) Then
             MsgBox("Error creating AeccXUiLand.AeccApplication.13.3, exit.")
         Else
-            LVar = LeveAAcApp.ActiveDocument
-            LeveAApsBlock = LVar.Database
+            LDoc = LCivilApp.ActiveDocument
+            LDatabase = LDoc.Database
             Dim LSites As AECCLAND.AeccSites
             Dim LSite As AECCLAND.AeccSite
-            LSites = LVar.Sites
+            LSites = LDoc.Sites
             Dim LSurfaces As AECCLAND.AeccSurfaces
             Dim LSurface As AECCLAND.AeccSurface
-            LSurfaces = LVar.Surfaces
+            LSurfaces = LDoc.Surfaces
 
 
             For Each LSite In LSites
@@ -42,7 +40,7 @@ Partial Class Outputs
                         LTemp = Mid(LSurface.Description, 1, 2)
                         LTemp = UCase(LTemp)
                         If LTemp = "B-" Then
-                            LTableFeatureLine = TableOutput.Items.Add(LObject_Name)
+                            TableOutput.Items.Add(LObject_Name)
                         End If
                     Next
 
@@ -79,32 +77,32 @@ Partial Class Outputs
 
     Private Sub CommandButton27_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CommandButton27.Click
         Dim LX, LY As Integer
-        Dim LZ1 As Integer = 9999
-        Dim LZ2, LZ3 As String
+        Dim LSlot As Integer = 9999
+        Dim LAnswer As String
 
 
         Try
             LX = 0
-            Dim LNum As Integer
-            Dim LF_Settings As Boolean
+            Dim LFree_Slot As Integer
+            Dim LFree_Found As Boolean
             Do
                 ' Takes the first slot from 0 to 122 whose Table_Name is empty. A blank name marks
-                ' a slot as free. LF_Settings stops later empty slots from replacing the first
+                ' a slot as free. LFree_Found stops later empty slots from replacing the first
                 ' one.
-                If LForm_Table_Styles(LX).Table_Name = "" And LF_Settings = False Then LNum = LX : LF_Settings = True
+                If LForm_Table_Styles(LX).Table_Name = "" And LFree_Found = False Then LFree_Slot = LX : LFree_Found = True
                 LX = LX + 1
             Loop While LX <= 122
-            LZ1 = LNum
+            LSlot = LFree_Slot
             For LX = 0 To Table_List.Items.Count - 1
                 ' A new style goes into the free slot found above. If the typed name is already in
                 ' Table_List, the user must confirm, and declining leaves every slot unchanged.
                 If Table_List.Text = Table_List.Items.Item(LX) Then
-                    LZ2 = MsgBox("Are you sure you want to replace existing style?", MsgBoxStyle.YesNo)
-                    If LZ2 = vbYes Then
+                    LAnswer = MsgBox("Are you sure you want to replace existing style?", MsgBoxStyle.YesNo)
+                    If LAnswer = vbYes Then
                         For LY = 0 To 122
                             ' Redirects the write to the slot already holding this name. If
                             ' several slots match, the last one wins.
-                            If LForm_Table_Styles(LY).Table_Name = Table_List.Text Then LZ1 = LY
+                            If LForm_Table_Styles(LY).Table_Name = Table_List.Text Then LSlot = LY
                         Next
                     Else
                         Exit Sub
@@ -114,32 +112,32 @@ Partial Class Outputs
             ' The name, title and style are stored before the columns are converted. If a width or
             ' DP below is not numeric, CShort throws and the empty catch ends the handler with
             ' these fields already written.
-            LForm_Table_Styles(LZ1).Table_Name = Table_List.Text
-            LForm_Table_Styles(LZ1).Table_Title = Table_Title.Text
-            LForm_Table_Styles(LZ1).ACAD_Style = ACAD_Styles.Text
+            LForm_Table_Styles(LSlot).Table_Name = Table_List.Text
+            LForm_Table_Styles(LSlot).Table_Title = Table_Title.Text
+            LForm_Table_Styles(LSlot).ACAD_Style = ACAD_Styles.Text
 
             ' Columns are copied in list order. Subitem indices 1 to 6 must match the order in
             ' which CommandButton23 adds them: heading, width, suffix, DP, extra row, prefix.
             For LX = 0 To Cols_List.Items.Count - 1
-                LForm_Table_Styles(LZ1).COL_Entries(LX).Variable = Cols_List.Items(LX).Text
-                LForm_Table_Styles(LZ1).COL_Entries(LX).COL_Heading = Cols_List.Items(LX).SubItems(1).Text
-                LForm_Table_Styles(LZ1).COL_Entries(LX).Width = CShort(Cols_List.Items(LX).SubItems(2).Text)
-                LForm_Table_Styles(LZ1).COL_Entries(LX).Suffix = Cols_List.Items(LX).SubItems(3).Text
-                LForm_Table_Styles(LZ1).COL_Entries(LX).DP = CShort(Cols_List.Items(LX).SubItems(4).Text)
-                LForm_Table_Styles(LZ1).COL_Entries(LX).Extra_Row = Cols_List.Items(LX).SubItems(5).Text
-                LForm_Table_Styles(LZ1).COL_Entries(LX).Prefix = Cols_List.Items(LX).SubItems(6).Text
+                LForm_Table_Styles(LSlot).COL_Entries(LX).Variable = Cols_List.Items(LX).Text
+                LForm_Table_Styles(LSlot).COL_Entries(LX).COL_Heading = Cols_List.Items(LX).SubItems(1).Text
+                LForm_Table_Styles(LSlot).COL_Entries(LX).Width = CShort(Cols_List.Items(LX).SubItems(2).Text)
+                LForm_Table_Styles(LSlot).COL_Entries(LX).Suffix = Cols_List.Items(LX).SubItems(3).Text
+                LForm_Table_Styles(LSlot).COL_Entries(LX).DP = CShort(Cols_List.Items(LX).SubItems(4).Text)
+                LForm_Table_Styles(LSlot).COL_Entries(LX).Extra_Row = Cols_List.Items(LX).SubItems(5).Text
+                LForm_Table_Styles(LSlot).COL_Entries(LX).Prefix = Cols_List.Items(LX).SubItems(6).Text
             Next
             ' Blanks the 20 entries after the last copied column. This keeps columns from an
             ' earlier, longer definition of the slot out of the saved style. With 3 columns,
             ' entries 3 to 22 are cleared.
             For LX = 1 To 20
-                LForm_Table_Styles(LZ1).COL_Entries(LX - 1 + Cols_List.Items.Count).Variable = ""
-                LForm_Table_Styles(LZ1).COL_Entries(LX - 1 + Cols_List.Items.Count).COL_Heading = ""
-                LForm_Table_Styles(LZ1).COL_Entries(LX - 1 + Cols_List.Items.Count).Width = CShort("0")
-                LForm_Table_Styles(LZ1).COL_Entries(LX - 1 + Cols_List.Items.Count).Suffix = ""
-                LForm_Table_Styles(LZ1).COL_Entries(LX - 1 + Cols_List.Items.Count).DP = CShort("0")
-                LForm_Table_Styles(LZ1).COL_Entries(LX - 1 + Cols_List.Items.Count).Extra_Row = ""
-                LForm_Table_Styles(LZ1).COL_Entries(LX - 1 + Cols_List.Items.Count).Prefix = ""
+                LForm_Table_Styles(LSlot).COL_Entries(LX - 1 + Cols_List.Items.Count).Variable = ""
+                LForm_Table_Styles(LSlot).COL_Entries(LX - 1 + Cols_List.Items.Count).COL_Heading = ""
+                LForm_Table_Styles(LSlot).COL_Entries(LX - 1 + Cols_List.Items.Count).Width = CShort("0")
+                LForm_Table_Styles(LSlot).COL_Entries(LX - 1 + Cols_List.Items.Count).Suffix = ""
+                LForm_Table_Styles(LSlot).COL_Entries(LX - 1 + Cols_List.Items.Count).DP = CShort("0")
+                LForm_Table_Styles(LSlot).COL_Entries(LX - 1 + Cols_List.Items.Count).Extra_Row = ""
+                LForm_Table_Styles(LSlot).COL_Entries(LX - 1 + Cols_List.Items.Count).Prefix = ""
             Next
             ' The lists are cleared before saving and reopening, so Load_Output_Form rebuilds them
             ' from the saved styles rather than appending to stale items.
@@ -148,7 +146,7 @@ Partial Class Outputs
             Bay_List.Items.Clear()
             Save_Table_Styles()
             Open_Table_Styles()
-            LZ3 = Load_Output_Form()
+            Load_Output_Form()
 
         Catch ex As Exception
 
@@ -162,7 +160,6 @@ Partial Class Outputs
 
     Private Sub CommandButton17_Click()
         On Error Resume Next
-        Dim LZ3 As String
         Dim LY As Integer
         Dim LPos As Integer
         For LX = 0 To Label_Output.Items.Count - 1
@@ -170,12 +167,12 @@ Partial Class Outputs
             ' and reopened. The grade form then acts on that bay before its volumes and labels are
             ' run.
             frm_Grade_Feature_Line.Temp3.Text = Label_Output.Items(LX).Text
-            LZ3 = Open_Settings_File()
-            LZ3 = Save_Settings_File()
-            LZ3 = Open_Settings_File()
-            LZ3 = frm_Grade_Feature_Line.ACT_Grade_FL_Form()
+            Open_Settings_File()
+            Save_Settings_File()
+            Open_Settings_File()
+            frm_Grade_Feature_Line.ACT_Grade_FL_Form()
 
-            LZ3 = frm_Grade_Feature_Line.Calculate_Volumes(Label_Output.Items(LX).Text, frm_Grade_Feature_Line.Natural_Surface.Text)
+            frm_Grade_Feature_Line.Calculate_Volumes(Label_Output.Items(LX).Text, frm_Grade_Feature_Line.Natural_Surface.Text)
             ' Finds the label style slot by the name in column 1, with the last match winning.
             ' LPos is not reset for each row, so a row whose style name is not found uses the
             ' previous row's index, or 0 for the first row.
@@ -184,7 +181,7 @@ Partial Class Outputs
             Next
 
             ' Labels are generated only after volumes are calculated for the same bay.
-            LZ3 = frm_Create_Edit_Bay.Generate_Labels(Label_Output.Items(LX).Text, LPos, False, False, True)
+            frm_Create_Edit_Bay.Generate_Labels(Label_Output.Items(LX).Text, LPos, False, False, True)
 
         Next
     End Sub
@@ -199,11 +196,11 @@ Partial Class Outputs
 
     Private Sub CommandButton22_Click()
         Dim LX As Integer
-        Dim LZ2 As String
+        Dim LAnswer As String
         Dim TFIND As Boolean = True
 
-        LZ2 = MsgBox("Are you sure you want to delete the style " & Object_List.Text & "?", MsgBoxStyle.YesNo)
-        If LZ2 = vbYes Then
+        LAnswer = MsgBox("Are you sure you want to delete the style " & Object_List.Text & "?", MsgBoxStyle.YesNo)
+        If LAnswer = vbYes Then
 
             ' Only the first slot with a matching name is cleared; TFIND blocks any later matches.
             ' An empty LS_Name frees the slot for reuse.
@@ -211,8 +208,7 @@ Partial Class Outputs
                 If Object_List.Text = LForm_Label_Styles(LX).LS_Name And TFIND = True Then Object_List.Text = "" : LForm_Label_Styles(LX).LS_Name = "" : TFIND = False
             Next
             Save_Label_Styles()
-            Dim LZ3 As String
-            LZ3 = Load_Output_Form()
+            Load_Output_Form()
         End If
     End Sub
 
@@ -235,54 +231,54 @@ Partial Class Outputs
 
     Private Sub CommandButton27_Click()
         Dim LX, LY As Integer
-        Dim LZ1 As Integer = 9999
-        Dim LZ2, LZ3 As String
+        Dim LSlot As Integer = 9999
+        Dim LAnswer As String
 
-        Dim LNum As Integer
-        Dim LF_Settings As Boolean
+        Dim LFree_Slot As Integer
+        Dim LFree_Found As Boolean
         For LX = 0 To 122
-            If LForm_Table_Styles(LX).Table_Name = "" And LF_Settings = False Then LNum = LX : LF_Settings = True
+            If LForm_Table_Styles(LX).Table_Name = "" And LFree_Found = False Then LFree_Slot = LX : LFree_Found = True
         Next
-        LZ1 = LNum
+        LSlot = LFree_Slot
         For LX = 0 To Table_List.Items.Count - 1
             If Table_List.Text = Table_List.Items.Item(LX) Then
-                LZ2 = MsgBox("Are you sure you want to replace existing style?", MsgBoxStyle.YesNo)
-                If LZ2 = "6" Then
+                LAnswer = MsgBox("Are you sure you want to replace existing style?", MsgBoxStyle.YesNo)
+                If LAnswer = "6" Then
                     For LY = 0 To 122
-                        If LForm_Table_Styles(LY).Table_Name = Table_List.Text Then LZ1 = LY
+                        If LForm_Table_Styles(LY).Table_Name = Table_List.Text Then LSlot = LY
                     Next
                 Else
                     Exit Sub
                 End If
             End If
         Next
-        LForm_Table_Styles(LZ1).Table_Name = Table_List.Text
-        LForm_Table_Styles(LZ1).Table_Title = Table_Title.Text
-        LForm_Table_Styles(LZ1).ACAD_Style = ACAD_Styles.Text
+        LForm_Table_Styles(LSlot).Table_Name = Table_List.Text
+        LForm_Table_Styles(LSlot).Table_Title = Table_Title.Text
+        LForm_Table_Styles(LSlot).ACAD_Style = ACAD_Styles.Text
 
         For LX = 1 To Cols_List.Items.Count
-            LForm_Table_Styles(LZ1).COL_Entries(LX - 1).Variable = Cols_List.Items(LX).Text
-            LForm_Table_Styles(LZ1).COL_Entries(LX - 1).COL_Heading = Cols_List.Items(LX).SubItems(1).Text
-            LForm_Table_Styles(LZ1).COL_Entries(LX - 1).Width = Cols_List.Items(LX).SubItems(2).Text
-            LForm_Table_Styles(LZ1).COL_Entries(LX - 1).Suffix = Cols_List.Items(LX).SubItems(3).Text
-            LForm_Table_Styles(LZ1).COL_Entries(LX - 1).DP = Cols_List.Items(LX).SubItems(4).Text
-            LForm_Table_Styles(LZ1).COL_Entries(LX - 1).Extra_Row = Cols_List.Items(LX).SubItems(5).Text
+            LForm_Table_Styles(LSlot).COL_Entries(LX - 1).Variable = Cols_List.Items(LX).Text
+            LForm_Table_Styles(LSlot).COL_Entries(LX - 1).COL_Heading = Cols_List.Items(LX).SubItems(1).Text
+            LForm_Table_Styles(LSlot).COL_Entries(LX - 1).Width = Cols_List.Items(LX).SubItems(2).Text
+            LForm_Table_Styles(LSlot).COL_Entries(LX - 1).Suffix = Cols_List.Items(LX).SubItems(3).Text
+            LForm_Table_Styles(LSlot).COL_Entries(LX - 1).DP = Cols_List.Items(LX).SubItems(4).Text
+            LForm_Table_Styles(LSlot).COL_Entries(LX - 1).Extra_Row = Cols_List.Items(LX).SubItems(5).Text
         Next
         On Error Resume Next
         For LX = 1 To 20
-            LForm_Table_Styles(LZ1).COL_Entries(LX - 1 + Cols_List.Items.Count).Variable = ""
-            LForm_Table_Styles(LZ1).COL_Entries(LX - 1 + Cols_List.Items.Count).COL_Heading = ""
-            LForm_Table_Styles(LZ1).COL_Entries(LX - 1 + Cols_List.Items.Count).Width = ""
-            LForm_Table_Styles(LZ1).COL_Entries(LX - 1 + Cols_List.Items.Count).Suffix = ""
-            LForm_Table_Styles(LZ1).COL_Entries(LX - 1 + Cols_List.Items.Count).DP = ""
-            LForm_Table_Styles(LZ1).COL_Entries(LX - 1 + Cols_List.Items.Count).Extra_Row = ""
+            LForm_Table_Styles(LSlot).COL_Entries(LX - 1 + Cols_List.Items.Count).Variable = ""
+            LForm_Table_Styles(LSlot).COL_Entries(LX - 1 + Cols_List.Items.Count).COL_Heading = ""
+            LForm_Table_Styles(LSlot).COL_Entries(LX - 1 + Cols_List.Items.Count).Width = ""
+            LForm_Table_Styles(LSlot).COL_Entries(LX - 1 + Cols_List.Items.Count).Suffix = ""
+            LForm_Table_Styles(LSlot).COL_Entries(LX - 1 + Cols_List.Items.Count).DP = ""
+            LForm_Table_Styles(LSlot).COL_Entries(LX - 1 + Cols_List.Items.Count).Extra_Row = ""
         Next
         Cols_List.Items.Clear()
         Table_List.Items.Clear()
         Bay_List.Items.Clear()
         Save_Table_Styles()
         Open_Table_Styles()
-        LZ3 = Load_Output_Form()
+        Load_Output_Form()
 
     End Sub
 
@@ -290,11 +286,11 @@ Partial Class Outputs
         Try
 
             Dim LX As Integer
-            Dim LZ2 As String
+            Dim LAnswer As String
             Dim TFIND As Boolean = True
 
-            LZ2 = MsgBox("Are you sure you want to delete the style " & Table_List.Text & "?", MsgBoxStyle.YesNo)
-            If LZ2 = vbYes Then
+            LAnswer = MsgBox("Are you sure you want to delete the style " & Table_List.Text & "?", MsgBoxStyle.YesNo)
+            If LAnswer = vbYes Then
 
                 For LX = 0 To 122
                     ' As with label styles, only the first matching table slot is freed, by
@@ -304,7 +300,7 @@ Partial Class Outputs
                     End If
                 Next
                 Save_Table_Styles()
-                Dim LZ3 = Load_Output_Form()
+                Load_Output_Form()
             End If
         Catch ex As Exception
 
