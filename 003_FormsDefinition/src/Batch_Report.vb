@@ -42,32 +42,31 @@ Partial Public Class Batch_Report
     Private Sub CommandButton17_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CommandButton17.Click
 
         Dim i As Integer
-        Dim a As String
-        Dim vtMessage As Object
-        Dim oEtoP As Object
-        Dim oPNTFL As Object
+        Dim oCivilApp As Object
+        Dim oCivilDb As Object
+        Dim oCivilDoc As Object
         Dim oTSurf As AeccSurfaces
         Dim oTsurfE As AeccSurface
-        Dim mvar As AcadApplication
+        Dim oAcadApp As AcadApplication
         Dim c As AeccLandFeatureLine
         Dim oObj As Object
-        Dim FeatureCollection As Object
+        Dim oEntity As Object
 
-        mvar = ThisDrawing.Application
+        oAcadApp = ThisDrawing.Application
 
         ' The Civil 3D land application is reached through this ProgID. If it returns Nothing,
         ' nothing is applied.
-        vtMessage = mvar.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3")
+        oCivilApp = oAcadApp.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3")
 
-        If vtMessage Is Nothing Then
+        If oCivilApp Is Nothing Then
             MsgBox("Error creating AeccXUiLand.AeccApplication.13.3, exit.")
             Exit Sub
         End If
 
-        oPNTFL = vtMessage.ActiveDocument
-        oEtoP = oPNTFL.Database
+        oCivilDoc = oCivilApp.ActiveDocument
+        oCivilDb = oCivilDoc.Database
 
-        With oPNTFL
+        With oCivilDoc
             oTSurf = .Surfaces
         End With
 
@@ -79,15 +78,15 @@ Partial Public Class Batch_Report
             If Batch_Output.Items(i).Checked = True Then
 
                 Dim objs As AcadSelectionSet = Nothing
-                Dim LayerName As String
+                Dim Obj_Name As String
                 Dim n As Integer
 
                 objs = frm_Grade_Feature_Line.SetSelection("*FEATURE*")
                 For n = 0 To objs.Count - 1
-                    FeatureCollection = objs.Item(n)
-                    LayerName = FeatureCollection.ObjectName
-                    If LayerName = "AeccDbFeatureLine" Then
-                        c = FeatureCollection
+                    oEntity = objs.Item(n)
+                    Obj_Name = oEntity.ObjectName
+                    If Obj_Name = "AeccDbFeatureLine" Then
+                        c = oEntity
                         ' If several feature lines share the bay name, the last one found wins. If
                         ' none does, oFeature keeps its previous value.
                         If c.Name = Batch_Output.Items(i).Text Then
@@ -111,18 +110,18 @@ Partial Public Class Batch_Report
                 frm_Grade_Feature_Line.Hinge_Point_Z.Text = Batch_Output.Items(i).SubItems(3).Text
                 ' The grade form is saved after the grade and hinge Z, again after the bearing,
                 ' and once more after Calc_Button. Keep this order when adding steps.
-                a = frm_Grade_Feature_Line.Save_Grade_Form()
+                frm_Grade_Feature_Line.Save_Grade_Form()
 
                 frm_Grade_Feature_Line.Bearing.Text = Batch_Output.Items(i).SubItems(5).Text
                 frm_Grade_Feature_Line.aSet_Bearing()
-                a = frm_Grade_Feature_Line.Save_Grade_Form()
+                frm_Grade_Feature_Line.Save_Grade_Form()
 
                 frm_Grade_Feature_Line.L1.Checked = True
                 frm_Grade_Feature_Line.L2.Checked = True
 
                 frm_Grade_Feature_Line.Calc_Button()
 
-                a = frm_Grade_Feature_Line.Save_Grade_Form()
+                frm_Grade_Feature_Line.Save_Grade_Form()
             End If
         Next
         frm_Grade_Feature_Line.Create_Surface.CheckState = System.Windows.Forms.CheckState.Checked
@@ -481,7 +480,7 @@ Partial Public Class Batch_Report
         Dim a As String
         Dim sName As String
         Dim oStreamreader As System.IO.StreamReader
-        Dim mine As ListViewItem
+        Dim newRow As ListViewItem
 
         Try
 
@@ -503,38 +502,38 @@ Partial Public Class Batch_Report
             ' The count line holds the last row's index (Button7 writes Items.Count - 1).
             For i = 0 To Line_Count
                 a = oStreamreader.ReadLine
-                mine = frm_Batch_Report.Batch_Output.Items.Add(a)
+                newRow = frm_Batch_Report.Batch_Output.Items.Add(a)
                 a = oStreamreader.ReadLine
-                mine.SubItems.Add(a)
+                newRow.SubItems.Add(a)
                 a = oStreamreader.ReadLine
-                mine.SubItems.Add(a)
+                newRow.SubItems.Add(a)
                 a = oStreamreader.ReadLine
-                mine.SubItems.Add(a)
+                newRow.SubItems.Add(a)
                 a = oStreamreader.ReadLine
-                mine.SubItems.Add(a)
+                newRow.SubItems.Add(a)
                 a = oStreamreader.ReadLine
-                mine.SubItems.Add(a)
+                newRow.SubItems.Add(a)
                 a = oStreamreader.ReadLine
-                mine.SubItems.Add(a)
+                newRow.SubItems.Add(a)
                 a = oStreamreader.ReadLine
-                mine.SubItems.Add(a)
+                newRow.SubItems.Add(a)
                 a = oStreamreader.ReadLine
-                mine.SubItems.Add(a)
+                newRow.SubItems.Add(a)
                 a = oStreamreader.ReadLine
-                mine.SubItems.Add(a)
+                newRow.SubItems.Add(a)
                 a = oStreamreader.ReadLine
-                mine.SubItems.Add(a)
+                newRow.SubItems.Add(a)
                 a = oStreamreader.ReadLine
-                mine.SubItems.Add(a)
+                newRow.SubItems.Add(a)
                 a = oStreamreader.ReadLine
-                mine.SubItems.Add(a)
+                newRow.SubItems.Add(a)
                 a = oStreamreader.ReadLine
                 ' The row colour follows the Notes value: Current is light blue, Best Fit light
                 ' green and Added light salmon. Any other note keeps the default colour.
-                If a = "Current" Then mine.BackColor = Color.LightBlue
-                If a = "Best Fit" Then mine.BackColor = Color.LightGreen
-                If a = "Added" Then mine.BackColor = Color.LightSalmon
-                mine.SubItems.Add(a)
+                If a = "Current" Then newRow.BackColor = Color.LightBlue
+                If a = "Best Fit" Then newRow.BackColor = Color.LightGreen
+                If a = "Added" Then newRow.BackColor = Color.LightSalmon
+                newRow.SubItems.Add(a)
             Next 'i
 
             oStreamreader.Close()
