@@ -39,12 +39,11 @@ Partial Public Class Bay_Selection
 
         Dim flineName As String
         Dim ft As AeccLandFeatureLine
-        Dim cat As String
 
         Dim i As Integer
         Dim j As Double
 
-        Dim FL_Name As String
+        Dim Desc_Prefix As String
         Dim FL_Category As Double
 
         Dim fltype As String
@@ -56,7 +55,7 @@ Partial Public Class Bay_Selection
 
         Dim FL_No As Integer
         Dim vari As Boolean
-        Dim Laty As String
+        Dim Obj_Name As String
         Dim obj As Object
 
         Try    '#############################################################################################################################
@@ -71,7 +70,7 @@ Partial Public Class Bay_Selection
 
         ' Bay_List.Text is empty when no entry is selected.
         If Bay_List.Text = "" Then
-            cat = MsgBox("No Bay selected.", MsgBoxStyle.Exclamation, "Site_Leveller")
+            MsgBox("No Bay selected.", MsgBoxStyle.Exclamation, "Site_Leveller")
             Return
 
         End If
@@ -88,8 +87,8 @@ Partial Public Class Bay_Selection
 
         For k1 = 0 To objSS.Count - 1
             obj = objSS.Item(k1)
-            Laty = obj.ObjectName
-            If Laty = "AeccDbFeatureLine" Then
+            Obj_Name = obj.ObjectName
+            If Obj_Name = "AeccDbFeatureLine" Then
                 ft = CType(obj, AeccLandFeatureLine)
                 ' The feature line is matched to the bay by name. If several match, the last one
                 ' wins. If none match, oFeature keeps whatever it held before.
@@ -105,9 +104,9 @@ Partial Public Class Bay_Selection
         For i = 0 To acSurs.Count - 1
             ' Change_Bay is filled by the same rule as Bay_List: the description starts with "b-"
             ' or "f-" in either case.
-            FL_Name = Mid(acSurs.Item(i).Description, 1, 2)
-            FL_Name = UCase(FL_Name)
-            If FL_Name = "B-" Or FL_Name = "F-" Then
+            Desc_Prefix = Mid(acSurs.Item(i).Description, 1, 2)
+            Desc_Prefix = UCase(Desc_Prefix)
+            If Desc_Prefix = "B-" Or Desc_Prefix = "F-" Then
                 frm_Grade_Feature_Line.Change_Bay.Items.Add(acSurs.Item(i).Name)
             End If
 
@@ -438,7 +437,7 @@ Partial Public Class Bay_Selection
 
         Dim FL_No As Integer
         Dim vari As Boolean
-        Dim Laty As String
+        Dim Obj_Name As String
         Dim obj As Object
         Dim found As Boolean
 
@@ -459,7 +458,6 @@ Partial Public Class Bay_Selection
         Dim vDelBays(10) As String
         Dim Objn As Integer
 
-        Dim newPtList As String
         Dim clearPt() As String
 
         Dim bayPts() As Double
@@ -499,10 +497,10 @@ Partial Public Class Bay_Selection
         Dim found2 As Boolean
         Dim j2 As Integer
 
-        Dim pttol As Double
+        Dim Elev As Double
 
         found = False
-        pttol = "-99999999"
+        Elev = "-99999999"
 
         '#################################################################################################
         If frm_PickSite.IsDisposed Then
@@ -561,22 +559,22 @@ Partial Public Class Bay_Selection
 
                         If found = False Then
                             Try
-                                pttol = acSur.FindElevationAtXY(pt1(0), pt1(1))
+                                Elev = acSur.FindElevationAtXY(pt1(0), pt1(1))
 
                             Catch ex As System.Exception
-                                pttol = -1
+                                Elev = -1
                             End Try
 
                             If acSur.Description = "f-" Then
 
                             Else
-                                If pttol >= 0 Then
+                                If Elev >= 0 Then
                                     str = Bay_List.Items(j)
                                     found = True
                                 End If
 
                             End If
-                            pttol = "-99999999"
+                            Elev = "-99999999"
                         End If
                     Next
 
@@ -601,8 +599,8 @@ Partial Public Class Bay_Selection
 
                         For k1 = 0 To objSS.Count - 1
                             objTmp2 = objSS.Item(k1)
-                            Laty = objTmp2.ObjectName
-                            If Laty = "AeccDbFeatureLine" Then
+                            Obj_Name = objTmp2.ObjectName
+                            If Obj_Name = "AeccDbFeatureLine" Then
                                 ft = CType(objTmp2, AeccLandFeatureLine)
                                 If ft.Name = FL_Name Then
                                     first = ft
@@ -676,7 +674,7 @@ Partial Public Class Bay_Selection
             mydest.Name = combList
             frm_Grade_Feature_Line.oFeature = mydest
 
-            newPtList = frm_Grade_Feature_Line.Load_Surfaces()
+            frm_Grade_Feature_Line.Load_Surfaces()
             frm_Grade_Feature_Line.Load_Bay(combList)
             frm_Grade_Feature_Line.Calc_Button()
             ShowModelessDialog(frm_Grade_Feature_Line)
@@ -780,11 +778,11 @@ Partial Public Class Bay_Selection
 
             acSurs = objAecAsurDoc.Surfaces
 
-            Dim FL_Name1 As String
+            Dim Desc_Prefix As String
             Dim FL_Name2 As String
             FL_Name2 = BayName
             Dim objTmp3 As Object
-            Dim flineName As String
+            Dim Obj_Name As String
             Dim ft1 As AeccLandFeatureLine
 
             ' ############# 12 NOV 2012 REPLACED
@@ -794,8 +792,8 @@ Partial Public Class Bay_Selection
 
             For k1 = 0 To objSS.Count - 1
                 objTmp3 = objSS.Item(k1)
-                flineName = objTmp3.ObjectName
-                If flineName = "AeccDbFeatureLine" Then
+                Obj_Name = objTmp3.ObjectName
+                If Obj_Name = "AeccDbFeatureLine" Then
                     ft1 = CType(objTmp3, AeccLandFeatureLine)
 
                     If ft1.Name = FL_Name2 Then
@@ -807,9 +805,9 @@ Partial Public Class Bay_Selection
             frm_Grade_Feature_Line.Change_Bay.Items.Clear()
 
             For i = 0 To acSurs.Count - 1
-                FL_Name1 = Mid(acSurs.Item(i).Description, 1, 2)
-                FL_Name1 = UCase(FL_Name1)
-                If FL_Name1 = "B-" Or FL_Name1 = "F-" Then
+                Desc_Prefix = Mid(acSurs.Item(i).Description, 1, 2)
+                Desc_Prefix = UCase(Desc_Prefix)
+                If Desc_Prefix = "B-" Or Desc_Prefix = "F-" Then
                     frm_Grade_Feature_Line.Change_Bay.Items.Add(acSurs.Item(i).Name)
                 End If
 
@@ -890,7 +888,7 @@ Partial Public Class Bay_Selection
 
         Dim acSur As AeccSurface
 
-        Dim flineName As String
+        Dim Obj_Name As String
         Dim ft As AeccLandFeatureLine
         Dim cnt As Integer
         Dim cat As String
@@ -904,8 +902,8 @@ Partial Public Class Bay_Selection
 
             ' An entry that throws while being read is left out of the list.
             Try
-                flineName = acadSSet.Item(i).ObjectName
-                If flineName = "AeccDbFeatureLine" Then
+                Obj_Name = acadSSet.Item(i).ObjectName
+                If Obj_Name = "AeccDbFeatureLine" Then
                     cnt = cnt + 1
                     ft = acadSSet.Item(i)
 
@@ -1007,10 +1005,9 @@ Partial Public Class Bay_Selection
                 frm_Grade_Feature_Line.Grade_Angle.Text = "Set"
                 frm_Grade_Feature_Line.No_Update.Text = "1"
 
-                Dim FL_Name2 As String
-                FL_Name2 = frm_Grade_Feature_Line.Load_Surfaces()
+                frm_Grade_Feature_Line.Load_Surfaces()
 
-                FL_Name2 = Open_Settings_File()
+                Open_Settings_File()
 
                 ShowModelessDialog(frm_Grade_Feature_Line)
             End If
@@ -1051,7 +1048,7 @@ Partial Public Class Bay_Selection
         Dim acSurs As AeccSurfaces
         acSurs = objAecAsurDoc.Surfaces
 
-        Dim FL_Name As String
+        Dim Desc_Prefix As String
         Dim i As Integer
         Dim FL_Category As Double
 
@@ -1060,9 +1057,9 @@ Partial Public Class Bay_Selection
         For i = 0 To acSurs.Count - 1
             ' Only surfaces whose description starts with "b-" or "f-" in either case are listed.
             ' A description shorter than two characters never matches.
-            FL_Name = Mid(acSurs.Item(i).Description, 1, 2)
-            FL_Name = UCase(FL_Name)
-            If FL_Name = "B-" Or FL_Name = "F-" Then
+            Desc_Prefix = Mid(acSurs.Item(i).Description, 1, 2)
+            Desc_Prefix = UCase(Desc_Prefix)
+            If Desc_Prefix = "B-" Or Desc_Prefix = "F-" Then
                 Bay_List.Items.Add(acSurs.Item(i).Name)
             End If
 
@@ -1127,12 +1124,11 @@ Partial Public Class Bay_Selection
 
         Dim FL_No As Integer
         Dim vari As Boolean
-        Dim Laty As String
+        Dim Obj_Name As String
         Dim obj As Object
         Dim found As Boolean
 
         ' update grade for poly
-        Dim bayname As String
 
         Dim obj2 As Object = Nothing
         Dim AcadOb As AcadObject
@@ -1159,7 +1155,6 @@ Partial Public Class Bay_Selection
         Dim ftList() As AeccLandFeatureLine
 
         Dim myflines As AeccLandFeatureLines
-        Dim newPtList As String
 
         Dim ml As Integer
         Dim antv As Integer
@@ -1181,7 +1176,7 @@ Partial Public Class Bay_Selection
 
         Dim first As AeccLandFeatureLine
         Dim f1 As AeccLandFeatureLine
-        Dim newFirst As AeccLandFeatureLine
+        Dim newSecond As AeccLandFeatureLine
 
         Dim Acad3DOb As AcadObject
         Dim vClonedObjPrompt As String
@@ -1199,8 +1194,6 @@ Partial Public Class Bay_Selection
         Dim vLWPID As Object
 
         Dim Bay_Boundary As AeccSurfaceBoundary
-        Dim Bay_Boundary9 As AeccSurfaceBoundary
-        Dim Bay_Boundary8 As AeccSurfaceBoundary
         Dim Bay_Boundary7 As AeccSurfaceBoundary
         Dim Bay_Boundary6 As AeccSurfaceBoundary
 
@@ -1212,7 +1205,7 @@ Partial Public Class Bay_Selection
 
         Dim ga_x1 As Double
         Dim ga_y1 As Double
-        Dim azim As Double
+        Dim grade1 As Double
 
         found = False
 
@@ -1277,9 +1270,9 @@ Partial Public Class Bay_Selection
                 acadSSet = frm_Grade_Feature_Line.SetSelection("*FEATURE*")
                 For i = 0 To acadSSet.Count - 1
                     obj = acadSSet.Item(i)
-                    Laty = obj.ObjectName
+                    Obj_Name = obj.ObjectName
 
-                    If Laty = "AeccDbFeatureLine" Then
+                    If Obj_Name = "AeccDbFeatureLine" Then
                         ft = CType(obj, AeccLandFeatureLine)
 
                         If ft.Name = FL_Name Then   '############################################################################################################################
@@ -1289,7 +1282,7 @@ Partial Public Class Bay_Selection
                                 frm_Grade_Feature_Line = New Grade_Feature_Line
                             End If
 
-                            bayname = frm_Grade_Feature_Line.Load_Surfaces()
+                            frm_Grade_Feature_Line.Load_Surfaces()
                             frm_Grade_Feature_Line.Load_Bay(ft.Name)
 
                             Call frm_Grade_Feature_Line.Load_Grade_Form(ft.Name)
@@ -1306,7 +1299,7 @@ Partial Public Class Bay_Selection
                                 ' deleted. Both new bays are later graded with them.
                                 ga_x1 = frm_Grade_Feature_Line.GA_X.Text
                                 ga_y1 = frm_Grade_Feature_Line.GA_Y.Text
-                                azim = frm_Grade_Feature_Line.a_Grade.Text
+                                grade1 = frm_Grade_Feature_Line.a_Grade.Text
 
                             End If
                         End If
@@ -1339,7 +1332,7 @@ Partial Public Class Bay_Selection
                 ' With Ring8 as the only outer boundary, the border extracted next covers only the
                 ' part of the bay inside the picked outline. That part becomes the bay that keeps
                 ' the original name.
-                Bay_Boundary9 = acSur.Boundaries.Add(Ring8, "Outer", AeccBoundaryType.aeccBoundaryOuter, True, Boundary_Scale)
+                acSur.Boundaries.Add(Ring8, "Outer", AeccBoundaryType.aeccBoundaryOuter, True, Boundary_Scale)
 
 
                 acSur.ExtractBorder(AeccDisplayOrientation.aeccDisplayOrientationPlan)
@@ -1368,7 +1361,7 @@ Partial Public Class Bay_Selection
                 Ring8.Offset(-0.01)
 
                 Ring7 = ThisDrawing.ModelSpace.Item(ThisDrawing.ModelSpace.Count - 1)
-                Bay_Boundary8 = acSur.Boundaries.Add(Ring7, "Hide", AeccBoundaryType.aeccBoundaryHide, True, Boundary_Scale)
+                acSur.Boundaries.Add(Ring7, "Hide", AeccBoundaryType.aeccBoundaryHide, True, Boundary_Scale)
 
                 acSur.ExtractBorder(AeccDisplayOrientation.aeccDisplayOrientationPlan)
                 ' This border is taken with the hide boundary applied, and it becomes the second
@@ -1392,30 +1385,30 @@ Partial Public Class Bay_Selection
                     ft2.Name = FL_Name
                     frm_Grade_Feature_Line.oFeature = ft2
 
-                    newPtList = frm_Grade_Feature_Line.Load_Surfaces()
+                    frm_Grade_Feature_Line.Load_Surfaces()
                     frm_Grade_Feature_Line.Load_Bay(ft2.Name)
                     ' Load_Bay runs before these values are written back, and they are saved
                     ' afterwards. The new bay is therefore graded with the original bay's angles.
                     frm_Grade_Feature_Line.GA_X.Text = ga_x1
                     frm_Grade_Feature_Line.GA_Y.Text = ga_y1
-                    frm_Grade_Feature_Line.a_Grade.Text = azim
-                    newPtList = frm_Grade_Feature_Line.Save_Grade_Form()
+                    frm_Grade_Feature_Line.a_Grade.Text = grade1
+                    frm_Grade_Feature_Line.Save_Grade_Form()
                     ' Every argument comes from a form control. Text that does not convert to
                     ' Double throws, which is reported as "Create Error" and ends the rest of the
                     ' split.
-                    newPtList = frm_Grade_Feature_Line.Grade_Bay((frm_Grade_Feature_Line.Feature_Line.Text), (frm_Grade_Feature_Line.Hinge_Point_Ch.SelectedIndex), CType(frm_Grade_Feature_Line.GA_X.Text, Double), CType(frm_Grade_Feature_Line.GA_Y.Text, Double), frm_Grade_Feature_Line.Hinge_Point_Ch.Items.Count, CType(frm_Grade_Feature_Line.a_Grade.Text, Double), CType(frm_Grade_Feature_Line.Hinge_Point_Z.Text, Double), (frm_Grade_Feature_Line.Design_Surface.Text))
+                    frm_Grade_Feature_Line.Grade_Bay((frm_Grade_Feature_Line.Feature_Line.Text), (frm_Grade_Feature_Line.Hinge_Point_Ch.SelectedIndex), CType(frm_Grade_Feature_Line.GA_X.Text, Double), CType(frm_Grade_Feature_Line.GA_Y.Text, Double), frm_Grade_Feature_Line.Hinge_Point_Ch.Items.Count, CType(frm_Grade_Feature_Line.a_Grade.Text, Double), CType(frm_Grade_Feature_Line.Hinge_Point_Z.Text, Double), (frm_Grade_Feature_Line.Design_Surface.Text))
 
-                    newPtList = frm_Grade_Feature_Line.Save_Grade_Form
+                    frm_Grade_Feature_Line.Save_Grade_Form
                     frm_Grade_Feature_Line.Calc_Button()
 
                     If frm_Grade_Feature_Line.IsDisposed Then
                         frm_Grade_Feature_Line = New Grade_Feature_Line
                     End If
 
-                    newFirst = myflines.AddFromPolyline(Ring2.ObjectID, "Standard")
+                    newSecond = myflines.AddFromPolyline(Ring2.ObjectID, "Standard")
 
                     ' The second half always gets the original name with "a" appended.
-                    newFirst.Name = FL_Name + "a"
+                    newSecond.Name = FL_Name + "a"
                     Dim psTempName As String
                     Dim newPath As String
                     Dim projFolder As String
@@ -1427,7 +1420,7 @@ Partial Public Class Bay_Selection
 
 
                         projFolder = ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & psTempName & "-SL"
-                        newPath = projFolder & System.IO.Path.DirectorySeparatorChar & newFirst.Name & ".dat"
+                        newPath = projFolder & System.IO.Path.DirectorySeparatorChar & newSecond.Name & ".dat"
 
 
                         ' Any data file left under the new bay's name is removed before that bay
@@ -1436,23 +1429,23 @@ Partial Public Class Bay_Selection
                     Catch ex As System.Exception
 
                     End Try
-                    frm_Grade_Feature_Line.oFeature = newFirst
-                    frm_Grade_Feature_Line.Load_Bay(newFirst.Name)
+                    frm_Grade_Feature_Line.oFeature = newSecond
+                    frm_Grade_Feature_Line.Load_Bay(newSecond.Name)
 
                     frm_Grade_Feature_Line.GA_X.Text = ga_x1
                     frm_Grade_Feature_Line.GA_Y.Text = ga_y1
-                    frm_Grade_Feature_Line.a_Grade.Text = azim
-                    frm_Grade_Feature_Line.Design_Surface.Text = newFirst.Name
-                    newPtList = frm_Grade_Feature_Line.ACT_Grade_FL_Form()
-                    frm_Grade_Feature_Line.Design_Surface.Text = newFirst.Name
-                    newPtList = frm_Grade_Feature_Line.Save_Grade_Form()
+                    frm_Grade_Feature_Line.a_Grade.Text = grade1
+                    frm_Grade_Feature_Line.Design_Surface.Text = newSecond.Name
+                    frm_Grade_Feature_Line.ACT_Grade_FL_Form()
+                    frm_Grade_Feature_Line.Design_Surface.Text = newSecond.Name
+                    frm_Grade_Feature_Line.Save_Grade_Form()
 
-                    frm_Grade_Feature_Line.Load_Bay(newFirst.Name)
-                    Call frm_Grade_Feature_Line.Load_Grade_Form(newFirst.Name)
-                    newPtList = frm_Grade_Feature_Line.Grade_Bay((frm_Grade_Feature_Line.Feature_Line.Text), (frm_Grade_Feature_Line.Hinge_Point_Ch.SelectedIndex), CType(frm_Grade_Feature_Line.GA_X.Text, Double), CType(frm_Grade_Feature_Line.GA_Y.Text, Double), frm_Grade_Feature_Line.Hinge_Point_Ch.Items.Count, CType(frm_Grade_Feature_Line.a_Grade.Text, Double), CType(frm_Grade_Feature_Line.Hinge_Point_Z.Text, Double), (frm_Grade_Feature_Line.Design_Surface.Text))
+                    frm_Grade_Feature_Line.Load_Bay(newSecond.Name)
+                    Call frm_Grade_Feature_Line.Load_Grade_Form(newSecond.Name)
+                    frm_Grade_Feature_Line.Grade_Bay((frm_Grade_Feature_Line.Feature_Line.Text), (frm_Grade_Feature_Line.Hinge_Point_Ch.SelectedIndex), CType(frm_Grade_Feature_Line.GA_X.Text, Double), CType(frm_Grade_Feature_Line.GA_Y.Text, Double), frm_Grade_Feature_Line.Hinge_Point_Ch.Items.Count, CType(frm_Grade_Feature_Line.a_Grade.Text, Double), CType(frm_Grade_Feature_Line.Hinge_Point_Z.Text, Double), (frm_Grade_Feature_Line.Design_Surface.Text))
 
 
-                    newPtList = frm_Grade_Feature_Line.Save_Grade_Form
+                    frm_Grade_Feature_Line.Save_Grade_Form
 
                     frm_Grade_Feature_Line.Calc_Button()
 
