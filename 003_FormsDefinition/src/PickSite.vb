@@ -13,20 +13,20 @@ Public Class PickSite
     ''' </summary>
     Public Sub Init()
 
-        Dim objDrawing, objDoc, objModelspace
-        Dim civApp As Autodesk.AutoCAD.Interop.AcadApplication
+        Dim objCivilApp, objDoc, objCivilDb
+        Dim objAcadApp As Autodesk.AutoCAD.Interop.AcadApplication
 
-        civApp = ThisDrawing.Application
+        objAcadApp = ThisDrawing.Application
 
-        objDrawing = civApp.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3")
+        objCivilApp = objAcadApp.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3")
 
-        If objDrawing Is Nothing Then
+        If objCivilApp Is Nothing Then
             MsgBox("Error creating AeccXUiLand.AeccApplication.13.3.")
             Exit Sub
         End If
 
-        objDoc = objDrawing.ActiveDocument
-        objModelspace = objDoc.Database
+        objDoc = objCivilApp.ActiveDocument
+        objCivilDb = objDoc.Database
 
         Dim aecSite As Land.AeccSite
         Dim aecSites As Land.AeccSites

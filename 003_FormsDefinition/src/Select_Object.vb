@@ -51,20 +51,19 @@ Partial Public Class Select_Object
     End Sub
 
     Private Sub CommandButton5_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles CommandButton5.Click
-        Dim objDrawing, objDoc, objModelspace, oEntity
-        Dim civApp As Autodesk.AutoCAD.Interop.AcadApplication
-        Dim ABC As String
+        Dim objCivilApp, objDoc, objCivilDb, oEntity
+        Dim objAcadApp As Autodesk.AutoCAD.Interop.AcadApplication
 
-        civApp = Me.ThisDrawing.Application
-        objDrawing = civApp.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3")
+        objAcadApp = Me.ThisDrawing.Application
+        objCivilApp = objAcadApp.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3")
 
-        If objDrawing Is Nothing Then
+        If objCivilApp Is Nothing Then
             MsgBox("Error creating AeccXUiLand.AeccApplication.13.3, exit.")
             Exit Sub
         End If
 
-        objDoc = objDrawing.ActiveDocument
-        objModelspace = objDoc.Database
+        objDoc = objCivilApp.ActiveDocument
+        objCivilDb = objDoc.Database
         Hide()
         ' A closed form is disposed and its fields cannot be set, so a fresh instance replaces it.
         If frm_Grade_Feature_Line.IsDisposed Then
@@ -85,13 +84,13 @@ Partial Public Class Select_Object
         Next
 
         frm_Grade_Feature_Line.Temp3.Text = Object_List.Text
-        ABC = frm_Grade_Feature_Line.Load_Surfaces
+        frm_Grade_Feature_Line.Load_Surfaces
 
         frm_Grade_Feature_Line.No_Update.Text = "1"
         frm_Grade_Feature_Line.Design_Surface.Text = Object_List.Text
-        ABC = frm_Grade_Feature_Line.Save_Grade_Form
+        frm_Grade_Feature_Line.Save_Grade_Form
         frm_Grade_Feature_Line.Design_Surface.Text = Object_List.Text
-        ABC = frm_Grade_Feature_Line.ACT_Grade_FL_Form
+        frm_Grade_Feature_Line.ACT_Grade_FL_Form
 
         ' Design_Surface is set before each call, so each call sees the typed name whatever an
         ' earlier call left there.
