@@ -245,12 +245,11 @@ Partial Public Class Outputs
     Private Sub CommandButton54_Click(sender As Object, e As EventArgs) Handles CommandButton54.Click
         Dim n As Short
         Dim added As Boolean = True
-        Dim item As ListViewItem
         For n = 0 To BR_List.Items.Count - 1
             If BR_Bay_List.Text = BR_List.Items.Item(n).Text Then added = False
         Next
         If added = True Then
-            item = BR_List.Items.Add(BR_Bay_List.Text)
+            BR_List.Items.Add(BR_Bay_List.Text)
         End If
     End Sub
 
@@ -296,37 +295,36 @@ Partial Public Class Outputs
 
     Private Sub CommandButton57_Click(sender As Object, e As EventArgs) Handles CommandButton57.Click
         Dim n As Integer
-        Dim item As ListViewItem
 
         BR_List.Items.Clear()
 
         For n = 0 To BR_Bay_List.Items.Count - 1
-            item = BR_List.Items.Add(BR_Bay_List.Items(n))
+            BR_List.Items.Add(BR_Bay_List.Items(n))
         Next
     End Sub
 
     Private Sub CommandButton62_Click(sender As Object, e As EventArgs) Handles CommandButton62.Click
-        Dim aecc As AcadApplication = ThisDrawing.Application
+        Dim oAcadApp As AcadApplication = ThisDrawing.Application
         ' Returns Nothing on failure, which gives the message below instead of an exception.
-        Dim o As Object = aecc.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3")
-        If o Is Nothing Then
+        Dim oCivilApp As Object = oAcadApp.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3")
+        If oCivilApp Is Nothing Then
             MsgBox("Error creating AeccXUiLand.AeccApplication.13.3, exit.")
         Else
-            Dim d As Object = o.ActiveDocument
-            Dim db As Object = d.Database
+            Dim oCivilDoc As Object = oCivilApp.ActiveDocument
+            Dim db As Object = oCivilDoc.Database
 
             Dim aCS As AeccSite
 
-            Dim ACSs As AeccSites = d.Sites
+            Dim ACSs As AeccSites = oCivilDoc.Sites
             Dim [aS] As AeccSurface
-            Dim aSs As AeccSurfaces = d.Surfaces
+            Dim aSs As AeccSurfaces = oCivilDoc.Surfaces
 
             Dim m As Int16
             Dim str As String
             Dim o2 As Object
             Dim q As Int16
             Dim Item As ListViewItem
-            Dim aStyle As String
+            Dim Desc_Prefix As String
 
             For Each aCS In ACSs
                 If aCS.Name = BA_Site_List.Text Then
@@ -337,9 +335,9 @@ Partial Public Class Outputs
                         [aS] = aSs.Item(str)
                         ' Only a description starting "B-" in either case qualifies; Mid returns
                         ' what there is when the description is shorter.
-                        aStyle = Mid([aS].Description, 1, 2)
-                        aStyle = UCase(aStyle)
-                        If aStyle = "B-" Then
+                        Desc_Prefix = Mid([aS].Description, 1, 2)
+                        Desc_Prefix = UCase(Desc_Prefix)
+                        If Desc_Prefix = "B-" Then
                             ' There is no duplicate check here, so each run adds the same names
                             ' again.
                             Item = BA_List.Items.Add(str)
@@ -352,36 +350,35 @@ Partial Public Class Outputs
     End Sub
 
     Private Sub CommandButton65_Click(sender As Object, e As EventArgs) Handles CommandButton65.Click
-        Dim aecc As AcadApplication = ThisDrawing.Application
-        Dim o As Object = aecc.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3")
-        If o Is Nothing Then
+        Dim oAcadApp As AcadApplication = ThisDrawing.Application
+        Dim oCivilApp As Object = oAcadApp.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3")
+        If oCivilApp Is Nothing Then
             MsgBox("Error creating AeccXUiLand.AeccApplication.13.3, exit.")
         Else
-            Dim d As Object = o.ActiveDocument
-            Dim db As Object = d.Database
+            Dim oCivilDoc As Object = oCivilApp.ActiveDocument
+            Dim db As Object = oCivilDoc.Database
 
             Dim aCS As AeccSite
 
-            Dim ACSs As AeccSites = d.Sites
+            Dim ACSs As AeccSites = oCivilDoc.Sites
             Dim [aS] As AeccSurface
-            Dim aSs As AeccSurfaces = d.Surfaces
+            Dim aSs As AeccSurfaces = oCivilDoc.Surfaces
 
             Dim m As Int32
             Dim str As String
             Dim o2 As Object
             Dim q As Int32
-            Dim Item As ListViewItem
-            Dim aStyle As String
+            Dim Desc_Prefix As String
 
             For Each aCS In ACSs
                 If aCS.Name = BR_Site_List.Text Then
                     For m = 0 To aCS.FeatureLines.Count - 1
                         str = aCS.FeatureLines.Item(m).Name
                         [aS] = aSs.Item(str)
-                        aStyle = Mid([aS].Description, 1, 2)
-                        aStyle = UCase(aStyle)
-                        If aStyle = "B-" Then
-                            Item = BR_List.Items.Add(str)
+                        Desc_Prefix = Mid([aS].Description, 1, 2)
+                        Desc_Prefix = UCase(Desc_Prefix)
+                        If Desc_Prefix = "B-" Then
+                            BR_List.Items.Add(str)
                         End If
                     Next
                 End If
@@ -461,7 +458,7 @@ Partial Public Class Outputs
 
             Save_Bay_Arrow_Styles()
             Open_Bay_Arrow_Styles()
-            X = Load_Output_Form()
+            Load_Output_Form()
         Catch ex As Exception
         End Try
     End Sub
@@ -470,7 +467,6 @@ Partial Public Class Outputs
         Dim n As Integer
         Dim carry_on As Boolean = True
         Dim X As String = MsgBox("Are you sure you want to delete the style " & Bay_Arrows_List.Text & "?", vbYesNo)
-        Dim i As String
         If X = vbYes Then
             For n = 0 To 122
                 ' Only the first slot with a matching name is deleted.
@@ -484,7 +480,7 @@ Partial Public Class Outputs
             Next
 
             Save_Bay_Arrow_Styles()
-            i = Load_Output_Form()
+            Load_Output_Form()
         End If
     End Sub
 
@@ -492,7 +488,6 @@ Partial Public Class Outputs
         Dim n As Integer
         Dim carry_on As Boolean = True
         Dim TN As String = InputBox("Enter new name for style.")
-        Dim i As String
 
         For n = 0 To 122
             If Bay_Arrows_List.Text = LForm_Bay_Arrow_Styles(n).Bay_Arrow_Name And carry_on = True Then
@@ -505,7 +500,7 @@ Partial Public Class Outputs
         Next
 
         Save_Bay_Arrow_Styles()
-        i = Load_Output_Form()
+        Load_Output_Form()
     End Sub
 
     Private Sub CommandButton45_Click(sender As Object, e As EventArgs) Handles CommandButton45.Click
