@@ -146,11 +146,11 @@ Partial Class Settings
 	''' </summary>
 	Function Init_Settings()
 		Dim Acad As Autodesk.AutoCAD.Interop.AcadApplication = ThisDrawing.Application
-		Dim bsus_Surface_Styles, i_loop As Short
+		Dim Style_Loop, i_loop As Short
 		Dim esus_Surface_Styles As Object
 		Dim dormelia_Blocks As Autodesk.AutoCAD.Interop.Common.AcadBlocks
 		Dim csb_Block As Autodesk.AutoCAD.Interop.Common.AcadBlock
-		Dim iaxapp, oACADDoc, oACADDB As Object
+		Dim oCivilApp, oCivilDoc, oCivilDb As Object
 		Dim a_Layer As Autodesk.AutoCAD.Interop.Common.AcadLayer
 		Dim acad_Layers As Autodesk.AutoCAD.Interop.Common.AcadLayers
 		Dim a_Linetype As Autodesk.AutoCAD.Interop.Common.AcadLineType
@@ -162,8 +162,8 @@ Partial Class Settings
 		Try
 			' The ProgID names one specific release. Both a Nothing result and an exception end
 			' the fill with a message.
-			iaxapp = Acad.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3")
-			If iaxapp Is Nothing Then
+			oCivilApp = Acad.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3")
+			If oCivilApp Is Nothing Then
 				MsgBox("Error creating AeccXUiLand.AeccApplication.13.3, exit.")
 				Exit Function
 			End If
@@ -172,22 +172,22 @@ Partial Class Settings
 			Exit Function
 		End Try
 
-		oACADDoc = iaxapp.ActiveDocument
-		oACADDB = oACADDoc.Database
+		oCivilDoc = oCivilApp.ActiveDocument
+		oCivilDb = oCivilDoc.Database
 
 		'fill with surface style names
-		For bsus_Surface_Styles = 0 To oACADDoc.SurfaceStyles.Count - 1
+		For Style_Loop = 0 To oCivilDoc.SurfaceStyles.Count - 1
 			' Only the first style becomes the default text. The saved values applied further down
 			' replace it.
-			If bsus_Surface_Styles = 0 Then
-				Design_Surface_Styles.Text = oACADDoc.SurfaceStyles.Item(bsus_Surface_Styles).Name
-				Volume_Surface_Styles.Text = oACADDoc.SurfaceStyles.Item(bsus_Surface_Styles).Name
-				Final_Surface_Styles.Text = oACADDoc.SurfaceStyles.Item(bsus_Surface_Styles).Name
+			If Style_Loop = 0 Then
+				Design_Surface_Styles.Text = oCivilDoc.SurfaceStyles.Item(Style_Loop).Name
+				Volume_Surface_Styles.Text = oCivilDoc.SurfaceStyles.Item(Style_Loop).Name
+				Final_Surface_Styles.Text = oCivilDoc.SurfaceStyles.Item(Style_Loop).Name
 			End If
-			Design_Surface_Styles.Items.Add(oACADDoc.SurfaceStyles.Item(bsus_Surface_Styles).Name)
-			Volume_Surface_Styles.Items.Add(oACADDoc.SurfaceStyles.Item(bsus_Surface_Styles).Name)
-			Final_Surface_Styles.Items.Add(oACADDoc.SurfaceStyles.Item(bsus_Surface_Styles).Name)
-		Next bsus_Surface_Styles
+			Design_Surface_Styles.Items.Add(oCivilDoc.SurfaceStyles.Item(Style_Loop).Name)
+			Volume_Surface_Styles.Items.Add(oCivilDoc.SurfaceStyles.Item(Style_Loop).Name)
+			Final_Surface_Styles.Items.Add(oCivilDoc.SurfaceStyles.Item(Style_Loop).Name)
+		Next Style_Loop
 
 		'Fill with Bay Blocks
 		Dim susbparam As Short
