@@ -26,8 +26,6 @@ Partial Public Class Grade_Feature_Line
 
     Private Sub UserForm_Activate()
 
-        Dim Response_11 As String
-
         'please note this form has to not be updated when the gradient angle is printed as an on form assembly point
 
         '************NOTE IMPORTANT ******************************
@@ -41,10 +39,10 @@ Partial Public Class Grade_Feature_Line
         End If
 
 
-        Response_11 = Open_Settings_File()
-        Response_11 = Save_Settings_File()
-        Response_11 = Open_Settings_File()
-        Response_11 = ACT_Grade_FL_Form()
+        Open_Settings_File()
+        Save_Settings_File()
+        Open_Settings_File()
+        ACT_Grade_FL_Form()
 
 L1:
         Exit Sub
@@ -80,7 +78,7 @@ L1:
         Dim Feature_Line_Slope As Double
 
         Dim Boundary_Name As String
-        Dim gg7 As Double
+        Dim Vertex_Z As Double
 
         Try
 
@@ -341,14 +339,14 @@ Grade_Point_11_X:
                             ' (Slave_Dist - Slave_Dist_Ext), so the hinge keeps Bay_Elevation.
                             ' Example: grade 2 and a vertex 10 units nearer the far line gives
                             ' Bay_Elevation - 0.2.
-                            gg7 = Bay_Elevation + (Slave_Dist * Slope_String2) + Math.Abs(Slave_Dist_Ext * Slope_String2)
+                            Vertex_Z = Bay_Elevation + (Slave_Dist * Slope_String2) + Math.Abs(Slave_Dist_Ext * Slope_String2)
 
                         Else
-                            gg7 = Bay_Elevation + (Slave_Dist * Slope_String2) - Math.Abs(Slave_Dist_Ext * Slope_String2)
+                            Vertex_Z = Bay_Elevation + (Slave_Dist * Slope_String2) - Math.Abs(Slave_Dist_Ext * Slope_String2)
 
                         End If
 
-                        Slave_Voids(Slave_PT_Z5 + 2) = gg7
+                        Slave_Voids(Slave_PT_Z5 + 2) = Vertex_Z
 
                     End If
 
@@ -382,7 +380,7 @@ Grade_Point_11_X:
             Dim aSurface_Exists As Boolean
 
 
-            Dim Tinny2 As Autodesk.AECC.Interop.Land.AeccTinSurface
+            Dim Existing_Tin As Autodesk.AECC.Interop.Land.AeccTinSurface
 
             Dim Surface2_Exists As Boolean
             Dim Extension_Multiplication As Double
@@ -390,7 +388,6 @@ Grade_Point_11_X:
 
             Dim Slave_Feature_Line_Coll(0) As Autodesk.AutoCAD.Interop.Common.AcadEntity
             Dim Slave_Feature_Line_ID As Autodesk.AutoCAD.Interop.Common.AcadEntity
-            Dim Slave_Breakline As Autodesk.AECC.Interop.Land.AeccSurfaceBreakline
 
             Dim Survey_Tin As Autodesk.AECC.Interop.Land.AeccTinSurface
 
@@ -409,14 +406,14 @@ Grade_Point_11_X:
 
 
                     Try
-                        Tinny2 = Survey_Surfaces.Item(aDesign_Surface)
+                        Existing_Tin = Survey_Surfaces.Item(aDesign_Surface)
 
                         ' A surface is reused only if it carries the "b-" description written at
                         ' creation below. Its old "Added by LandForm" breaklines are removed so
                         ' the one added below does not stack on reruns.
-                        If Tinny2.Description = "b-" Then
+                        If Existing_Tin.Description = "b-" Then
                             aSurface_Exists = True
-                            Tinny2.Breaklines.Remove("Added by LandForm")
+                            Existing_Tin.Breaklines.Remove("Added by LandForm")
                         End If
 
                     Catch
@@ -452,7 +449,7 @@ Grade_Point_11_X:
                     Slave_Tr = Survey_Tin
                     'Now create the boundary line starting with the breakline on the surface
                 Else
-                    Slave_Tr = Tinny2
+                    Slave_Tr = Existing_Tin
 
                 End If
 
@@ -488,7 +485,7 @@ Grade_Point_11_X:
                 End Try
 
                 ' The breakline name must match the one removed above for reruns to replace it.
-                Slave_Breakline = Slave_Tr.Breaklines.AddStandardBreakline(Slave_Feature_Line_Coll, "Added by LandForm", 1)
+                Slave_Tr.Breaklines.AddStandardBreakline(Slave_Feature_Line_Coll, "Added by LandForm", 1)
                 Slave_Tr.Update()
 
                 Try
@@ -509,9 +506,7 @@ Grade_Point_11_X:
                         End If
                     End If
 
-                    Dim Slave_Boundary As Autodesk.AECC.Interop.Land.AeccSurfaceBoundary
-
-                    Slave_Boundary = Slave_Tr.Boundaries.Add(Poly, "Outer", Autodesk.AECC.Interop.Land.AeccBoundaryType.aeccBoundaryOuter, 1, Extension_Multiplication)
+                    Slave_Tr.Boundaries.Add(Poly, "Outer", Autodesk.AECC.Interop.Land.AeccBoundaryType.aeccBoundaryOuter, 1, Extension_Multiplication)
 
                 Catch
                 End Try
