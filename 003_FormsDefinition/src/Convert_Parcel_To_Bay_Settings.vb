@@ -251,9 +251,9 @@ Partial Public Class Convert_Parcel_To_Bay
                             dbLwpline = ThisDrawing.ModelSpace.AddPolyline(sort_array)
                             ' Only the sign of the area is used; its size plays no part.
                             If PArea < 0 Then
-                                dbLwpline.Offset(CDbl(-aOffset))
+                                dbLwpline.Offset(-aOffset)
                             Else
-                                dbLwpline.Offset(CDbl(aOffset))
+                                dbLwpline.Offset(aOffset)
                             End If
 
                             ' As in Load_Site, the offset copy is the last model space item. The
@@ -679,7 +679,7 @@ Partial Public Class Convert_Parcel_To_Bay
                 ' rounds, so a bay shorter than about 17 gives an offset of 0 on the first pass.
                 BayDepCount = CInt((((BayLength * CGVPercent) / 100)))
 
-                plineObj.Offset(CInt(BayDepCount))
+                plineObj.Offset(BayDepCount)
 
                 ' Offset appends its result to model space, so the last item is the offset copy.
                 Temp_Pline = ThisDrawing.ModelSpace.Item(ThisDrawing.ModelSpace.Count - 1)
@@ -823,7 +823,6 @@ Partial Public Class Convert_Parcel_To_Bay
         Dim aSurfaces As AeccSurfaces
         aSurfaces = acadDoc.Surfaces
         Dim ptArray(1), ptArray1(1)
-        Dim Item_String As String
 
         Open_Global_Settings()
 
@@ -831,7 +830,7 @@ Partial Public Class Convert_Parcel_To_Bay
 
         Parcel_List.Items.Clear()
 
-        Item_String = Open_Settings_File()
+        Open_Settings_File()
 
         'Find Features
         Dim Canproceed As Boolean
@@ -878,9 +877,9 @@ Partial Public Class Convert_Parcel_To_Bay
                 'Create a polyline object, but delete it before the end.
                 dbLwpline = ThisDrawing.ModelSpace.AddPolyline(sort_array)
                 If PArea < 0 Then
-                    dbLwpline.Offset(CDbl(-aOffset))
+                    dbLwpline.Offset(-aOffset)
                 Else
-                    dbLwpline.Offset(CDbl(aOffset))
+                    dbLwpline.Offset(aOffset)
                 End If
 
                 ' Offset appends its result to model space, so the last item is taken as the

@@ -168,7 +168,6 @@ Partial Public Class Create_Edit_Bay
         Dim Processing_Distance As Double
         Dim Cut_Fill_Ratio As Double
         Dim bChange As Double
-        Dim balance_Result As String
         Dim ProgressValue As Double
         Dim Temp_Base_Design As Double
         Dim Temp_Base_Natural As Double
@@ -197,7 +196,7 @@ Partial Public Class Create_Edit_Bay
         Dim lvItem As ListViewItem
 
 
-        balance_Result = Volume_For_Balance(Design_Surface.Text, Design_Surface.Text, "A", 0, 1)
+        Volume_For_Balance(Design_Surface.Text, Design_Surface.Text, "A", 0, 1)
         Best_Fit_Status = False
 
         ' The offset sweep starts at minus half of ESR and steps by 0.001 for ESR*1000 steps, e.g.
@@ -216,7 +215,7 @@ Partial Public Class Create_Edit_Bay
             Cut_Fill_rValue = 0
             SiteNearR = bChange
 
-            balance_Result = Volume_For_Balance(Design_Surface.Text, Design_Surface.Text, "A", SiteNearR, 1)
+            Volume_For_Balance(Design_Surface.Text, Design_Surface.Text, "A", SiteNearR, 1)
 
             ' Non-numeric import/export text is reset to 0 before use.
             If (Not (IsNumeric(frm_Grade_Feature_Line.Import_Export.Text))) Then frm_Grade_Feature_Line.Import_Export.Text = 0
@@ -320,7 +319,6 @@ Partial Public Class Create_Edit_Bay
         Dim Processing_Distance As Double
         Dim Cut_Fill_Ratio As Double
         Dim bChange As Double
-        Dim balance_Result As String
         Dim ProgressValue As Double
         Dim Temp_Base_Design As Double
         Dim Temp_Base_Natural As Double
@@ -358,7 +356,7 @@ Partial Public Class Create_Edit_Bay
         Dim nWhole As Double
         Dim lvItem As ListViewItem
 
-        balance_Result = Volume_For_Balance(Design_Surface.Text, Design_Surface.Text, "A", 0, 1)
+        Volume_For_Balance(Design_Surface.Text, Design_Surface.Text, "A", 0, 1)
         Processing_Distance = 10000000
 
         Best_Fit_Status = False
@@ -368,7 +366,7 @@ Partial Public Class Create_Edit_Bay
         SiteNearR = 0
         ProgressValue = 0
 
-        frm_Grade_Feature_Line.a_Grade.Text = CDbl(lGrade) + bChange
+        frm_Grade_Feature_Line.a_Grade.Text = lGrade + bChange
 
         'Cycle through SR above and below the design grade
         For lRW = 1 To Global_Settings.GSR * 1000
@@ -380,7 +378,7 @@ Partial Public Class Create_Edit_Bay
 
             ' The trial grade is written into the form's a_Grade box each step, and after the
             ' sweep the box keeps the last trial value.
-            frm_Grade_Feature_Line.a_Grade.Text = CDbl(lGrade) + bChange
+            frm_Grade_Feature_Line.a_Grade.Text = lGrade + bChange
             'Set the design and natural surfaces
             Natural_Surface.Text = Natural_Surface.Text
 
@@ -391,7 +389,7 @@ Partial Public Class Create_Edit_Bay
             Design_Surface.Text = Design_Surface.Text
 
 
-            balance_Result = Volume_For_Balance_Grade(Design_Surface.Text, Design_Surface.Text, "A", 0)
+            Volume_For_Balance_Grade(Design_Surface.Text, Design_Surface.Text, "A", 0)
 
             If (Not (IsNumeric(frm_Grade_Feature_Line.Import_Export.Text))) Then frm_Grade_Feature_Line.Import_Export.Text = 0
             Import_Export_Value = CDbl(frm_Grade_Feature_Line.Import_Export.Text)
@@ -427,7 +425,7 @@ Partial Public Class Create_Edit_Bay
                 If Math.Abs(aTotal_FILL_Balance + aTotal_CUT_Balance) < Processing_Distance Then
                     Best_Fit_Status = True
                     Processing_Distance = Math.Abs(aTotal_FILL_Balance + aTotal_CUT_Balance)
-                    Increment = CDbl(lGrade) + bChange
+                    Increment = lGrade + bChange
                     Temp_Base_Natural = Total_SF_Balance
                     Temp_Base_Design = Total_SC_Balance
                     ' A report row is added only when a new best is found, so each row is closer

@@ -20,7 +20,6 @@ Public Class New_Entry
     Public Sub Add_Entry1()
         Dim lineshape As Boolean = False 'otherwise 'stepped'
         Me.Text = "Calculating...."
-        Dim a_Err As String
         Dim Min_Elevation_Success As Boolean
 
         'select the feature line using Bay_List
@@ -64,29 +63,29 @@ Public Class New_Entry
         frm_Create_Edit_Bay.Volume_Center = True
 
         'Calculate the surface Volume for this bay.
-        a_Err = frm_Grade_Feature_Line.Calculate_Volumes(frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text)
+        frm_Grade_Feature_Line.Calculate_Volumes(frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text)
 
         frm_Grade_Feature_Line.Hinge_Point_Z.Text = CStr(0)
 
         'The Calculated volume is displayed on the Grade_Feature_Line Screen and on the Batch Form
-        a_Err = frm_Grade_Feature_Line.Save_Grade_Form()
+        frm_Grade_Feature_Line.Save_Grade_Form()
 
         Dim best_grade As Double
-        a_Err = frm_Grade_Feature_Line.Grade_Bay2(frm_Grade_Feature_Line.oFeature, frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Hinge_Point_Ch.SelectedIndex, frm_Grade_Feature_Line.GA_X.Text, frm_Grade_Feature_Line.GA_Y.Text, frm_Grade_Feature_Line.Hinge_Point_Ch.Items.Count, frm_Grade_Feature_Line.a_Grade.Text, frm_Grade_Feature_Line.Hinge_Point_Z.Text, frm_Grade_Feature_Line.Design_Surface.Text)
+        frm_Grade_Feature_Line.Grade_Bay2(frm_Grade_Feature_Line.oFeature, frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Hinge_Point_Ch.SelectedIndex, frm_Grade_Feature_Line.GA_X.Text, frm_Grade_Feature_Line.GA_Y.Text, frm_Grade_Feature_Line.Hinge_Point_Ch.Items.Count, frm_Grade_Feature_Line.a_Grade.Text, frm_Grade_Feature_Line.Hinge_Point_Z.Text, frm_Grade_Feature_Line.Design_Surface.Text)
 
         frm_Grade_Feature_Line.Hinge_Point_Z.Text = frm_Grade_Feature_Line.Hinge_Pont_Z.Text
         frm_Grade_Feature_Line.a_Grade.Text = a_Grade.Text
 
         'The Calculated volume is displayed on the Grade_Feature_Line Screen and on the Batch Form
-        a_Err = frm_Grade_Feature_Line.Save_Grade_Form()
+        frm_Grade_Feature_Line.Save_Grade_Form()
 
         'Now, calculate the grade for this new Surface with the new design_point Z value.
-        a_Err = frm_Grade_Feature_Line.Grade_Bay2(frm_Grade_Feature_Line.oFeature, frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Hinge_Point_Ch.SelectedIndex, frm_Grade_Feature_Line.GA_X.Text, frm_Grade_Feature_Line.GA_Y.Text, frm_Grade_Feature_Line.Hinge_Point_Ch.Items.Count, frm_Grade_Feature_Line.a_Grade.Text, frm_Grade_Feature_Line.Hinge_Point_Z.Text, frm_Grade_Feature_Line.Design_Surface.Text)
+        frm_Grade_Feature_Line.Grade_Bay2(frm_Grade_Feature_Line.oFeature, frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Hinge_Point_Ch.SelectedIndex, frm_Grade_Feature_Line.GA_X.Text, frm_Grade_Feature_Line.GA_Y.Text, frm_Grade_Feature_Line.Hinge_Point_Ch.Items.Count, frm_Grade_Feature_Line.a_Grade.Text, frm_Grade_Feature_Line.Hinge_Point_Z.Text, frm_Grade_Feature_Line.Design_Surface.Text)
 
-        a_Err = frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Module1.Global_Settings.GS, Module1.Global_Settings.GS, Bay_List.Text, CShort("1"), frm_Grade_Feature_Line.Natural_Surface.Text)
+        frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Module1.Global_Settings.GS, Module1.Global_Settings.GS, Bay_List.Text, CShort("1"), frm_Grade_Feature_Line.Natural_Surface.Text)
 
         'this isn't really a batch so we should update the Grade_Feature_Line form at this point.
-        a_Err = frm_Grade_Feature_Line.Save_Grade_Form()
+        frm_Grade_Feature_Line.Save_Grade_Form()
 
         'OK now we have a surface for Bay 1 or whatever bay we're checking.
 
@@ -99,10 +98,10 @@ Public Class New_Entry
         frm_VolTri.Best_Fit_Elevation(frm_Grade_Feature_Line.Feature_Line.Text & "_Volume", -0.5, 11, 0.1, Module1.Calc_Settings.CF_Ratio - Module1.Calc_Settings.CF_Buffer, Module1.Calc_Settings.CF_Ratio + Module1.Calc_Settings.CF_Buffer, 0, Min_Elev, Min_Elevation_Success)
         ' Adjust by 0.1 to deal with 0.099 rounding issue in the 1's and 2's:
         Min_Elev = Min_Elev - 0.1
-        frm_VolTri.Best_Fit_Elevation(frm_Grade_Feature_Line.Feature_Line.Text & "_Volume", CDbl(Min_Elev), 21, 0.01, Module1.Calc_Settings.CF_Ratio - Module1.Calc_Settings.CF_Buffer, Module1.Calc_Settings.CF_Ratio + Module1.Calc_Settings.CF_Buffer, 0, Min_Elev, Min_Elevation_Success)
+        frm_VolTri.Best_Fit_Elevation(frm_Grade_Feature_Line.Feature_Line.Text & "_Volume", Min_Elev, 21, 0.01, Module1.Calc_Settings.CF_Ratio - Module1.Calc_Settings.CF_Buffer, Module1.Calc_Settings.CF_Ratio + Module1.Calc_Settings.CF_Buffer, 0, Min_Elev, Min_Elevation_Success)
         ' Starts the finest pass 0.02 below the result of the 0.01 pass.
         Min_Elev = Min_Elev - 0.02
-        frm_VolTri.Best_Fit_Elevation(frm_Grade_Feature_Line.Feature_Line.Text & "_Volume", CDbl(Min_Elev), 40, 0.001, Module1.Calc_Settings.CF_Ratio - Module1.Calc_Settings.CF_Buffer, Module1.Calc_Settings.CF_Ratio + Module1.Calc_Settings.CF_Buffer, 0, Min_Elev, Min_Elevation_Success)
+        frm_VolTri.Best_Fit_Elevation(frm_Grade_Feature_Line.Feature_Line.Text & "_Volume", Min_Elev, 40, 0.001, Module1.Calc_Settings.CF_Ratio - Module1.Calc_Settings.CF_Buffer, Module1.Calc_Settings.CF_Ratio + Module1.Calc_Settings.CF_Buffer, 0, Min_Elev, Min_Elevation_Success)
         ' FormatNumber returns a string that is converted back to Double, leaving three decimals;
         ' 1.23456 becomes 1.235.
         Min_Elev = FormatNumber(Min_Elev, 3)
@@ -112,9 +111,9 @@ Public Class New_Entry
             frm_VolTri.Best_Fit_Elevation(frm_Grade_Feature_Line.Feature_Line.Text & "_Volume", -0.5, 11, 0.1, Module1.Calc_Settings.CF_Ratio - Module1.Calc_Settings.CF_Buffer * 1.5, Module1.Calc_Settings.CF_Ratio + Module1.Calc_Settings.CF_Buffer * 1.5, 0, Min_Elev, Min_Elevation_Success)
             ' Adjust by 0.1 to deal with 0.099 rounding issue in the 1's and 2's:
             Min_Elev = Min_Elev - 0.1
-            frm_VolTri.Best_Fit_Elevation(frm_Grade_Feature_Line.Feature_Line.Text & "_Volume", CDbl(Min_Elev), 21, 0.01, Module1.Calc_Settings.CF_Ratio - Module1.Calc_Settings.CF_Buffer * 1.5, Module1.Calc_Settings.CF_Ratio + Module1.Calc_Settings.CF_Buffer * 1.5, 0, Min_Elev, Min_Elevation_Success)
+            frm_VolTri.Best_Fit_Elevation(frm_Grade_Feature_Line.Feature_Line.Text & "_Volume", Min_Elev, 21, 0.01, Module1.Calc_Settings.CF_Ratio - Module1.Calc_Settings.CF_Buffer * 1.5, Module1.Calc_Settings.CF_Ratio + Module1.Calc_Settings.CF_Buffer * 1.5, 0, Min_Elev, Min_Elevation_Success)
             Min_Elev = Min_Elev - 0.02
-            frm_VolTri.Best_Fit_Elevation(frm_Grade_Feature_Line.Feature_Line.Text & "_Volume", CDbl(Min_Elev), 40, 0.001, Module1.Calc_Settings.CF_Ratio - Module1.Calc_Settings.CF_Buffer * 1.5, Module1.Calc_Settings.CF_Ratio + Module1.Calc_Settings.CF_Buffer * 1.5, 0, Min_Elev, Min_Elevation_Success)
+            frm_VolTri.Best_Fit_Elevation(frm_Grade_Feature_Line.Feature_Line.Text & "_Volume", Min_Elev, 40, 0.001, Module1.Calc_Settings.CF_Ratio - Module1.Calc_Settings.CF_Buffer * 1.5, Module1.Calc_Settings.CF_Ratio + Module1.Calc_Settings.CF_Buffer * 1.5, 0, Min_Elev, Min_Elevation_Success)
             Min_Elev = FormatNumber(Min_Elev, 3)
         End If
         frm_Create_Edit_Bay.Volume_Center = False
@@ -126,11 +125,11 @@ Public Class New_Entry
         'set hinge_pont_z = hinge_pont_z+min_elev
         frm_Grade_Feature_Line.Hinge_Point_Z.Text = CType(frm_Grade_Feature_Line.Hinge_Point_Z.Text, Double) + Min_Elev
         'Next,=, and Save the new design surface elevation
-        a_Err = frm_Grade_Feature_Line.Save_Grade_Form()
+        frm_Grade_Feature_Line.Save_Grade_Form()
         frm_Grade_Feature_Line.Create_Surface.CheckState = CheckState.Unchecked
 
         'Finally:  calculate the CutFill volume for this bay - a_Grade = best_grade
-        a_Err = frm_Grade_Feature_Line.Calculate_Volumes(frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text)
+        frm_Grade_Feature_Line.Calculate_Volumes(frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text)
 
         'Report the results in the Batch listview.
         Dim itmX As ListViewItem ' a new item
@@ -143,7 +142,7 @@ Public Class New_Entry
         Headings = Math.Round(Headings, MidpointRounding.AwayFromZero)
 
         'Then Calculate the volumes so the final numbers are correct.
-        a_Err = frm_Grade_Feature_Line.Calculate_Volumes(frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text)
+        frm_Grade_Feature_Line.Calculate_Volumes(frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text)
 
         Grade = CType(a_Grade.Text, Double)
         Headings = CType(CStr(1 / CType(frm_Grade_Feature_Line.a_Grade.Text, Double) * 100), Double)
@@ -184,7 +183,7 @@ Public Class New_Entry
         frm_Grade_Feature_Line.Load_Grade_Form_BU(Bay_List.Text)
 
         'Save the Surface to the Grade_Feature_Line Screen
-        a_Err = frm_Grade_Feature_Line.Calculate_Volumes(frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text)
+        frm_Grade_Feature_Line.Calculate_Volumes(frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text)
         frm_Grade_Feature_Line.Create_Surface.CheckState = CheckState.Checked
 
         Me.Text = "New Entry"
