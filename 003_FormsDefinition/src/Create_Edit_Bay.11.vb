@@ -11,8 +11,6 @@ Partial Public Class Create_Edit_Bay
         Dim oDesignSurface As Autodesk.AECC.Interop.Land.AeccSurface
         Dim oSurfaces As Autodesk.AECC.Interop.Land.AeccSurfaces
 
-        Dim ans As String
-
         oSurfaces = g_oDocument.Surfaces
         ' Surfaces are found by the names chosen in frm_Grade_Feature_Line's combo boxes; a failed
         ' lookup here is outside both Try blocks and reaches the caller.
@@ -41,7 +39,7 @@ Partial Public Class Create_Edit_Bay
                 newPoint.X = Mypoint(0)
                 newPoint.Y = Mypoint(1)
 
-                ans = Calculate_Point(newPoint, Forms_Definition.frm_Grade_Feature_Line.Design_Surface.Text, Forms_Definition.frm_Grade_Feature_Line.Natural_Surface.Text, Calc_Settings.DGS_X, Calc_Settings.DGS_Y, Z, True, 0, 0)
+                Calculate_Point(newPoint, Forms_Definition.frm_Grade_Feature_Line.Design_Surface.Text, Forms_Definition.frm_Grade_Feature_Line.Natural_Surface.Text, Calc_Settings.DGS_X, Calc_Settings.DGS_Y, Z, True, 0, 0)
 
                 newPoint.Design_Elevation = Z
                 ' These fields come from Calculated_Point, so they must be read after

@@ -30,7 +30,6 @@ ByRef Single_Point As Boolean, ByRef Apply_Extra_Labels As Boolean, ByVal Delete
 
         Dim Volume0 As Double
 
-        Dim Layer As String
         Dim LabText As AcadMText
         ' Each xdata write is a pair: group 1001 holds the application name and must come first,
         ' then group 1000 holds the surface name string.
@@ -91,9 +90,9 @@ ByRef Single_Point As Boolean, ByRef Apply_Extra_Labels As Boolean, ByVal Delete
                     If frm_Outputs.UsePG.CheckState = CheckState.Checked Then
                         ' CShort throws on non-numeric text and rounds fractions to the nearest
                         ' even whole number: 12.5 becomes 12 and 13.5 becomes 14.
-                        Layer = Create_Grid(Calc_Settings.DGS_X, Calc_Settings.DGS_Y, aDesign_Surface, CShort(Grid_Rotation.Text), True, frm_Outputs.Point_Group_List.SelectedIndex)
+                        Create_Grid(Calc_Settings.DGS_X, Calc_Settings.DGS_Y, aDesign_Surface, CShort(Grid_Rotation.Text), True, frm_Outputs.Point_Group_List.SelectedIndex)
                     Else
-                        Layer = Create_Grid(Calc_Settings.DGS_X, Calc_Settings.DGS_Y, aDesign_Surface, CShort(Grid_Rotation.Text), False, 0)
+                        Create_Grid(Calc_Settings.DGS_X, Calc_Settings.DGS_Y, aDesign_Surface, CShort(Grid_Rotation.Text), False, 0)
                     End If
                 End If
             End If

@@ -18,7 +18,6 @@ Partial Public Class Create_Edit_Bay
 
             Dim oDoc As Object
             Dim oDatabase As Object
-            Dim BU_Response As String
             Dim Grade As Double
             Dim j As Integer
 
@@ -118,7 +117,7 @@ Partial Public Class Create_Edit_Bay
 
                 'Bay Best Fit
                 If frm_Outputs.IncludeBF.Checked Then
-                    BU_Response = frm_Grade_Feature_Line.Calculate_Volumes(frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text)
+                    frm_Grade_Feature_Line.Calculate_Volumes(frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text)
                     ' L1 and L2 are cleared only around Bay_Best_Fit. They are then always set
                     ' back to checked, not to their earlier state.
                     frm_Grade_Feature_Line.L1.Checked = False
@@ -172,21 +171,21 @@ Partial Public Class Create_Edit_Bay
                     ' set value for best fit slope to 0, to ensure that it does NOT update the grade form..
                     frm_Grade_Feature_Line.Hinge_Point_Z.Text = 0
                     '*****
-                    BU_Response = frm_Grade_Feature_Line.Save_Grade_Form()
-                    BU_Response = frm_Grade_Feature_Line.Grade_Bay2(frm_Grade_Feature_Line.oFeature, frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Hinge_Point_Ch.SelectedIndex, frm_Grade_Feature_Line.GA_X.Text, frm_Grade_Feature_Line.GA_Y.Text, frm_Grade_Feature_Line.Hinge_Point_Ch.Items.Count, frm_Grade_Feature_Line.a_Grade.Text, frm_Grade_Feature_Line.Hinge_Point_Z.Text, frm_Grade_Feature_Line.Design_Surface.Text)
+                    frm_Grade_Feature_Line.Save_Grade_Form()
+                    frm_Grade_Feature_Line.Grade_Bay2(frm_Grade_Feature_Line.oFeature, frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Hinge_Point_Ch.SelectedIndex, frm_Grade_Feature_Line.GA_X.Text, frm_Grade_Feature_Line.GA_Y.Text, frm_Grade_Feature_Line.Hinge_Point_Ch.Items.Count, frm_Grade_Feature_Line.a_Grade.Text, frm_Grade_Feature_Line.Hinge_Point_Z.Text, frm_Grade_Feature_Line.Design_Surface.Text)
                     ' set hingepoint z on grade form
                     frm_Grade_Feature_Line.Hinge_Point_Z.Text = frm_Grade_Feature_Line.Hinge_Pont_Z.Text
                     ' set grade to alt grade list pickup...
                     frm_Grade_Feature_Line.a_Grade.Text = frm_Outputs.Alternate_Grades_List.Items(j)
 
-                    BU_Response = frm_Grade_Feature_Line.Save_Grade_Form()
+                    frm_Grade_Feature_Line.Save_Grade_Form()
                     ' this performs MB if grade defined and not zero..
                     frm_Grade_Feature_Line.Best_Fit_Elevation_Again()
-                    BU_Response = frm_Grade_Feature_Line.Save_Grade_Form()
+                    frm_Grade_Feature_Line.Save_Grade_Form()
                     'surface not created during batch operation
                     frm_Grade_Feature_Line.Create_Surface.CheckState = CheckState.Unchecked
                     '*****
-                    BU_Response = frm_Grade_Feature_Line.Calculate_Volumes(frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text)
+                    frm_Grade_Feature_Line.Calculate_Volumes(frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text)
 
                     Grade = frm_Grade_Feature_Line.a_Grade.Text
                     RoundGrade = CStr(1 / frm_Grade_Feature_Line.a_Grade.Text * 100) 'converted to a string first

@@ -152,7 +152,6 @@ Partial Public Class Create_Edit_Bay
         Dim High As Double
         Dim Aspect_Ratio_Check As Integer = 0
 
-        Dim new_bay_Name As String
         Dim Best_Case_Zed As Double
 
 
@@ -164,7 +163,7 @@ Partial Public Class Create_Edit_Bay
 
         ' The unshifted plane sets the starting error that any trial must beat, but its own ratio
         ' is never tested.
-        new_bay_Name = Volume_For_Balance_Added_Grade(Design_Surface.Text, Design_Surface.Text, "A", 0, 1)
+        Volume_For_Balance_Added_Grade(Design_Surface.Text, Design_Surface.Text, "A", 0, 1)
         Best_Case_Error = Math.Abs(aTotal_FILL_Balance + aTotal_CUT_Balance)
         Best_Case_Zed = 0
 
@@ -181,7 +180,7 @@ Partial Public Class Create_Edit_Bay
         For z = 1 To (Global_Settings.ESR * 100)
 
             new_z = running_z
-            new_bay_Name = Volume_For_Balance_Added_Grade(Design_Surface.Text, Design_Surface.Text, "A", new_z, 1)
+            Volume_For_Balance_Added_Grade(Design_Surface.Text, Design_Surface.Text, "A", new_z, 1)
 
             If Math.Abs(aTotal_FILL_Balance + aTotal_CUT_Balance) < Best_Case_Error Then
                 Dim cut_to_fill_ratio As Double
@@ -234,9 +233,7 @@ Partial Public Class Create_Edit_Bay
     ''' saved.
     ''' </summary>
     Public Sub Best_Fit_Bay_2012()
-        Dim Results As String
-
-        Results = frm_Grade_Feature_Line.Grade_Bay(frm_Grade_Feature_Line.Feature_Line.Text, frm_Grade_Feature_Line.Hinge_Point_Ch.SelectedIndex, frm_Grade_Feature_Line.GA_X.Text, frm_Grade_Feature_Line.GA_Y.Text, frm_Grade_Feature_Line.Hinge_Point_Ch.Items.Count, frm_Grade_Feature_Line.a_Grade.Text, frm_Grade_Feature_Line.Hinge_Point_Z.Text, frm_Grade_Feature_Line.Design_Surface.Text)
+        frm_Grade_Feature_Line.Grade_Bay(frm_Grade_Feature_Line.Feature_Line.Text, frm_Grade_Feature_Line.Hinge_Point_Ch.SelectedIndex, frm_Grade_Feature_Line.GA_X.Text, frm_Grade_Feature_Line.GA_Y.Text, frm_Grade_Feature_Line.Hinge_Point_Ch.Items.Count, frm_Grade_Feature_Line.a_Grade.Text, frm_Grade_Feature_Line.Hinge_Point_Z.Text, frm_Grade_Feature_Line.Design_Surface.Text)
 
         frm_Create_Edit_Bay.Natural_Surface.Text = Natural_Surface.Text
         ' Leaves the design combo holding only this bay's surface.
@@ -246,8 +243,8 @@ Partial Public Class Create_Edit_Bay
 
         frm_Create_Edit_Bay.Volume_Center = True
 
-        Results = frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Global_Settings.GS, Global_Settings.GS, frm_Grade_Feature_Line.Design_Surface.Text, "1", frm_Grade_Feature_Line.Natural_Surface.Text)
-        Results = frm_Grade_Feature_Line.Save_Grade_Form()
+        frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Global_Settings.GS, Global_Settings.GS, frm_Grade_Feature_Line.Design_Surface.Text, "1", frm_Grade_Feature_Line.Natural_Surface.Text)
+        frm_Grade_Feature_Line.Save_Grade_Form()
         ' A grade taken from the parcel conversion overrides the computed best grade.
         If frm_Convert_Parcel_To_Bay.Use_Grade_Col Then
             frm_Grade_Feature_Line.a_Grade.Text = frm_Convert_Parcel_To_Bay.Current_Grade
@@ -255,11 +252,11 @@ Partial Public Class Create_Edit_Bay
             frm_Grade_Feature_Line.a_Grade.Text = frm_Create_Edit_Bay.Calculate_Bay_Grade()
         End If
 
-        Results = frm_Grade_Feature_Line.Save_Grade_Form()
-        Results = frm_Grade_Feature_Line.Calculate_Volumes(frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text)
+        frm_Grade_Feature_Line.Save_Grade_Form()
+        frm_Grade_Feature_Line.Calculate_Volumes(frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text)
 
         '---- Reset the data on the form with the right volumes ----
-        Results = frm_Grade_Feature_Line.Save_Grade_Form
+        frm_Grade_Feature_Line.Save_Grade_Form
         frm_Grade_Feature_Line.Best_Fit_Elevation_Again()
 
     End Sub

@@ -56,7 +56,7 @@ Partial Public Class Create_Edit_Bay
         oSurfaces = g_oDocument.Surfaces
         oSurface = oSurfaces.Item(bay_surface)
 
-        Dim y As Double, x As Double, temp As String
+        Dim y As Double, x As Double
         Dim ss_xmax As Integer, ss_xcen As Integer
         Dim vBounds(14) As Double
         Dim ss_bdy As Autodesk.AutoCAD.Interop.Common.Acad3DPolyline
@@ -288,7 +288,7 @@ Partial Public Class Create_Edit_Bay
                             Point_Elevation = oSurface.FindElevationAtXY(vBoundpt1(0), vBoundpt1(1))
 
                             'Calculate design point data to be stored in the point file 
-                            temp = Calculate_Point(bdy_Point, bay_surface, Natural_Surface.Text, X_Spacing, Y_Spacing, Point_Elevation, True, 0, 0)
+                            Calculate_Point(bdy_Point, bay_surface, Natural_Surface.Text, X_Spacing, Y_Spacing, Point_Elevation, True, 0, 0)
                             bdy_Point.Design_Elevation = Point_Elevation
                             bdy_Point.Natural_Elevation = Calculated_Point.Natural_Elevation
 

@@ -66,7 +66,6 @@ Partial Class Create_Edit_Bay
         Dim Counter_Active As Boolean
         Dim i_Response As String
 
-        Dim Temp_Description As String
         Dim Current_Index As Integer
 
         Dim mInt As Integer
@@ -265,7 +264,7 @@ Partial Class Create_Edit_Bay
                 If tmp_Natural_Elevation > 0 Then
                     ' Calculate_Point fills Calculated_Point, which is read on the next lines, so
                     ' this call must stay before them.
-                    Temp_Description = CStr(Calculate_Point(tmp_point, bay_surface, (Natural_Surface.Text), X_Spacing, Y_Spacing, tmp_Natural_Elevation, True, 0, 0)) 'Returns the point_calculations udt. Hate private subs that do everything!
+                    Calculate_Point(tmp_point, bay_surface, (Natural_Surface.Text), X_Spacing, Y_Spacing, tmp_Natural_Elevation, True, 0, 0) 'Returns the point_calculations udt. Hate private subs that do everything!
 
                     tmp_point.Design_Elevation = Calculated_Point.Design_Elevation
                     tmp_point.Natural_Elevation = Calculated_Point.Natural_Elevation
@@ -299,7 +298,6 @@ Partial Class Create_Edit_Bay
         Dim Temp_Y_Spacing As Double
         Dim Temp_Surface As String
         Dim Temp_Bay As Integer
-        Dim Ignore As String
 
         ' Under Option Strict Off the text is converted implicitly, and a non-numeric entry throws
         ' before any grid is built.
@@ -309,7 +307,7 @@ Partial Class Create_Edit_Bay
         ' The bay index is always 1 from this button.
         Temp_Bay = CShort("1")
 
-        Ignore = Create_Grid_For_Calc(Temp_X_Spacing, Temp_Y_Spacing, Temp_Surface, Temp_Bay)
+        Create_Grid_For_Calc(Temp_X_Spacing, Temp_Y_Spacing, Temp_Surface, Temp_Bay)
 
     End Sub
 

@@ -145,9 +145,8 @@ Partial Public Class Create_Edit_Bay
     End Function
 
     Private Sub CommandButton11_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CommandButton11.Click
-        Dim aText As String
         ' Totals are always written to bay 1.
-        aText = Volume_Output(CShort("1"), Design_Surface.Text, "A")
+        Volume_Output(CShort("1"), Design_Surface.Text, "A")
 
     End Sub
 
@@ -156,24 +155,22 @@ Partial Public Class Create_Edit_Bay
     ''' only after the totals. Balance_Earthworks runs before Build_Balance_Surface.
     ''' </summary>
     Private Sub CommandButton13_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CommandButton13.Click
-        Dim aText As String
-        aText = Create_Grid_For_Calc_FASTER(CDbl(GS_X.Text), CDbl(GS_Y.Text), Design_Surface.Text, CShort("1"), Natural_Surface.Text)
+        Create_Grid_For_Calc_FASTER(CDbl(GS_X.Text), CDbl(GS_Y.Text), Design_Surface.Text, CShort("1"), Natural_Surface.Text)
 
-        aText = Volume_Output(CShort("1"), Design_Surface.Text, "A")
+        Volume_Output(CShort("1"), Design_Surface.Text, "A")
 
         If AutoCAD_Markers.CheckState = CheckState.Checked Then
-            aText = AutoCAD_Label_Output(Design_Surface.Text, Natural_Surface.Text)
+            AutoCAD_Label_Output(Design_Surface.Text, Natural_Surface.Text)
         End If
         If Balanced_Design_Surface.CheckState = CheckState.Checked Then
-            aText = Balance_Earthworks()
-            aText = Build_Balance_Surface(Design_Surface.Text)
+            Balance_Earthworks()
+            Build_Balance_Surface(Design_Surface.Text)
         End If
 
     End Sub
 
     Private Sub CommandButton16_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CommandButton16.Click
-        Dim aText As String
-        aText = AutoCAD_Label_Output(Design_Surface.Text, Natural_Surface.Text)
+        AutoCAD_Label_Output(Design_Surface.Text, Natural_Surface.Text)
     End Sub
 
     Private Sub CommandButton17_Click()
@@ -259,10 +256,9 @@ Partial Public Class Create_Edit_Bay
     ''' untouched.
     ''' </summary>
     Private Sub UserForm_Activate()
-        Dim Message As String
         Dim i As Integer
         Dim aText As String
-        Message = Open_Settings_File()
+        Open_Settings_File()
         g_oCivilApp = ThisDrawing.Application.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3")
         If g_oCivilApp Is Nothing Then
             MsgBox("Error creating AeccXUiLand.AeccApplication.13.3, exit.")

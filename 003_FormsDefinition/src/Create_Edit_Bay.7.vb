@@ -25,7 +25,6 @@ Partial Class Create_Edit_Bay
         Dim Bay_Count As Integer
         Dim Str_Temp As String
         Dim Percent As Integer
-        Dim Result As String
         Dim Elev As Double
         Dim Pos As Integer
         Dim First_Pass As Boolean
@@ -328,7 +327,7 @@ Partial Class Create_Edit_Bay
         Next
         FileClose(1)
 
-        Result = Build_Lowest_Surface(oForm.Lowest_Surface_Name.Text)
+        Build_Lowest_Surface(oForm.Lowest_Surface_Name.Text)
 
         ' The form, hidden while a polyline was picked, is shown again as a modal dialog.
         If oForm.O1.Value = False Then

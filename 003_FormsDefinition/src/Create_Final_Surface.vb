@@ -126,10 +126,9 @@ Partial Public Class Create_Final_Surface
 		Final_Surface.Items.Clear()
 
 		Dim i As Integer
-		Dim ITEMX As ListViewItem
 
 		For i = 0 To Bay_List.Items.Count - 1
-			ITEMX = Final_Surface.Items.Add(Bay_List.Items.Item(i))
+			Final_Surface.Items.Add(Bay_List.Items.Item(i))
 		Next i
 	End Sub
 
@@ -177,9 +176,8 @@ Partial Public Class Create_Final_Surface
 					Surface_type = Mid(aeccSurf.Description, 1, 2)
 					Surface_type = UCase(Surface_type)
 					If Surface_type = "B-" Then
-						Dim ITEMX As ListViewItem
 						' This appends to the current list without clearing it first.
-						ITEMX = Final_Surface.Items.Add(aeccSurf.Name)
+						Final_Surface.Items.Add(aeccSurf.Name)
 					End If
 				Next F_Lno
 			End If 'site = selected site

@@ -182,9 +182,7 @@ Partial Public Class Grade_Feature_Line
     ''' only in FL mode. In Surface mode the existing design surface is used as is.
     ''' </summary>
     Public Function Calculate_Volumes(ByRef aDesign_Surface As String, ByRef aNatural_Surface As String)
-        Dim aReply As String
-        Dim bReply As Object
-        aReply = Save_Grade_Form()
+        Save_Grade_Form()
         Dim aA As Integer
         Dim aCutHA As Double
         Dim aCut_Check As Boolean
@@ -196,7 +194,7 @@ Partial Public Class Grade_Feature_Line
         If Grade_Angle.Text = "Set" Or Surface.Checked = True Then
             If FL.Checked = True Then
 
-                aReply = Grade_Bay2(oFeature, Feature_Line.Text, Hinge_Point_Ch.SelectedIndex, GA_X.Text, GA_Y.Text, Hinge_Point_Ch.Items.Count, a_Grade.Text, Hinge_Point_Z.Text, aDesign_Surface)
+                Grade_Bay2(oFeature, Feature_Line.Text, Hinge_Point_Ch.SelectedIndex, GA_X.Text, GA_Y.Text, Hinge_Point_Ch.Items.Count, a_Grade.Text, Hinge_Point_Z.Text, aDesign_Surface)
             End If
 #Disable Warning BC42105 ' Function doesn't return a value on all code paths
 #Disable Warning BC42106 ' Function doesn't return a value on all code paths
@@ -227,19 +225,19 @@ Partial Public Class Grade_Feature_Line
             Try
 
                 frm_Create_Edit_Bay.Test_Add = 0
-                aReply = frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Calc_Settings.CG_X, Calc_Settings.CG_Y, aDesign_Surface, "1", aNatural_Surface)
+                frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Calc_Settings.CG_X, Calc_Settings.CG_Y, aDesign_Surface, "1", aNatural_Surface)
                 frm_Create_Edit_Bay.Build_Volume_Surface()
-                aReply = frm_Create_Edit_Bay.Volume_Output("1", aDesign_Surface, "A")
+                frm_Create_Edit_Bay.Volume_Output("1", aDesign_Surface, "A")
                 ' The name comes from the default frm_Grade_Feature_Line instance, not from Me.
                 frm_Create_Edit_Bay.Delete_Volume_Surface(frm_Grade_Feature_Line.Feature_Line.Text & "_Volume")
-                aReply = Save_Grade_Form()
+                Save_Grade_Form()
                 Save_Current_Bay_Information()
 
             Catch ex As Exception
 
             End Try
         Else
-            bReply = MsgBox("No Grade Angle has been set.", , "Create/Edit Bay")
+            MsgBox("No Grade Angle has been set.", , "Create/Edit Bay")
         End If
 
 
@@ -323,7 +321,6 @@ Partial Public Class Grade_Feature_Line
 #Disable Warning BC42105 ' Function doesn't return a value on all code paths
 #Disable Warning BC42106 ' Function doesn't return a value on all code paths
     Public Sub aInit()
-        Dim aReply As String
         Dim I As Integer
         Dim oApp As Object, oDoc As Object, atDb As Object
         Dim oSets As AeccSurfaces
@@ -377,12 +374,12 @@ Partial Public Class Grade_Feature_Line
             InProgress.Text = 0
 
             ' Settings are opened, saved and opened again before the grade form is refreshed.
-            aReply = Open_Settings_File()
+            Open_Settings_File()
 
-            aReply = Save_Settings_File()
-            aReply = Open_Settings_File()
+            Save_Settings_File()
+            Open_Settings_File()
 
-            aReply = ACT_Grade_FL_Form()
+            ACT_Grade_FL_Form()
         End If
 
         frm_Outputs.Load_Output_Form()

@@ -55,7 +55,6 @@ Partial Public Class Grade_Feature_Line
 
         Dim L1 As POINT
         Dim Point_Number As Integer
-        Dim AddedNatPoint As String
         Dim Label_Location As Integer
         Dim sTEXT As String
 
@@ -131,7 +130,7 @@ Partial Public Class Grade_Feature_Line
 
                 ' Results come back through the shared Calculated_Point rather than the returned
                 ' string. It must be read before the next call overwrites it.
-                AddedNatPoint = frm_Create_Edit_Bay.Calculate_Point(L1, frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text, Calc_Settings.DGS_X, Calc_Settings.DGS_Y, Design_Z, True, 0, 0)
+                frm_Create_Edit_Bay.Calculate_Point(L1, frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text, Calc_Settings.DGS_X, Calc_Settings.DGS_Y, Design_Z, True, 0, 0)
                 L1.Design_Elevation = Design_Z
                 L1.Natural_Elevation = Calculated_Point.Natural_Elevation
                 Temp_Bay_Points_Balance(Total_Output_Points).X = L1.X

@@ -27,7 +27,6 @@ Partial Public Class Grade_Feature_Line
         Dim DPound As String
         Dim aDPound As String
         Dim aLength As Double
-        Dim aLabel As String
         Dim Temp_Bay_Value As Double
         Dim Temp_Bay_Value2 As Double
         Dim Temp_Bay_Com_Value As Double
@@ -164,7 +163,7 @@ Partial Public Class Grade_Feature_Line
                     Total_Output_Points = Total_Output_Points + 1
                     ' Calculate_Point fills Calculated_Point, which the following lines read, so
                     ' it must run first.
-                    aLabel = frm_Create_Edit_Bay.Calculate_Point(aPoint, frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text, Calc_Settings.DGS_X, Calc_Settings.DGS_Y, aElevation, True, 0, 0)
+                    frm_Create_Edit_Bay.Calculate_Point(aPoint, frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text, Calc_Settings.DGS_X, Calc_Settings.DGS_Y, aElevation, True, 0, 0)
                     aPoint.Design_Elevation = aElevation
                     aPoint.Natural_Elevation = Calculated_Point.Natural_Elevation
                     ' Records are 1-based: the first stored point goes to index 1.

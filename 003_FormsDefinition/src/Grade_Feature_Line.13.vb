@@ -34,7 +34,6 @@ Partial Public Class Grade_Feature_Line
         Dim Label_String As String
         Dim Neg_PositiveCut As Boolean
         Dim Neg_PositiveFill As Boolean
-        Dim Entity_NAME As String
         Dim found_mtext As Boolean
         Dim A As Integer
         Dim B As Integer
@@ -134,7 +133,7 @@ Partial Public Class Grade_Feature_Line
 
                                             ' This call runs before the copies below, which read
                                             ' their values from Calculated_Point.
-                                            Entity_NAME = frm_Create_Edit_Bay.Calculate_Point(Start_PNt, frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text, Calc_Settings.DGS_X, Calc_Settings.DGS_Y, P2, True, 0, 0)
+                                            frm_Create_Edit_Bay.Calculate_Point(Start_PNt, frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text, Calc_Settings.DGS_X, Calc_Settings.DGS_Y, P2, True, 0, 0)
                                             Start_PNt.Design_Elevation = P2
                                             Start_PNt.Natural_Elevation = Calculated_Point.Natural_Elevation
                                             ' Total_Output_Points is incremented first, so stored

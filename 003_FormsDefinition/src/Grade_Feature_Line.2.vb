@@ -167,7 +167,6 @@ Partial Public Class Grade_Feature_Line
         Dim i As Integer
         Dim breaklineCollection As Autodesk.AutoCAD.Interop.AcadSelectionSet = Nothing
         breaklineCollection = SetSelection("*FEATURE*")
-        Dim breaklines As Autodesk.AECC.Interop.Land.AeccSurfaceBreakline
         Dim bEntityc() As Autodesk.AutoCAD.Interop.Common.AcadEntity
         ' Points_To_Grade is a flat x, y, z array. If several feature lines share the display
         ' name, the last one in the selection set wins.
@@ -252,7 +251,7 @@ Partial Public Class Grade_Feature_Line
             End If
             ' The regraded feature line is the only breakline added to the new surface.
             bEntityc(0) = oFeature
-            breaklines = tsurface.Breaklines.AddStandardBreakline(bEntityc, "Added by LandForm", 1.0)
+            tsurface.Breaklines.AddStandardBreakline(bEntityc, "Added by LandForm", 1.0)
             tsurface.Update()
         End If
         Me.Close()

@@ -17,9 +17,6 @@ Partial Public Class Grade_Feature_Line
     ''' next.
     ''' </summary>
     Public Function Calc_Button() As Object
-        Dim resp As String
-        Dim answer As Object
-        Dim answer_text As String
         Dim TEST As Integer
         Dim oObject, obj As Object
         Dim sTextString As String
@@ -56,12 +53,12 @@ Partial Public Class Grade_Feature_Line
             a_Grade.Text = 0
         End If
 
-        resp = Calculate_Volumes((Design_Surface.Text), (Natural_Surface.Text))
+        Calculate_Volumes((Design_Surface.Text), (Natural_Surface.Text))
         If Natural_Surface.Text = "" Then
-            answer = MsgBox("No Base Surface has been set. Set the Base Surface before running this command.", MsgBoxStyle.Information, "Site Leveller")
+            MsgBox("No Base Surface has been set. Set the Base Surface before running this command.", MsgBoxStyle.Information, "Site Leveller")
             GoTo finalstep
         ElseIf Grade_Angle.Text = "Not Set" Then
-            answer_text = MsgBox("Grade Angle not set.", MsgBoxStyle.Information, "Site Leveller")
+            MsgBox("Grade Angle not set.", MsgBoxStyle.Information, "Site Leveller")
             GoTo finalstep
         End If
         Bay_Best_Fit()
@@ -78,7 +75,7 @@ Partial Public Class Grade_Feature_Line
         End If
 
         Load_Grade_Form(newtext)
-        resp = Calculate_Volumes((Design_Surface.Text), (Natural_Surface.Text))
+        Calculate_Volumes((Design_Surface.Text), (Natural_Surface.Text))
 
         Try
             If Global_Settings.Bay_Labels = True Then
@@ -132,7 +129,7 @@ Partial Public Class Grade_Feature_Line
 
                 Next
 
-                resp = frm_Outputs.Generate_Bay_Arrows((Design_Surface.Text), index_BL, False, True)
+                frm_Outputs.Generate_Bay_Arrows((Design_Surface.Text), index_BL, False, True)
                 Save_Grade_Form()
 
 
@@ -277,8 +274,6 @@ finalstep:
     ''' A slope entry is converted to a grade before saving, so the stored value is always a grade.
     ''' </summary>
     Private Sub CommandButton5_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles CommandButton5.Click
-        Dim resp As String
-
         If Change_GS.Text = "Slope           -1:" Then
             a_Grade.Text = ((1 / CDbl(a_Slope1.Text)) * 100)
             Grade_Sign.Visible = True
@@ -288,7 +283,7 @@ finalstep:
 
         Save_Settings_File()
 
-        resp = Save_Grade_Form()
+        Save_Grade_Form()
 
         Me.Close()
 
@@ -305,7 +300,6 @@ finalstep:
     ''' minus CF_Buffer. It then regrades the bay at that elevation and recalculates volumes.
     ''' </summary>
     Public Sub Best_Fit_Elevation_Again()
-        Dim resp As Double
         Dim bx As Boolean
         Dim dblHeight As Double
         Dim oSurfaces As AeccSurfaces
@@ -322,11 +316,11 @@ finalstep:
         ' leaves it set.
         frm_Create_Edit_Bay.Volume_Center = True
 
-        resp = frm_Grade_Feature_Line.BestGradeFromAlignment(oFeature, (frm_Grade_Feature_Line.Feature_Line.Text), (frm_Grade_Feature_Line.Hinge_Point_Ch.SelectedIndex), CDbl(frm_Grade_Feature_Line.GA_X.Text), CDbl(frm_Grade_Feature_Line.GA_Y.Text), (oFeature.PointsCount + 1), CDbl(frm_Grade_Feature_Line.a_Grade.Text), CDbl(Hinge_Point_Z.Text), (Design_Surface.Text))
+        frm_Grade_Feature_Line.BestGradeFromAlignment(oFeature, (frm_Grade_Feature_Line.Feature_Line.Text), (frm_Grade_Feature_Line.Hinge_Point_Ch.SelectedIndex), CDbl(frm_Grade_Feature_Line.GA_X.Text), CDbl(frm_Grade_Feature_Line.GA_Y.Text), (oFeature.PointsCount + 1), CDbl(frm_Grade_Feature_Line.a_Grade.Text), CDbl(Hinge_Point_Z.Text), (Design_Surface.Text))
 
-        resp = frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Global_Settings.GS, Global_Settings.GS, (Design_Surface.Text), "1", (Natural_Surface.Text))
+        frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Global_Settings.GS, Global_Settings.GS, (Design_Surface.Text), "1", (Natural_Surface.Text))
 
-        resp = frm_Grade_Feature_Line.Save_Grade_Form()
+        frm_Grade_Feature_Line.Save_Grade_Form()
 
 
         If Change_GS.Text = "Slope           -1:" Then
@@ -342,15 +336,15 @@ finalstep:
             ' The bay is graded first with a hinge elevation of 0. It is then graded again with
             ' whatever Hinge_Pont_Z shows after that run.
             Hinge_Point_Z.Text = 0
-            resp = Save_Grade_Form()
+            Save_Grade_Form()
 
-            resp = Grade_Bay((Feature_Line.Text), (Hinge_Point_Ch.SelectedIndex), CDbl(GA_X.Text), CDbl(GA_Y.Text), Hinge_Point_Ch.Items.Count, CDbl(a_Grade.Text), 0, (Design_Surface.Text))
+            Grade_Bay((Feature_Line.Text), (Hinge_Point_Ch.SelectedIndex), CDbl(GA_X.Text), CDbl(GA_Y.Text), Hinge_Point_Ch.Items.Count, CDbl(a_Grade.Text), 0, (Design_Surface.Text))
 
             Hinge_Point_Z.Text = Hinge_Pont_Z.Text
 
-            resp = Save_Grade_Form()
+            Save_Grade_Form()
 
-            resp = Grade_Bay((Feature_Line.Text), (Hinge_Point_Ch.SelectedIndex), CDbl(GA_X.Text), CDbl(GA_Y.Text), Hinge_Point_Ch.Items.Count, CDbl(a_Grade.Text), Hinge_Pont_Z.Text, (Design_Surface.Text))
+            Grade_Bay((Feature_Line.Text), (Hinge_Point_Ch.SelectedIndex), CDbl(GA_X.Text), CDbl(GA_Y.Text), Hinge_Point_Ch.Items.Count, CDbl(a_Grade.Text), Hinge_Pont_Z.Text, (Design_Surface.Text))
 
             frm_Create_Edit_Bay.Natural_Surface.Text = Natural_Surface.Text
             frm_Create_Edit_Bay.Design_Surface.Items.Clear()
@@ -358,9 +352,9 @@ finalstep:
             frm_Create_Edit_Bay.Design_Surface.Text = Design_Surface.Text
 
 
-            resp = frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Global_Settings.GS, Global_Settings.GS, (Design_Surface.Text), "1", (Natural_Surface.Text))
+            frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Global_Settings.GS, Global_Settings.GS, (Design_Surface.Text), "1", (Natural_Surface.Text))
 
-            resp = Save_Grade_Form()
+            Save_Grade_Form()
 
 
             Text = "Calculating Balance..."
@@ -400,21 +394,21 @@ finalstep:
             dblHeight = FormatNumber(dblHeight, 4)
             mathhold = Hinge_Pont_Z.Text + dblHeight
             Hinge_Point_Z.Text = mathhold
-            resp = Save_Grade_Form()
+            Save_Grade_Form()
 
 
             Text = "Re-calculating Volumes..."
 
-            resp = Grade_Bay((Feature_Line.Text), (Hinge_Point_Ch.SelectedIndex), CDbl(GA_X.Text), CDbl(GA_Y.Text), Hinge_Point_Ch.Items.Count, CDbl(a_Grade.Text), CDbl(Hinge_Point_Z.Text), (Design_Surface.Text))
+            Grade_Bay((Feature_Line.Text), (Hinge_Point_Ch.SelectedIndex), CDbl(GA_X.Text), CDbl(GA_Y.Text), Hinge_Point_Ch.Items.Count, CDbl(a_Grade.Text), CDbl(Hinge_Point_Z.Text), (Design_Surface.Text))
 
             frm_Create_Edit_Bay.Natural_Surface.Text = Natural_Surface.Text
             frm_Create_Edit_Bay.Design_Surface.Items.Clear()
             frm_Create_Edit_Bay.Design_Surface.Items.Add(Design_Surface.Text)
             frm_Create_Edit_Bay.Design_Surface.Text = Design_Surface.Text
 
-            resp = Calculate_Volumes((Design_Surface.Text), (Natural_Surface.Text))
+            Calculate_Volumes((Design_Surface.Text), (Natural_Surface.Text))
 
-            resp = Save_Grade_Form()
+            Save_Grade_Form()
 
             frm_Create_Edit_Bay.Volume_Center = False
 
@@ -432,23 +426,22 @@ finalstep:
     ''' </summary>
     Public Sub Best_Fit_Grade_Again()
 
-        Dim resp As String
         Dim Grade_ratio As Double
 
         Text = "Calculating Volumes..."
 
         a_Grade.Text = 0
 
-        resp = Grade_Bay((Feature_Line.Text), (Hinge_Point_Ch.SelectedIndex), CDbl(GA_X.Text), CDbl(GA_Y.Text), Hinge_Point_Ch.Items.Count, CDbl(a_Grade.Text), CDbl(Hinge_Point_Z.Text), (Design_Surface.Text))
+        Grade_Bay((Feature_Line.Text), (Hinge_Point_Ch.SelectedIndex), CDbl(GA_X.Text), CDbl(GA_Y.Text), Hinge_Point_Ch.Items.Count, CDbl(a_Grade.Text), CDbl(Hinge_Point_Z.Text), (Design_Surface.Text))
 
         frm_Create_Edit_Bay.Natural_Surface.Text = Natural_Surface.Text
         frm_Create_Edit_Bay.Design_Surface.Items.Clear()
         frm_Create_Edit_Bay.Design_Surface.Items.Add(Design_Surface.Text)
         frm_Create_Edit_Bay.Design_Surface.Text = Design_Surface.Text
 
-        resp = frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Global_Settings.GS, Global_Settings.GS, (Design_Surface.Text), "1", (Natural_Surface.Text))
+        frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Global_Settings.GS, Global_Settings.GS, (Design_Surface.Text), "1", (Natural_Surface.Text))
 
-        resp = Save_Grade_Form()
+        Save_Grade_Form()
 
         Text = "Calculating Balance..."
         frm_Create_Edit_Bay.Build_Volume_Surface()
@@ -464,17 +457,17 @@ finalstep:
 
         Text = "Re-calculating Volumes..."
 
-        resp = Grade_Bay((Feature_Line.Text), (Hinge_Point_Ch.SelectedIndex), CDbl(GA_X.Text), CDbl(GA_Y.Text), Hinge_Point_Ch.Items.Count, CDbl(a_Grade.Text), CDbl(Hinge_Point_Z.Text), (Design_Surface.Text))
+        Grade_Bay((Feature_Line.Text), (Hinge_Point_Ch.SelectedIndex), CDbl(GA_X.Text), CDbl(GA_Y.Text), Hinge_Point_Ch.Items.Count, CDbl(a_Grade.Text), CDbl(Hinge_Point_Z.Text), (Design_Surface.Text))
 
         frm_Create_Edit_Bay.Natural_Surface.Text = Natural_Surface.Text
         frm_Create_Edit_Bay.Design_Surface.Items.Clear()
         frm_Create_Edit_Bay.Design_Surface.Items.Add(Design_Surface.Text)
         frm_Create_Edit_Bay.Design_Surface.Text = Design_Surface.Text
 
-        resp = Calculate_Volumes((Design_Surface.Text), (Natural_Surface.Text))
+        Calculate_Volumes((Design_Surface.Text), (Natural_Surface.Text))
 
 
-        resp = Save_Grade_Form()
+        Save_Grade_Form()
         Text = "Create/Edit Bay"
     End Sub
 End Class

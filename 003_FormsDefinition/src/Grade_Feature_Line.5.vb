@@ -8,7 +8,6 @@ Partial Public Class Grade_Feature_Line
     Inherits System.Windows.Forms.Form
 
     Public Sub Bay_Best_Fit()
-        Dim m As Double
         Dim New_Grade As Double
         Dim Nat_Surface As AeccSurface
 
@@ -18,9 +17,9 @@ Partial Public Class Grade_Feature_Line
         Nat_Surface = Surfaces.Item(Natural_Surface.Text)
         ' Volume_Center stays True for the whole run. It is cleared on every path that completes.
         frm_Create_Edit_Bay.Volume_Center = True
-        m = frm_Grade_Feature_Line.BestGradeFromAlignment(oFeature, frm_Grade_Feature_Line.Feature_Line.Text, frm_Grade_Feature_Line.Hinge_Point_Ch.SelectedIndex, frm_Grade_Feature_Line.GA_X.Text, frm_Grade_Feature_Line.GA_Y.Text, oFeature.PointsCount + 1, frm_Grade_Feature_Line.a_Grade.Text, Hinge_Point_Z.Text, Design_Surface.Text)
-        m = frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Global_Settings.GS, Global_Settings.GS, Design_Surface.Text, CShort("1"), Natural_Surface.Text)
-        m = frm_Grade_Feature_Line.Save_Grade_Form
+        frm_Grade_Feature_Line.BestGradeFromAlignment(oFeature, frm_Grade_Feature_Line.Feature_Line.Text, frm_Grade_Feature_Line.Hinge_Point_Ch.SelectedIndex, frm_Grade_Feature_Line.GA_X.Text, frm_Grade_Feature_Line.GA_Y.Text, oFeature.PointsCount + 1, frm_Grade_Feature_Line.a_Grade.Text, Hinge_Point_Z.Text, Design_Surface.Text)
+        frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Global_Settings.GS, Global_Settings.GS, Design_Surface.Text, CShort("1"), Natural_Surface.Text)
+        frm_Grade_Feature_Line.Save_Grade_Form
         ' With both L1 and L2 checked, nothing is graded. Only the Volume_Center reset at the end
         ' runs.
         If L2.CheckState = CheckState.Checked And L1.CheckState = CheckState.Checked Then
@@ -40,19 +39,19 @@ Partial Public Class Grade_Feature_Line
                     ' The first Grade_Bay uses a hinge Z of 0, and the regrade below uses
                     ' Hinge_Pont_Z. The offset found later is measured from that regrade.
                     Hinge_Point_Z.Text = 0
-                    m = Save_Grade_Form
-                    m = Grade_Bay(Feature_Line.Text, Hinge_Point_Ch.SelectedIndex, GA_X.Text, GA_Y.Text, Hinge_Point_Ch.Items.Count, a_Grade.Text, 0, Design_Surface.Text)
+                    Save_Grade_Form
+                    Grade_Bay(Feature_Line.Text, Hinge_Point_Ch.SelectedIndex, GA_X.Text, GA_Y.Text, Hinge_Point_Ch.Items.Count, a_Grade.Text, 0, Design_Surface.Text)
                     Hinge_Point_Z.Text = Hinge_Pont_Z.Text
-                    m = Save_Grade_Form
-                    m = Grade_Bay(Feature_Line.Text, Hinge_Point_Ch.SelectedIndex, GA_X.Text, GA_Y.Text, Hinge_Point_Ch.Items.Count, a_Grade.Text, Hinge_Pont_Z.Text, Design_Surface.Text)
+                    Save_Grade_Form
+                    Grade_Bay(Feature_Line.Text, Hinge_Point_Ch.SelectedIndex, GA_X.Text, GA_Y.Text, Hinge_Point_Ch.Items.Count, a_Grade.Text, Hinge_Pont_Z.Text, Design_Surface.Text)
                     With frm_Create_Edit_Bay
                         .Natural_Surface.Text = Natural_Surface.Text
                         .Design_Surface.Items.Clear()
                         .Design_Surface.Items.Add(Design_Surface.Text)
                         .Design_Surface.Text = Design_Surface.Text
                     End With
-                    m = frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Global_Settings.GS, Global_Settings.GS, Design_Surface.Text, CShort("1"), Natural_Surface.Text)
-                    m = Save_Grade_Form()
+                    frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Global_Settings.GS, Global_Settings.GS, Design_Surface.Text, CShort("1"), Natural_Surface.Text)
+                    Save_Grade_Form()
                     Me.Text = "Calculating Balance..."
                     Dim MyFound As Boolean
                     Try
@@ -87,17 +86,17 @@ Partial Public Class Grade_Feature_Line
                     ' it. The first Grade_Bay above used a hinge Z of 0 before the regrade at
                     ' Hinge_Pont_Z.
                     Hinge_Point_Z.Text = CDbl(Hinge_Pont_Z.Text) + New_Grade
-                    m = Save_Grade_Form()
+                    Save_Grade_Form()
 
                     Me.Text = "Re-calculating Volumes..."
 
-                    m = Grade_Bay(Feature_Line.Text, Hinge_Point_Ch.SelectedIndex, GA_X.Text, GA_Y.Text, Hinge_Point_Ch.Items.Count, a_Grade.Text, Hinge_Point_Z.Text, Design_Surface.Text)
+                    Grade_Bay(Feature_Line.Text, Hinge_Point_Ch.SelectedIndex, GA_X.Text, GA_Y.Text, Hinge_Point_Ch.Items.Count, a_Grade.Text, Hinge_Point_Z.Text, Design_Surface.Text)
                     frm_Create_Edit_Bay.Natural_Surface.Text = Natural_Surface.Text
                     frm_Create_Edit_Bay.Design_Surface.Items.Clear()
                     frm_Create_Edit_Bay.Design_Surface.Items.Add(Design_Surface.Text)
                     frm_Create_Edit_Bay.Design_Surface.Text = Design_Surface.Text
-                    m = Calculate_Volumes(Design_Surface.Text, Natural_Surface.Text)
-                    m = Save_Grade_Form
+                    Calculate_Volumes(Design_Surface.Text, Natural_Surface.Text)
+                    Save_Grade_Form
                     frm_Create_Edit_Bay.Volume_Center = False
                     Me.Text = "Create/Edit Bay"
 
@@ -107,9 +106,9 @@ Partial Public Class Grade_Feature_Line
                         ' The grade is zeroed first, so the volume surface reflects a level pad at
                         ' the hinge elevation before Best_Fit_Grade looks for a grade.
                         a_Grade.Text = 0
-                        m = Save_Grade_Form
-                        m = Grade_Bay(Feature_Line.Text, Hinge_Point_Ch.SelectedIndex, GA_X.Text, GA_Y.Text, Hinge_Point_Ch.Items.Count, a_Grade.Text, Hinge_Point_Z.Text, Design_Surface.Text)
-                        m = Save_Grade_Form
+                        Save_Grade_Form
+                        Grade_Bay(Feature_Line.Text, Hinge_Point_Ch.SelectedIndex, GA_X.Text, GA_Y.Text, Hinge_Point_Ch.Items.Count, a_Grade.Text, Hinge_Point_Z.Text, Design_Surface.Text)
+                        Save_Grade_Form
                         Me.Text = "Calculating Balance..."
                         frm_Create_Edit_Bay.Build_Volume_Surface()
                         ' Load_Bay sets Design_Surface and Feature_Line to the same bay name, so
@@ -123,13 +122,13 @@ Partial Public Class Grade_Feature_Line
                         frm_Create_Edit_Bay.Design_Surface.Items.Clear()
                         frm_Create_Edit_Bay.Design_Surface.Items.Add(Design_Surface.Text)
                         frm_Create_Edit_Bay.Design_Surface.Text = Design_Surface.Text
-                        m = Calculate_Volumes(Design_Surface.Text, Natural_Surface.Text)
-                        m = Save_Grade_Form
+                        Calculate_Volumes(Design_Surface.Text, Natural_Surface.Text)
+                        Save_Grade_Form
                         Me.Text = "Create/Edit Bay"
 
                     Else
-                        m = Save_Grade_Form
-                        m = Grade_Bay(Feature_Line.Text, Hinge_Point_Ch.SelectedIndex, GA_X.Text, GA_Y.Text, Hinge_Point_Ch.Items.Count, a_Grade.Text, Hinge_Point_Z.Text, Design_Surface.Text)
+                        Save_Grade_Form
+                        Grade_Bay(Feature_Line.Text, Hinge_Point_Ch.SelectedIndex, GA_X.Text, GA_Y.Text, Hinge_Point_Ch.Items.Count, a_Grade.Text, Hinge_Point_Z.Text, Design_Surface.Text)
                         With frm_Create_Edit_Bay
                             .Natural_Surface.Text = Natural_Surface.Text
                             .Design_Surface.Items.Clear()
@@ -138,8 +137,8 @@ Partial Public Class Grade_Feature_Line
                         End With
                         frm_Create_Edit_Bay.Volume_Center = False
                         plineObj = Nothing
-                        m = frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Global_Settings.GS, Global_Settings.GS, Design_Surface.Text, CShort("1"), Natural_Surface.Text)
-                        m = Save_Grade_Form
+                        frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Global_Settings.GS, Global_Settings.GS, Design_Surface.Text, CShort("1"), Natural_Surface.Text)
+                        Save_Grade_Form
                         a_Grade.Text = frm_Grade_Feature_Line.BestFit.Text
                         Dim MyPLGradeVal As Double
                         MyPLGradeVal = CDbl(frm_Grade_Feature_Line.BestFit.Text)
@@ -148,9 +147,9 @@ Partial Public Class Grade_Feature_Line
                         Else
                             a_Grade.Text = MyPLGradeVal
                         End If
-                        m = Save_Grade_Form
-                        m = Calculate_Volumes(Design_Surface.Text, Natural_Surface.Text)
-                        m = Save_Grade_Form
+                        Save_Grade_Form
+                        Calculate_Volumes(Design_Surface.Text, Natural_Surface.Text)
+                        Save_Grade_Form
                         ' Any error from the elevation pass is discarded, so the grade set above
                         ' stays in effect.
                         Try
@@ -249,8 +248,7 @@ Partial Public Class Grade_Feature_Line
             frm_Grade_Feature_Line.Feature_Line.Text = aBay_Name
             frm_Grade_Feature_Line.FL_Display.Text = aBay_Name
             frm_Grade_Feature_Line.BestFit.Text = "--"
-            Dim Mystr As String
-            Mystr = Load_Grade_Form(aBay_Name)
+            Load_Grade_Form(aBay_Name)
             frm_Grade_Feature_Line.Design_Surface.Text = aBay_Name
             MyFL = oFeature
             tempV = MyFL.GetPoints(AeccLandFeatureLinePointType.aeccLandFeatureLinePointAll)

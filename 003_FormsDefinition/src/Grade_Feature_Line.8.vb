@@ -57,8 +57,6 @@ Partial Public Class Grade_Feature_Line
         Dim GY1, GY2, GX1, GX2 As Double
         Dim FL_Points_Counter As Integer
         Dim Mid_Text_Str As String
-        Dim B_Line As AeccSurfaceBreakline
-        Dim oSurfaceBoundary As AeccSurfaceBoundary
         Dim oSurfaceBoundaries As AeccSurfaceBoundaries
         Dim is_new_design_surface As Boolean
         Dim Surface_Counter As Integer
@@ -353,7 +351,7 @@ Partial Public Class Grade_Feature_Line
             xValue(1) = BDY_Name
             oVertex_Points.SetXData(xData, xValue)
 
-            B_Line = oSurface.Breaklines.AddStandardBreakline(oEnts, "Added by LandForm", 1)
+            oSurface.Breaklines.AddStandardBreakline(oEnts, "Added by LandForm", 1)
 
             oSurface.Update()
 
@@ -369,7 +367,7 @@ Partial Public Class Grade_Feature_Line
             End If
 
             'Create the boundary from the polyline of the feature line
-            oSurfaceBoundary = oSurface.Boundaries.Add(oVertex_Points, "Outer", AeccBoundaryType.aeccBoundaryOuter, True, Area_Val)
+            oSurface.Boundaries.Add(oVertex_Points, "Outer", AeccBoundaryType.aeccBoundaryOuter, True, Area_Val)
 
             Bay_Boundary = oVertex_Points
             oSurface.Rebuild()

@@ -251,7 +251,6 @@ Partial Public Class Grade_Feature_Line
     Public Function Load_Grade_Form_BU(ByRef Feature_Line1 As String)
         On Error Resume Next
 
-        Dim Save_Result As String
         Dim JOB_NAME As String
         Dim FULL_PATH As String
 
@@ -438,7 +437,7 @@ Partial Public Class Grade_Feature_Line
         End If
 
         ' The loaded backup is written out again before Feature_Line is set to Feature_Line1.
-        Save_Result = Save_Grade_Form()
+        Save_Grade_Form()
         Feature_Line.Text = Feature_Line1
 
 
@@ -714,7 +713,6 @@ Partial Public Class Grade_Feature_Line
             frm_Create_Edit_Bay.Design_Surface.Items.Add(Design_Surface.Text)
             frm_Create_Edit_Bay.Design_Surface.Text = Design_Surface.Text
 
-            Dim Result As String
             Dim Temp_Hinge_Point_Z As Double
             Dim Temp_Hinge_Point_Ch As String
             Dim Temp_Feature_Line1 As String
@@ -726,7 +724,7 @@ Partial Public Class Grade_Feature_Line
 
             ' The save runs before Hinge_Point_Z is zeroed, so the file keeps the height from
             ' before the run.
-            Result = Save_Grade_Form()
+            Save_Grade_Form()
 
             ' Zeroing here makes Temp_Hinge_Point_Z, passed to Grade_Bay, always 0.
             Hinge_Point_Z.Text = 0
@@ -739,30 +737,30 @@ Partial Public Class Grade_Feature_Line
             Temp_Grade = a_Grade.Text
             Temp_Hinge_Point_Z = Hinge_Point_Z.Text
 
-            Result = Grade_Bay(Temp_Feature_Line1, Temp_Hinge_Index, Temp_GA_X, Temp_GA_Y, Temp_Hinge_Count, Temp_Grade, Temp_Hinge_Point_Z, Design_Surface.Text)
+            Grade_Bay(Temp_Feature_Line1, Temp_Hinge_Index, Temp_GA_X, Temp_GA_Y, Temp_Hinge_Count, Temp_Grade, Temp_Hinge_Point_Z, Design_Surface.Text)
 
             ' Hinge_Point_Z takes the value of Hinge_Pont_Z before the next save.
             Hinge_Point_Z.Text = Hinge_Pont_Z.Text
             Temp4.Text = Hinge_Point_Ch.SelectedIndex
-            Result = Save_Grade_Form()
+            Save_Grade_Form()
 
             ' Text is the form caption, used here as a progress message between steps.
             Text = "Calculating Volumes..."
 
-            Result = frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Global_Settings.GS, Global_Settings.GS, Design_Surface.Text, "1", Natural_Surface.Text)
+            frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Global_Settings.GS, Global_Settings.GS, Design_Surface.Text, "1", Natural_Surface.Text)
 
             Text = "Calculating Balance..."
             frm_Create_Edit_Bay.Find_Best_Fit(Global_Settings.Min_Grade, 50, 0.01, 100, 0.005, -0.5)
 
             Text = "Re-calculating Volumes..."
             Temp4.Text = Hinge_Point_Ch.SelectedIndex
-            Result = Save_Grade_Form()
+            Save_Grade_Form()
 
-            Result = Calculate_Volumes(Design_Surface.Text, Natural_Surface.Text)
+            Calculate_Volumes(Design_Surface.Text, Natural_Surface.Text)
             Text = "Create/Edit Bay"
             Temp4.Text = Hinge_Point_Ch.SelectedIndex
             Temp4.Text = Hinge_Point_Ch.SelectedIndex
-            Result = Save_Grade_Form()
+            Save_Grade_Form()
         Catch ex As Exception
 
         End Try

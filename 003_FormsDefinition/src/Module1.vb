@@ -1472,7 +1472,6 @@ Public Module Module1
 
             Dim asLayer As String
             Dim apText As Autodesk.AutoCAD.Interop.Common.AcadText
-            Dim aPoint As Autodesk.AutoCAD.Interop.Common.AcadPoint
 
             'get layername
             asLayer = InputBox("Enter AutoCAD Layer:")
@@ -1503,7 +1502,7 @@ Public Module Module1
                             Level = CDbl(Mid(apText.TextString, Prefix, Len(apText.TextString)))
                             P = apText.InsertionPoint
                             P(2) = Level
-                            aPoint = Module1.ThisDrawing.ModelSpace.AddPoint(P)
+                            Module1.ThisDrawing.ModelSpace.AddPoint(P)
 
                         Catch
 

@@ -478,7 +478,6 @@ Partial Public Class Outputs
         Dim NewAttribute As AcadAttribute
         Dim NewLine As AcadLine
         Dim BA_exists As Boolean
-        Dim message As String
         Dim Counter As Integer = 1
         Set_Paths_Registry()
         BA_exists = False
@@ -508,7 +507,7 @@ Partial Public Class Outputs
 
 
             Else
-                message = MsgBox("Block: " & LForm_Bay_Arrow_Styles(Selected_Bay_Arrow).aBlock & " not found. Please update Bay Arrow Style to correct Block.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Site Leveller")
+                MsgBox("Block: " & LForm_Bay_Arrow_Styles(Selected_Bay_Arrow).aBlock & " not found. Please update Bay Arrow Style to correct Block.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Site Leveller")
             End If
 
         Next

@@ -305,7 +305,6 @@ nexty:
         Dim Label_Point As Module1.POINT
 
         Dim aLand_Feature_Line As AeccLandFeatureLine
-        Dim Temp_Text As String
 
 
         AeccApp = ThisDrawing.Application.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3")
@@ -408,11 +407,11 @@ nexty:
 
                         frm_Grade_Feature_Line.Load_Bay(vlabel_bayname)
 
-                        Temp_Text = frm_Grade_Feature_Line.Calculate_Volumes((vlabel_bayname), (frm_Grade_Feature_Line.Natural_Surface.Text))
+                        frm_Grade_Feature_Line.Calculate_Volumes((vlabel_bayname), (frm_Grade_Feature_Line.Natural_Surface.Text))
 
                         Label_Point.X = vPoint(0)
                         Label_Point.Y = vPoint(1)
-                        Temp_Text = frm_Create_Edit_Bay.Calculate_Point(Label_Point, vlabel_bayname, frm_Grade_Feature_Line.Natural_Surface.Text, Calc_Settings.DGS_X, Calc_Settings.DGS_Y, Elev_Temp, True, 0, 0)
+                        frm_Create_Edit_Bay.Calculate_Point(Label_Point, vlabel_bayname, frm_Grade_Feature_Line.Natural_Surface.Text, Calc_Settings.DGS_X, Calc_Settings.DGS_Y, Elev_Temp, True, 0, 0)
 
                         Label_Point.Design_Elevation = Elev_Temp
                         Label_Point.Natural_Elevation = Calculated_Point.Natural_Elevation

@@ -143,7 +143,6 @@ Partial Public Class Outputs
         On Error Resume Next
     End Sub
     Private Sub CommandButton14_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CommandButton14.Click
-        Dim Y As Object
         Dim xx As Integer
         Dim Changefirst As Boolean
         Dim NewName As String = ""
@@ -161,7 +160,7 @@ Partial Public Class Outputs
         ' The styles are saved before the form is reloaded, so the lists are rebuilt from the
         ' renamed entries.
         Save_Label_Styles()
-        Y = Load_Output_Form()
+        Load_Output_Form()
     End Sub
     Private Sub CommandButton15_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CommandButton15.Click
         Dim I As Integer 'for IF statement to avoid duplicate bay additions

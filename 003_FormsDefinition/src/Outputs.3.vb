@@ -20,7 +20,6 @@ Partial Public Class Outputs
 		Dim PP As Autodesk.AECC.Interop.Land.AeccPointGroup
 		Dim PPs As Autodesk.AECC.Interop.Land.AeccPointGroups
 		Dim LP As String
-		Dim strIgnore As String
 		Dim intIGnore As Integer
 		Dim DefStyle As Integer
 		Dim i, X As Integer
@@ -57,11 +56,11 @@ Partial Public Class Outputs
 		Call Open_Bay_Arrow_Styles()
 		
 		Call Open_Settings_File()
-		strIgnore = Open_Settings_File()
+		Open_Settings_File()
 		
-		strIgnore = Save_Settings_File()
+		Save_Settings_File()
 		
-		strIgnore = Open_Settings_File()
+		Open_Settings_File()
 		
 		
 		'first query the feature lines list to identify the bays
@@ -108,7 +107,7 @@ Partial Public Class Outputs
 			Forms_Definition.frm_Grade_Feature_Line.Load_Bay(Label_Output.Items.Item(X).Text)
 
 			' The natural surface is taken from the grading form's Natural_Surface text.
-			strIgnore = Forms_Definition.frm_Grade_Feature_Line.Calculate_Volumes(Label_Output.Items.Item(X).Text, (Forms_Definition.frm_Grade_Feature_Line.Natural_Surface.Text))
+			Forms_Definition.frm_Grade_Feature_Line.Calculate_Volumes(Label_Output.Items.Item(X).Text, (Forms_Definition.frm_Grade_Feature_Line.Natural_Surface.Text))
 			' The point group is looked up even when UsePG is unchecked, but only Label_Bay_PG
 			' uses it.
 			PP = PPs.Item(Point_Group_List.Text)
@@ -116,7 +115,7 @@ Partial Public Class Outputs
 			If UsePG.CheckState = CheckState.Checked Then
 				Forms_Definition.frm_Grade_Feature_Line.Label_Bay_PG(DefStyle, PP, True)
 			Else
-				strIgnore = Forms_Definition.frm_Create_Edit_Bay.Generate_Labels(Label_Output.Items.Item(X).Text, DefStyle, False, False, True)
+				Forms_Definition.frm_Create_Edit_Bay.Generate_Labels(Label_Output.Items.Item(X).Text, DefStyle, False, False, True)
 			End If
 			
 		Next X

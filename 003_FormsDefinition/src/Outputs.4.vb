@@ -25,8 +25,6 @@ Partial Public Class Outputs
 
 	Private Sub CommandButton34_Click()
 
-		Dim Table_text As String
-
 		Open_Global_Settings()
 		Open_Settings_File()
 		Save_Settings_File()
@@ -129,20 +127,20 @@ Partial Public Class Outputs
 
 				' The bay name is put on the grading form before its routines run for this row.
 				frm_Grade_Feature_Line.Temp3.Text = Bay_Listview.ListItems.Item(LB_Row).Text
-				Table_text = Open_Settings_File()
-				Table_text = Save_Settings_File()
-				Table_text = Open_Settings_File()
-				Table_text = frm_Grade_Feature_Line.ACT_Grade_FL_Form()
+				Open_Settings_File()
+				Save_Settings_File()
+				Open_Settings_File()
+				frm_Grade_Feature_Line.ACT_Grade_FL_Form()
 
-				Table_text = Open_Settings_File()
-				Table_text = Save_Settings_File()
-				Table_text = Open_Settings_File()
+				Open_Settings_File()
+				Save_Settings_File()
+				Open_Settings_File()
 
 				Dim Test_Text As String
 
 				Test_Text = frm_Grade_Feature_Line.Natural_Surface.Text
 
-				Table_text = frm_Grade_Feature_Line.Calculate_Volumes(Bay_Listview.ListItems.Item(LB_Row).Text, Test_Text)
+				frm_Grade_Feature_Line.Calculate_Volumes(Bay_Listview.ListItems.Item(LB_Row).Text, Test_Text)
 
 				For LB_Col = 1 To Columns
 					Line_Text = BAY_NUM

@@ -37,7 +37,6 @@ Partial Public Class Outputs
 		Dim Bay_Selected, Bay_Sel_String As String
 		Dim counter, startpt, counter_1, counter_2, total_length As Integer
 		Dim Sel_Point As POINT
-		Dim Temp_String As String
 		' Returns Nothing when that Civil 3D UI application cannot be reached; the handler then
 		' stops after the message.
 		TheAppxui = ThisDrawing.Application.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3")
@@ -130,10 +129,10 @@ Partial Public Class Outputs
 							' The bay is loaded and its volumes are calculated before the point is
 							' calculated on it.
 							frm_Grade_Feature_Line.Load_Bay(Bay_Sel_String)
-							Temp_String = frm_Grade_Feature_Line.Calculate_Volumes((Bay_Sel_String), (frm_Grade_Feature_Line.Natural_Surface.Text))
+							frm_Grade_Feature_Line.Calculate_Volumes((Bay_Sel_String), (frm_Grade_Feature_Line.Natural_Surface.Text))
 							Sel_Point.X = items(0)
 							Sel_Point.Y = items(1)
-							Temp_String = frm_Create_Edit_Bay.Calculate_Point(Sel_Point, Bay_Sel_String, frm_Grade_Feature_Line.Natural_Surface.Text, Calc_Settings.DGS_X, Calc_Settings.DGS_Y, elev, True, 0, 0)
+							frm_Create_Edit_Bay.Calculate_Point(Sel_Point, Bay_Sel_String, frm_Grade_Feature_Line.Natural_Surface.Text, Calc_Settings.DGS_X, Calc_Settings.DGS_Y, elev, True, 0, 0)
 							
 							Sel_Point.Design_Elevation = elev
 							' Natural, subgrade and volume values are read from Calculated_Point

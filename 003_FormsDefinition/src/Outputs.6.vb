@@ -134,7 +134,6 @@ Partial Public Class Outputs
         Dim Local_Message As String
         Dim i As Integer
         Dim Label_Style_Index As Integer = 9999
-        Dim Local_String As String
         Dim TEMPY As Integer
 
         Dim EMPTY_FOUND As Boolean = False
@@ -226,7 +225,7 @@ Partial Public Class Outputs
         Call Open_Label_Styles()
 
         Try
-            Local_String = CStr(Load_Output_Form())
+            Load_Output_Form()
         Catch ex As Exception
         End Try
 

@@ -54,8 +54,7 @@ NXT_COLUMN:
         ' refilling them.
         If aUpdate.Text = "11" Then Exit Sub
 
-        Dim x As String
-        x = Load_Output_Form()
+        Load_Output_Form()
     End Sub
     ''' <summary>
     ''' Clears every output list and refills it from the active drawing and the style arrays.

@@ -556,9 +556,8 @@ Partial Public Class Outputs
     ''' </summary>
     Sub Add_All_Bays_For_Tables()
         TableOutput.Items.Clear()
-        Dim item As ListViewItem
         For i = 0 To TBBayList.Items.Count - 1
-            item = TableOutput.Items.Add(TBBayList.Items(i))
+            TableOutput.Items.Add(TBBayList.Items(i))
 
         Next
 

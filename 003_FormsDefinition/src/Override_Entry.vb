@@ -16,7 +16,6 @@ Public Class Override_Entry
     Sub Edit_Entry1(ByVal aBay_Name As String, ByVal Bay_Index As Integer)
 
         Dim accepted As Boolean = False
-        Dim a1 As String
 
         Dim iterations As Boolean
 
@@ -56,12 +55,12 @@ Public Class Override_Entry
         frm_Grade_Feature_Line.Save_Grade_Form_BU()
 
         frm_Create_Edit_Bay.Volume_Center = True
-        a1 = frm_Grade_Feature_Line.Calculate_Volumes(frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text)
+        frm_Grade_Feature_Line.Calculate_Volumes(frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text)
         frm_Grade_Feature_Line.Hinge_Point_Z.Text = CType(0, String)
 
 
-        a1 = frm_Grade_Feature_Line.Save_Grade_Form()
-        a1 = frm_Grade_Feature_Line.Grade_Bay2(frm_Grade_Feature_Line.oFeature, frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Hinge_Point_Ch.SelectedIndex, CType(frm_Grade_Feature_Line.GA_X.Text, Double), CType(frm_Grade_Feature_Line.GA_Y.Text, Double), frm_Grade_Feature_Line.Hinge_Point_Ch.Items.Count, CType(frm_Grade_Feature_Line.a_Grade.Text, Double), CType(frm_Grade_Feature_Line.Hinge_Point_Z.Text, Double), frm_Grade_Feature_Line.Design_Surface.Text)
+        frm_Grade_Feature_Line.Save_Grade_Form()
+        frm_Grade_Feature_Line.Grade_Bay2(frm_Grade_Feature_Line.oFeature, frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Hinge_Point_Ch.SelectedIndex, CType(frm_Grade_Feature_Line.GA_X.Text, Double), CType(frm_Grade_Feature_Line.GA_Y.Text, Double), frm_Grade_Feature_Line.Hinge_Point_Ch.Items.Count, CType(frm_Grade_Feature_Line.a_Grade.Text, Double), CType(frm_Grade_Feature_Line.Hinge_Point_Z.Text, Double), frm_Grade_Feature_Line.Design_Surface.Text)
 
 
         frm_Grade_Feature_Line.Hinge_Point_Z.Text = frm_Grade_Feature_Line.Hinge_Pont_Z.Text
@@ -69,13 +68,13 @@ Public Class Override_Entry
         frm_Grade_Feature_Line.a_Grade.Text = Me.a_Grade.Text
 
 
-        a1 = frm_Grade_Feature_Line.Save_Grade_Form()
+        frm_Grade_Feature_Line.Save_Grade_Form()
 
-        a1 = frm_Grade_Feature_Line.Grade_Bay2(frm_Grade_Feature_Line.oFeature, frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Hinge_Point_Ch.SelectedIndex, CType(frm_Grade_Feature_Line.GA_X.Text, Double), CType(frm_Grade_Feature_Line.GA_Y.Text, Double), frm_Grade_Feature_Line.Hinge_Point_Ch.Items.Count, CType(frm_Grade_Feature_Line.a_Grade.Text, Double), CType(frm_Grade_Feature_Line.Hinge_Point_Z.Text, Double), frm_Grade_Feature_Line.Design_Surface.Text)
+        frm_Grade_Feature_Line.Grade_Bay2(frm_Grade_Feature_Line.oFeature, frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Hinge_Point_Ch.SelectedIndex, CType(frm_Grade_Feature_Line.GA_X.Text, Double), CType(frm_Grade_Feature_Line.GA_Y.Text, Double), frm_Grade_Feature_Line.Hinge_Point_Ch.Items.Count, CType(frm_Grade_Feature_Line.a_Grade.Text, Double), CType(frm_Grade_Feature_Line.Hinge_Point_Z.Text, Double), frm_Grade_Feature_Line.Design_Surface.Text)
 
 
-        a1 = frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Global_Settings.GS, Global_Settings.GS, aBay_Name, "1", frm_Grade_Feature_Line.Natural_Surface.Text)
-        a1 = frm_Grade_Feature_Line.Save_Grade_Form()
+        frm_Create_Edit_Bay.Create_Grid_For_Calc_FASTER(Global_Settings.GS, Global_Settings.GS, aBay_Name, "1", frm_Grade_Feature_Line.Natural_Surface.Text)
+        frm_Grade_Feature_Line.Save_Grade_Form()
         frm_Create_Edit_Bay.Build_Volume_Surface()
 
 
@@ -118,9 +117,9 @@ Public Class Override_Entry
         ' Applies the found offset, e.g. 100.000 + 0.273 = 100.273.
         frm_Grade_Feature_Line.Hinge_Point_Z.Text = CType(CType(frm_Grade_Feature_Line.Hinge_Point_Z.Text, Double) + DeltaFill, String)
 
-        a1 = frm_Grade_Feature_Line.Save_Grade_Form()
+        frm_Grade_Feature_Line.Save_Grade_Form()
 
-        a1 = frm_Grade_Feature_Line.Calculate_Volumes(frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text)
+        frm_Grade_Feature_Line.Calculate_Volumes(frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text)
         Try
             ' Slope 1:N is 100 divided by the percent grade, rounded half away from zero, e.g. a
             ' grade of 0.05 gives 2000.
@@ -151,7 +150,7 @@ Public Class Override_Entry
             frm_Grade_Feature_Line.Bearing.Text = CType(tBearing, String)
             frm_Create_Edit_Bay.Volume_Center = False
             frm_Grade_Feature_Line.Load_Grade_Form_BU(frm_Grade_Feature_Line.Design_Surface.Text)
-            a1 = frm_Grade_Feature_Line.Calculate_Volumes(frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text)
+            frm_Grade_Feature_Line.Calculate_Volumes(frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text)
         Catch ex As Exception
 
         End Try
