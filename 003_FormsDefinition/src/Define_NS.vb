@@ -52,9 +52,8 @@ Partial Public Class Define_NS
 #End If
 #End If
 	Private Sub CommandButton6_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CommandButton6.Click
-		Dim a As String
 		' The form closes without tagging anything.
-		a = MsgBox("Site Leveller will not be able to perform some calculations without a Natural Surface defined.", MsgBoxStyle.Information, "Site Leveller")
+		MsgBox("Site Leveller will not be able to perform some calculations without a Natural Surface defined.", MsgBoxStyle.Information, "Site Leveller")
 		Close()
 	End Sub
 	Private Sub UserForm_Activate()

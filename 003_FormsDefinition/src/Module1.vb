@@ -1188,8 +1188,7 @@ Public Module Module1
             ' When no natural surface is found, the Define_NS form opens modeless, so the calling
             ' command carries on while it is open.
             If aFound = False Then
-                Dim Result As String
-                Result = MsgBox("A Natural Surface has not yet been defined, please define the Natural Surface.", vbInformation, "Site Leveller")
+                MsgBox("A Natural Surface has not yet been defined, please define the Natural Surface.", vbInformation, "Site Leveller")
                 If frm_Define_NS.IsDisposed Then frm_Define_NS = New Define_NS()
                 Call frm_Define_NS.Init()
                 Call Application.ShowModelessDialog(frm_Define_NS)
