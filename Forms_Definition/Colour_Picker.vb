@@ -21,7 +21,7 @@ Partial Public Class Colour_Picker
     End Sub
 	
 	Private Sub C1_Click(eventSender As Object, eventArgs As EventArgs) Handles c1.Click
-		If Colour_Set.CheckState = -1 Then
+		If Colour_Set.CheckState = System.Windows.Forms.CheckState.Checked Then
 			Colour_Database(0).xRed = xR.Text
 			Colour_Database(0).xGreen = xG.Text
 			Colour_Database(0).xBlue = xB.Text
@@ -58,9 +58,9 @@ Partial Public Class Colour_Picker
             Colour_Database(1).xGreen = xG.Text
             Colour_Database(1).xBlue = xB.Text
             ' RGB puts red in the low byte. For example RGB(255, 128, 0) = 255 + 128*256 + 0*65536
-            ' = 33023, which FromOle reads back as red 255, green 128, blue 0. The box text is
-            ' converted to Integer implicitly, so non-numeric text throws here.
-            g1.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(xR.Text, xG.Text, xB.Text))
+            ' = 33023, which FromOle reads back as red 255, green 128, blue 0. The colour is
+            ' taken from the slider positions, as in the other swatch handlers.
+            g1.BackColor = System.Drawing.ColorTranslator.FromOle(RGB((wR.Value), (wG.Value), (wB.Value)))
         Else
             ' Each assignment fires its box's TextChanged handler, so the sliders and c1 follow
             ' one channel at a time.
