@@ -187,7 +187,7 @@ Partial Public Class Convert_Parcel_To_Bay
                 frm_Grade_Feature_Line = New Grade_Feature_Line
                 ' Only listed parcels advance iCount, so with 4 listed rows the bar shows 25, 50,
                 ' 75 and 100 as each listed parcel starts.
-                ProgressBar1.Value = (iCount / Parcel_List.Items.Count) * 100
+                If iCount <= Parcel_List.Items.Count Then ProgressBar1.Value = (iCount / Parcel_List.Items.Count) * 100
 
                 Try
                     TextBox2.Text = TextBox2.Text & vbCrLf & vbCrLf & "BAY " & CStr(aITEM_Number) & vbCrLf
@@ -995,7 +995,7 @@ Partial Public Class Convert_Parcel_To_Bay
                 uPercent = Math.Round(uPercent, 0, MidpointRounding.AwayFromZero)
 
 
-                If FormatNumber(East_West_Grade * 100, 3) = "0.00" Then
+                If FormatNumber(East_West_Grade * 100, 3) = "0.000" Then
                     East_West_Grade = 0.0001
 
                 End If
@@ -1030,13 +1030,14 @@ Partial Public Class Convert_Parcel_To_Bay
                 Dim Res As Double
                 Try
                     xx = 0
+                    Dim altIdx As Integer = Selected_Alt_Grade_Index()
                     ' Picks, from the first 19 entries of the selected alternate grade set, the
                     ' non-zero numeric grade closest to the bay grade. Example: 0.213 against 0.1,
                     ' 0.2 and 0.25 picks 0.2. If no set is selected or no entry qualifies, 100 is
                     ' stored.
                     Do
-                        If IsNumeric(aAlternate_Grades(Alt_Grades.SelectedIndex).aGrades(xx)) Then
-                            Res = CDbl(aAlternate_Grades(Alt_Grades.SelectedIndex).aGrades(xx))
+                        If IsNumeric(aAlternate_Grades(altIdx).aGrades(xx)) Then
+                            Res = CDbl(aAlternate_Grades(altIdx).aGrades(xx))
 
                             If Res = 0 Then
                             Else
@@ -1103,12 +1104,26 @@ Partial Public Class Convert_Parcel_To_Bay
         iStart = LBound(arrPts)
         iEnd = UBound(arrPts)
         numPts = iEnd
-        For ptIndex = iStart To iEnd - 2 Step 2
-            area = area + arrPts(ptIndex) * arrPts(ptIndex + 3) - arrPts(ptIndex + 1) * arrPts(ptIndex + 2)
+        For ptIndex = iStart To iEnd - 5 Step 3
+            area = area + arrPts(ptIndex) * arrPts(ptIndex + 4) - arrPts(ptIndex + 1) * arrPts(ptIndex + 3)
         Next ptIndex
-        area = area + arrPts(iEnd - 1) * arrPts(1) - arrPts(iEnd) * arrPts(0)
+        area = area + arrPts(iEnd - 2) * arrPts(1) - arrPts(iEnd - 1) * arrPts(0)
         polyArea = area / 2
     End Function 'polyArea
+
+    ' Maps the Alt_Grades position to the aAlternate_Grades index, skipping unnamed sets as Init does.
+    Private Function Selected_Alt_Grade_Index() As Integer
+        If Alt_Grades.SelectedIndex < 0 Then Return -1
+        Dim named As Integer = -1
+        Dim sp As Integer
+        For sp = 0 To 45
+            If Not (aAlternate_Grades(sp).aName = "") Then
+                named = named + 1
+                If named = Alt_Grades.SelectedIndex Then Return sp
+            End If
+        Next
+        Return -1
+    End Function
 
 
     Private Sub Convert_Parcel_To_Bay_Load(sender As Object, e As EventArgs) Handles Me.Load
