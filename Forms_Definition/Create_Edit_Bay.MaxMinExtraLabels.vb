@@ -355,13 +355,12 @@ Partial Public Class Create_Edit_Bay
                     Else
                     End If
 
-                    ' This line runs along gradient m. Its ends are not symmetric: it goes up by
-                    ' twice DGS_X and down by 10000.
+                    ' This line runs along gradient m, 5000 either side of the point in Y.
                     P2(0) = Temp_Bay_Points_Balance(I).X + (-5000 / m)
-                    P2(1) = Temp_Bay_Points_Balance(I).Y + (Calc_Settings.DGS_X * 2)
+                    P2(1) = Temp_Bay_Points_Balance(I).Y - 5000
 
                     P7(0) = Temp_Bay_Points_Balance(I).X - (-5000 / m)
-                    P7(1) = Temp_Bay_Points_Balance(I).Y - 10000
+                    P7(1) = Temp_Bay_Points_Balance(I).Y + 5000
 
                     Dim myLine2 As Autodesk.AutoCAD.Interop.Common.AcadLine
                     myLine2 = ThisDrawing.ModelSpace.AddLine(P2, P7)
@@ -400,6 +399,7 @@ Partial Public Class Create_Edit_Bay
                     End If
 
                 Catch ex As System.Exception
+                    acApp.DocumentManager.MdiActiveDocument.Editor.WriteMessage(vbLf & "Extra label skipped at point {0}: {1}", I, ex.Message)
                 End Try
             Next
 
