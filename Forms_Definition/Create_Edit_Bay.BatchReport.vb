@@ -53,13 +53,16 @@ Partial Public Class Create_Edit_Bay
                 End If
                 frm_Outputs.ProgressBar1.Value = Progress
                 frm_Outputs.Text = "Calculating Bay " & u + 1 & " of " & frm_Outputs.BR_List.Items.Count & "..."
+                Dim HingePointZ As Double
+                Try
                 Dim i As Integer
                 Dim oSSet_Feature_Line As autonet.AcadSelectionSet = Nothing
                 oSSet_Feature_Line = frm_Grade_Feature_Line.SetSelection("*FEATURE*") 'feature line selection set
 
 
                 ' If several feature lines share the bay name, the last one wins. If none matches,
-                ' oFeature keeps whatever the previous bay or earlier call left in it.
+                ' the bay is skipped.
+                Dim Found As Boolean = False
                 For i = 0 To oSSet_Feature_Line.Count - 1
                     Dim objAcadObject = oSSet_Feature_Line.Item(i)
                     Dim oObject As Object
@@ -72,16 +75,21 @@ Partial Public Class Create_Edit_Bay
                         Dim oFeatureLine As ace.AeccLandFeatureLine = oObject
                         If oFeatureLine.Name = frm_Outputs.BR_List.Items(u).Text Then
                             frm_Grade_Feature_Line.oFeature = oFeatureLine
+                            Found = True
                         End If
                     End If
                 Next
+                If Not Found Then
+                    MsgBox("No feature line named " & frm_Outputs.BR_List.Items(u).Text & " was found. This bay was skipped.")
+                    Continue For
+                End If
 
                 'load batch report
                 frm_Grade_Feature_Line.Load_Bay(frm_Outputs.BR_List.Items(u).Text)
 
                 'grade & hinge point z userdialog return
                 Grade = frm_Grade_Feature_Line.a_Grade.Text
-                Dim HingePointZ As Double = frm_Grade_Feature_Line.Hinge_Point_Z.Text
+                HingePointZ = frm_Grade_Feature_Line.Hinge_Point_Z.Text
                 ' Runs before any grade is changed for this bay and before the alternate-grade
                 ' loop.
                 frm_Grade_Feature_Line.Save_Grade_Form_BU()
@@ -187,7 +195,6 @@ Partial Public Class Create_Edit_Bay
                     '*****
                     frm_Grade_Feature_Line.Calculate_Volumes(frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text)
 
-                    Grade = frm_Grade_Feature_Line.a_Grade.Text
                     RoundGrade = CStr(1 / frm_Grade_Feature_Line.a_Grade.Text * 100) 'converted to a string first
                     'convert back to number and round
                     RoundGrade = Math.Round(RoundGrade, 0, MidpointRounding.AwayFromZero)
@@ -220,6 +227,9 @@ Partial Public Class Create_Edit_Bay
 
 
                 Next j
+                Catch ex As Exception
+                    MsgBox("Error calculating bay " & frm_Outputs.BR_List.Items(u).Text & ": " & ex.Message)
+                End Try
 
                 ' set the grade back to design surface grade
                 Try
