@@ -303,6 +303,8 @@ Partial Public Class Create_Edit_Bay
                 ' elevations of 0 or below are skipped as well, so only positive design elevations
                 ' are ever stored.
                 If Design_ELEVx > 0 Then
+                    If Design_ELEVx > Max_Elevation Then Max_Elevation = Design_ELEVx
+                    If Design_ELEVx < Min_Elevation Then Min_Elevation = Design_ELEVx
 
                     XY = DUMMY_POINT
                     Design_Surface2 = oSurfaces.Item(bay_surface)
@@ -319,8 +321,14 @@ Partial Public Class Create_Edit_Bay
                     Calculated_Point.Topsoil_Reinst_Volume = 0
                     Calculated_Point.Total_CUT_Volume = 0
                     Calculated_Point.Total_FILL_Volume = 0
+                    Calculated_Point.Natural_Cut_Volume = 0
+                    Calculated_Point.Straight_Cut_Volume = 0
                     Calculated_Point.Design_Elevation = Design_ELEVx
-                    Calculated_Point.Natural_Elevation = Natural_Surface1.FindElevationAtXY(DUMMY_POINT.X, DUMMY_POINT.Y)
+                    Try
+                        Calculated_Point.Natural_Elevation = Natural_Surface1.FindElevationAtXY(DUMMY_POINT.X, DUMMY_POINT.Y)
+                    Catch ex As Exception
+                        Calculated_Point.Natural_Elevation = -1
+                    End Try
                     ' A negative natural elevation skips all volume work for this point. The point
                     ' is still stored below, with both elevations and zero volumes.
                     If Calculated_Point.Natural_Elevation < 0 Then
@@ -467,7 +475,7 @@ Partial Public Class Create_Edit_Bay
                             End If
                             If Fill_Calc Then
                                 Calculated_Point.Topsoil_Cut_Volume = (X_Spacing * Y_Spacing) * ZERO_L_E_R_HEIGHT * Calc_Settings.CFT
-                            Else
+                            ElseIf Not Cut_Calc Then
                                 Calculated_Point.Topsoil_Cut_Volume = 0
                             End If
                             If Cut_Calc Or Fill_Calc Then
@@ -476,13 +484,13 @@ Partial Public Class Create_Edit_Bay
                             If Cut_Fillxx And Not Cut_Calc Then
                                 Calculated_Point.Topsoil_Cut_Volume = Abs((Calculated_Point.Design_Elevation - Calculated_Point.Natural_Elevation)) * ((X_Spacing * Y_Spacing)) * Calc_Settings.CFT
 
-                            Else
+                            ElseIf Not Cut_Calc And Not Fill_Calc Then
                                 Calculated_Point.Topsoil_Cut_Volume = 0
                             End If
                             If Not Cut_Fillxx And Not Fill_Calc Then
                                 Calculated_Point.Standard_Fill_Volume = Abs((Calculated_Point.Design_Elevation - Calculated_Point.Natural_Elevation)) * ((X_Spacing * Y_Spacing)) * Calc_Settings.CFF
 
-                            Else
+                            ElseIf Not Fill_Calc Then
                                 Calculated_Point.Standard_Fill_Volume = 0
                             End If
 
@@ -543,7 +551,7 @@ Partial Public Class Create_Edit_Bay
             ' Earlier centroid markers for this bay are found by their first xdata string,
             ' bay_surface + "CF". That string is written to the new markers below, so each run
             ' replaces the previous markers.
-            For k = 2 To ThisDrawing.ModelSpace.Count - 1 Step 1
+            For k = ThisDrawing.ModelSpace.Count - 1 To 0 Step -1
                 ent2 = ThisDrawing.ModelSpace().Item(k)
                 Sclass = ent2.ObjectName
                 If Sclass = "AcDbBlockReference" Then
