@@ -32,7 +32,8 @@ Partial Public Class Create_Edit_Bay
         ' Output mode truncates the trace file on every call, so only the last trial survives.
         ' File number 1 must be free here, since the summary log reopens the same number after
         ' this closes it.
-        FileOpen(1, "C:\Data_Check22.txt", OpenMode.Output)
+        FileOpen(1, System.IO.Path.Combine(System.IO.Path.GetTempPath(), "Data_Check22.txt"), OpenMode.Output)
+        Try
         ' Temp_Bay_Points_Balance must hold at least Bays(2).Total_Points entries.
         For z = 0 To Bays(2).Total_Points - 1
 
@@ -87,7 +88,9 @@ Partial Public Class Create_Edit_Bay
             WriteLine(1, "FILL: " & Calculated_Point.Total_FILL_Volume)
             WriteLine(1, "POINTS: " & Bays(2).Total_Points - 1)
         Next
+        Finally
         FileClose(1)
+        End Try
 
     End Function
 
@@ -161,10 +164,9 @@ Partial Public Class Create_Edit_Bay
 
         Natural_Surface.Text = Natural_Surface.Text
 
-        ' The unshifted plane sets the starting error that any trial must beat, but its own ratio
-        ' is never tested.
+        ' The unshifted plane does not set the error to beat, since its own ratio is never
+        ' tested. Only trials that pass the ratio test below do.
         Volume_For_Balance_Added_Grade(Design_Surface.Text, Design_Surface.Text, "A", 0, 1)
-        Best_Case_Error = Math.Abs(aTotal_FILL_Balance + aTotal_CUT_Balance)
         Best_Case_Zed = 0
 
 
@@ -193,9 +195,8 @@ Partial Public Class Create_Edit_Bay
                     cut_to_fill_ratio = Math.Abs(aTotal_FILL_Balance) / Math.Abs(aTotal_CUT_Balance) * 100
                 End If
                 ' A ratio within 10 of 100 means the smaller total is at least 90% of the larger.
-                ' The flag is never cleared, so once one trial passes, later trials only need a
-                ' lower total.
-                If Math.Abs(cut_to_fill_ratio - 100) < 10 Then Design_Cut_Fill_Check = True
+                ' The flag is set afresh for each trial, so every kept trial passes the test.
+                Design_Cut_Fill_Check = Math.Abs(cut_to_fill_ratio - 100) < 10
 
                 If Design_Cut_Fill_Check Then
                     Best_Case_Error = Math.Abs(aTotal_FILL_Balance + aTotal_CUT_Balance)
@@ -210,7 +211,7 @@ Partial Public Class Create_Edit_Bay
 
         Balance_Earthworks_Added_Grade = Best_Case_Zed
         ' Append mode keeps a summary for every bay balanced so far.
-        FileOpen(1, "C:\Data_Check.txt", OpenMode.Append)
+        FileOpen(1, System.IO.Path.Combine(System.IO.Path.GetTempPath(), "Data_Check.txt"), OpenMode.Append)
         WriteLine(1, vbCrLf)
         WriteLine(1, "BAY NAME: " & Design_Surface.Text & vbCrLf)
         WriteLine(1, "GRADE: " & frm_Grade_Feature_Line.a_Grade.Text & vbCrLf)
@@ -382,7 +383,7 @@ Partial Public Class Create_Edit_Bay
             ' aBayName must match a feature line, since myFeature is set only on a match. pointsFL
             ' is a flat array of X, Y, Z triples, so point row starts at row * 3 and each segment
             ' joins row to row + 1.
-            For row = 0 To myFeature.PointsCount - 1
+            For row = 0 To myFeature.PointsCount - 2
 
                 column = row * 3
                 X = pointsFL(column)
