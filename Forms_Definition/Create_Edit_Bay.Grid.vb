@@ -104,9 +104,9 @@ Partial Public Class Create_Edit_Bay
             P_inc = 0
             Call Open_Global_Settings()
             If Global_Settings.Display_Grid = True Then
-                ' The scan starts at index 2, so the first two model-space entities are never
-                ' checked.
-                For i6 = 2 To ThisDrawing.ModelSpace.Count - 1
+                ' The scan runs from the last model-space entity down to the first, so deleting a
+                ' line does not shift the entities still to be checked.
+                For i6 = ThisDrawing.ModelSpace.Count - 1 To 0 Step -1
                     objTemp = ThisDrawing.ModelSpace.Item(i6)
                     Line_Element_ = objTemp.ObjectName
                     If Line_Element_ = "AcDbLine" Then
@@ -197,11 +197,11 @@ Partial Public Class Create_Edit_Bay
                     ptsmult = Points.Count - 1
                     ReDim myPoint_Array(Points.Count + 10)
                 Else
-                    ptsmult = num_tri
+                    ptsmult = num_tri - 1
                 End If
 
                 ' ss_xcen starts at -1 and is raised before use. In grid mode it runs from 0 to
-                ' num_tri, which is num_tri + 1 passes. With a point group it visits every drawing
+                ' num_tri - 1, which is num_tri passes. With a point group it visits every drawing
                 ' point index from 0 to Count - 1.
                 Do Until ss_xcen = ptsmult
                     DO_STEP = True
@@ -277,7 +277,7 @@ Partial Public Class Create_Edit_Bay
                         ' Try first point+1 if surface not found at first point 
                         If P_Count = 0 Then bdy_Point.X = vBoundpt1(0) + 0.1 : bdy_Point.Y = vBoundpt1(1) + 0.1
                         Try
-                            Point_Elevation = oSurface.FindElevationAtXY(vBoundpt1(0), vBoundpt1(1))
+                            Point_Elevation = oSurface.FindElevationAtXY(bdy_Point.X, bdy_Point.Y)
                         Catch ex As System.Exception
                             ' -1 marks a failed lookup. The test at 270 then skips the point, and
                             ' it also skips any point whose elevation is zero or below.
@@ -285,7 +285,7 @@ Partial Public Class Create_Edit_Bay
                         End Try
                         If Point_Elevation > 0 Then
 
-                            Point_Elevation = oSurface.FindElevationAtXY(vBoundpt1(0), vBoundpt1(1))
+                            Point_Elevation = oSurface.FindElevationAtXY(bdy_Point.X, bdy_Point.Y)
 
                             'Calculate design point data to be stored in the point file 
                             Calculate_Point(bdy_Point, bay_surface, Natural_Surface.Text, X_Spacing, Y_Spacing, Point_Elevation, True, 0, 0)
@@ -316,15 +316,14 @@ Partial Public Class Create_Edit_Bay
                     End If
                 Loop
             End If
-
-            ' This is the last filled index, not a count, and it is -1 when no point was accepted.
-            Total_Output_Points = P_Count - 1
-
-            ss_bdy_feature.Delete()
         Catch ex As System.Exception
             ' Errors are logged, not rethrown, and the entries written before the failure stay in
             ' Temp_Bay_Points_Balance.
             frm_Grade_Feature_Line.Add_Event(ex.Message)
+        Finally
+            ' This is the last filled index, not a count, and it is -1 when no point was accepted.
+            Total_Output_Points = P_Count - 1
+            If ss_bdy_feature IsNot Nothing Then ss_bdy_feature.Delete()
         End Try
     End Function
 
