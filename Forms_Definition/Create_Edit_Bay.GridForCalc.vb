@@ -103,7 +103,7 @@ Partial Class Create_Edit_Bay
             Bay_Vertices1((itmp + 1)) = Temp_Point(1)
             itmp = itmp + 2
             'find the min/max around the bay
-            If i = 1 Then
+            If i = 0 Then
                 XOrdMax = Temp_Point(0)
                 XOrdMin = Temp_Point(0)
                 YOrdMax = Temp_Point(1)
@@ -190,6 +190,7 @@ Partial Class Create_Edit_Bay
         End If
 
         j = 1
+        Try
         If Counter_Active = True Then
             '1550
             For i = 1 To num
@@ -223,8 +224,8 @@ Partial Class Create_Edit_Bay
                 Static_Point.X = Static_Point_Values(0)
                 Static_Point.Y = Static_Point_Values(1)
 
-                ' tmp_point keeps the unrotated grid coordinates, and these are what get stored;
-                ' only the elevation lookup below uses the rotated position.
+                ' tmp_point is moved to the rotated position below, so the stored point is where
+                ' the elevation is looked up.
                 tmp_point.X = point(0)
                 tmp_point.Y = point(1)
 
@@ -244,6 +245,8 @@ Partial Class Create_Edit_Bay
 
                 point(0) = New_Point.X
                 point(1) = New_Point.Y
+                tmp_point.X = point(0) + (tmp_point.X - Buf_Point.X)
+                tmp_point.Y = point(1) + (tmp_point.Y - Buf_Point.Y)
 
                 point(2) = 0
 
@@ -286,9 +289,11 @@ Partial Class Create_Edit_Bay
         ' points give -1.
         Total_Output_Points = Current_Index - 1
 
+        Finally
         'Delete the Ref Polyline and LWP
         BDY_Polyline.Delete()
         LWP.Delete()
+        End Try
 
     End Function
 
