@@ -28,10 +28,15 @@ Partial Public Class Create_Edit_Bay
         Dim oSurfaces As AeccSurfaces = g_oDocument.Surfaces
         Dim oDesign_Surface As AeccSurface = oSurfaces.Item(Design_Surface)
         Dim oNatural_Surface As AeccSurface = oSurfaces.Item(Natural_Surface)
-        ' Only these fields are cleared. Total_CUT/FILL, Natural_Cut, Straight_Cut and
-        ' Topsoil_inCUT/inFILL keep the previous call's values whenever their condition below is
-        ' false.
+        ' All result volumes and levels are cleared first, so none keeps the previous call's
+        ' value when its condition below is false.
         Module1.Calculated_Point.Design_Elevation = 0
+        Module1.Calculated_Point.Total_CUT_Volume = 0
+        Module1.Calculated_Point.Total_FILL_Volume = 0
+        Module1.Calculated_Point.Natural_Cut_Volume = 0
+        Module1.Calculated_Point.Straight_Cut_Volume = 0
+        Module1.Calculated_Point.Topsoil_inCUT_Volume = 0
+        Module1.Calculated_Point.Topsoil_inFILL_Volume = 0
         Module1.Calculated_Point.Natural_Elevation = 0
         Module1.Calculated_Point.Standard_Cut_Volume = 0
         Module1.Calculated_Point.Standard_Fill_Volume = 0
@@ -130,12 +135,12 @@ Partial Public Class Create_Edit_Bay
             ' the volume-weighted X of the cut. They grow on every call and are not reset anywhere
             ' in this class.
             If isCut Then
-                Cut_X += aPoint.X * Math.Abs(X_Spacing * Y_Spacing * Math.Abs(Module1.Calculated_Point.Design_Elevation - Module1.Calculated_Point.Subgrade_Elevation))
-                Cut_Y += aPoint.Y * Math.Abs(X_Spacing * Y_Spacing * Math.Abs(Module1.Calculated_Point.Design_Elevation - Module1.Calculated_Point.Subgrade_Elevation))
+                Cut_X += pPoint.X * Math.Abs(X_Spacing * Y_Spacing * Math.Abs(Module1.Calculated_Point.Design_Elevation - Module1.Calculated_Point.Subgrade_Elevation))
+                Cut_Y += pPoint.Y * Math.Abs(X_Spacing * Y_Spacing * Math.Abs(Module1.Calculated_Point.Design_Elevation - Module1.Calculated_Point.Subgrade_Elevation))
                 Total_Cut += Math.Abs(X_Spacing * Y_Spacing * Math.Abs(Module1.Calculated_Point.Design_Elevation - Module1.Calculated_Point.Subgrade_Elevation))
             Else
-                Fill_X += aPoint.X * Math.Abs(X_Spacing * Y_Spacing * Math.Abs(Module1.Calculated_Point.Design_Elevation - Module1.Calculated_Point.Subgrade_Elevation))
-                Fill_Y += aPoint.Y * Math.Abs(X_Spacing * Y_Spacing * Math.Abs(Module1.Calculated_Point.Design_Elevation - Module1.Calculated_Point.Subgrade_Elevation))
+                Fill_X += pPoint.X * Math.Abs(X_Spacing * Y_Spacing * Math.Abs(Module1.Calculated_Point.Design_Elevation - Module1.Calculated_Point.Subgrade_Elevation))
+                Fill_Y += pPoint.Y * Math.Abs(X_Spacing * Y_Spacing * Math.Abs(Module1.Calculated_Point.Design_Elevation - Module1.Calculated_Point.Subgrade_Elevation))
                 Total_Fill += Math.Abs(X_Spacing * Y_Spacing * Math.Abs(Module1.Calculated_Point.Design_Elevation - Module1.Calculated_Point.Subgrade_Elevation))
             End If
             If cutTrigger Then
@@ -333,10 +338,13 @@ Partial Public Class Create_Edit_Bay
             oVolumeSurface.SurfaceAnalysis.ElevationAnalysis.ElevationRegions(2).MinimumElevation = Module1.Global_Settings.R2_Min
         Catch ex As System.Exception
         End Try
-        ' Update runs only if the region 2 settings succeed.
+        ' Update runs whether or not the region 2 settings succeed.
         Try
             oVolumeSurface.SurfaceAnalysis.ElevationAnalysis.ElevationRegions(2).MaximumElevation = Module1.Global_Settings.R2_Max
             oVolumeSurface.SurfaceAnalysis.ElevationAnalysis.ElevationRegions(2).Color = CInt("71")
+        Catch ex As System.Exception
+        End Try
+        Try
             oVolumeSurface.Update()
         Catch ex As System.Exception
         End Try
@@ -476,9 +484,9 @@ Partial Public Class Create_Edit_Bay
             oYIntersect = gradient * oXIntersect + yIntercept1
             perpDistance = Math.Sqrt(CDbl((aCoords(0) - oXIntersect) * (aCoords(0) - oXIntersect) + (aCoords(1) - oYIntersect) * (aCoords(1) - oYIntersect)))
             ' The mode is chosen by exact match on the form caption, spacing included. In slope
-            ' mode a slope of 50 gives 1 / 50 * 100 = 2; in grade mode a grade of 2 gives 0.02.
+            ' mode a slope of 50 gives 1 / 50 = 0.02; in grade mode a grade of 2 gives 0.02.
             If Forms_Definition.frm_Grade_Feature_Line.Text = "Slope           -1:" Then
-                gradeRatio = 1 / CDbl(Forms_Definition.frm_Grade_Feature_Line.a_Slope1.Text) * 100
+                gradeRatio = 1 / CDbl(Forms_Definition.frm_Grade_Feature_Line.a_Slope1.Text)
             Else
                 gradeRatio = CDbl(Forms_Definition.frm_Grade_Feature_Line.a_Grade.Text) / 100
             End If
