@@ -19,7 +19,7 @@ Partial Public Class Create_Edit_Bay
     ''' Samples bay_surface as the design and Base_Surface as the natural surface on a grid over the
     ''' bounding rectangle. Per-point results go to Temp_Bay_Points, and totals go to Bays and
     ''' shared fields. No return value is assigned, and any unhandled error ends the function
-    ''' silently.
+    ''' with a message.
     ''' </summary>
     Public Function Create_Grid_For_Calc_FASTER _
         (ByRef X_Spacing As Double, ByRef Y_Spacing As Double, ByRef bay_surface As String, ByRef bay_index As Integer, ByRef Base_Surface As String)
@@ -29,7 +29,7 @@ Partial Public Class Create_Edit_Bay
         Try
 
             ' The check below covers a Nothing result. A thrown error goes to the outer Catch,
-            ' which ends the function without a message.
+            ' which shows the error and ends the function.
             g_oCivilApp = ThisDrawing.Application.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3")
 
 
@@ -52,6 +52,7 @@ Partial Public Class Create_Edit_Bay
             oSurface = oSurfaces(bay_surface)
 
             Dim oTinSurf As AeccTinSurface
+            oTinSurf = oSurfaces(bay_surface)
 
 
             Dim tempvar1 As Object
@@ -331,8 +332,8 @@ Partial Public Class Create_Edit_Bay
                 Center_X = (Highest_X + Lowest_X) / 2
                 Center_Y = (Highest_Y + Lowest_Y) / 2
 
-                Bays(1).Center_X = Center_X
-                Bays(1).Center_Y = Center_Y
+                Bays(bay_index).Center_X = Center_X
+                Bays(bay_index).Center_Y = Center_Y
 
 
                 ' The point count is columns × rows; 10 × 12 gives 120 samples.
@@ -474,9 +475,15 @@ Partial Public Class Create_Edit_Bay
                         Calculated_Point.Topsoil_Reinst_Volume = 0
                         Calculated_Point.Total_CUT_Volume = 0
                         Calculated_Point.Total_FILL_Volume = 0
+                        Calculated_Point.Natural_Cut_Volume = 0
+                        Calculated_Point.Straight_Cut_Volume = 0
 
                         Calculated_Point.Design_Elevation = Linear_Avg
-                        Calculated_Point.Natural_Elevation = Pave_Surface.FindElevationAtXY(location.X, location.Y)
+                        Try
+                            Calculated_Point.Natural_Elevation = Pave_Surface.FindElevationAtXY(location.X, location.Y)
+                        Catch ex As Exception
+                            Calculated_Point.Natural_Elevation = -1
+                        End Try
 
 
 
@@ -620,8 +627,8 @@ Partial Public Class Create_Edit_Bay
                             If calculateFill Then
 
                                 ' ED.Text and DD.Text are parsed on every point. Non-numeric text
-                                ' throws, and the outer Catch then ends the whole function
-                                ' silently.
+                                ' throws, and the outer Catch then shows the error and ends
+                                ' the whole function.
                                 If value > CDbl(ED.Text) Then
 
                                     Dim new_surface_elev As Double
@@ -910,17 +917,19 @@ Partial Public Class Create_Edit_Bay
                 End If
                 V.Delete()
 
-                ' When a guard skips, Cut_XCoord and Fill_XCoord keep whatever values they held
-                ' before this call.
+                ' When a guard skips, Cut_XCoord and Fill_XCoord fall back to the centre of this
+                ' bay.
                 If Total_Cut = 0 Or Cut_X = 0 Then
-
+                    Cut_XCoord = Center_X
+                    Cut_YCoord = Center_Y
                 Else
                     Cut_XCoord = Cut_X / Total_Cut
                     Cut_YCoord = Cut_Y / Total_Cut
                 End If
 
                 If Total_Fill = 0 Or Fill_X = 0 Then
-
+                    Fill_XCoord = Center_X
+                    Fill_YCoord = Center_Y
                 Else
                     Fill_XCoord = Fill_X / Total_Fill
                     Fill_YCoord = Fill_Y / Total_Fill
@@ -979,11 +988,11 @@ Partial Public Class Create_Edit_Bay
 
 
                 ' Haulage is the straight distance between the cut and fill centroids. It is
-                ' always written to Bays(1), as is the centre above.
+                ' written to the target bay, as is the centre above.
                 Haulage_Distance = Distance(Array_Cut, Array_fill)
 
 
-                Bays(1).Haulage_DIST = Haulage_Distance
+                Bays(bay_index).Haulage_DIST = Haulage_Distance
 
                 If Volume_Center = True Then
                     ' Combined volume-weighted centre of cut and fill. When both totals are zero,
@@ -1023,7 +1032,8 @@ Partial Public Class Create_Edit_Bay
             End Try
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
+            frm_Grade_Feature_Line.ProgressBar1.Value = 0
         End Try
 
     End Function
