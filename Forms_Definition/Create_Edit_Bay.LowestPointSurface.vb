@@ -2,7 +2,7 @@ Partial Class Create_Edit_Bay
     Inherits System.Windows.Forms.Form
 
     Public Function Lowest_Point_Surface(ByRef X_Spacing As Double, ByRef Y_Spacing As Double) As Object
-        Dim oForm As Object
+        Dim oForm As Object = Me
         Dim oAcad As Autodesk.AutoCAD.Interop.AcadApplication = ThisDrawing.Application
         g_oCivilApp = oAcad.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3")
         Dim oSurfaces As Autodesk.AECC.Interop.Land.AeccSurfaces
@@ -75,6 +75,7 @@ Partial Class Create_Edit_Bay
         ' model-space item, so nothing may be added to the drawing between these two calls.
         oBorder = ThisDrawing.ModelSpace.Item(ThisDrawing.ModelSpace.Count - 1)
         oBorder.Layer = Module1.Global_Settings.BDY_Layer
+        Dim Border_OK As Boolean = (Err.Number = 0)
 
         If oForm.O2.Value = True Then
             oForm.Hide()
@@ -84,6 +85,8 @@ Partial Class Create_Edit_Bay
 
         If Err.Number <> 0 Then
             Err.Clear()
+            If Border_OK Then oBorder.Delete()
+            If oForm.O2.Value = True Then oForm.Show()
             Exit Function
         End If
 
@@ -95,7 +98,7 @@ Partial Class Create_Edit_Bay
             Border_Coords(Index) = Vertex(0)
             Border_Coords(Index + 1) = Vertex(1)
             Index = Index + 2
-            If Counter = 1 Then
+            If Counter = 0 Then
                 Max_X = Vertex(0)
                 Min_X = Vertex(0)
                 Max_Y = Vertex(1)
@@ -126,8 +129,8 @@ Partial Class Create_Edit_Bay
                 Vertex = oLWPoly.Coordinate(Counter)
                 Border_Coords(Index) = Vertex(0)
                 Border_Coords(Index + 1) = Vertex(1)
-                Index = Index + 1
-                If Counter = 1 Then
+                Index = Index + 2
+                If Counter = 0 Then
                     Max_X = Vertex(0)
                     Min_X = Vertex(0)
                     Max_Y = Vertex(1)
@@ -186,7 +189,7 @@ Partial Class Create_Edit_Bay
             Total_Points = 0
             Coord_Index = 0
             FileOpen(1, ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & "SurfacePoints.xyz", OpenMode.Output)
-            For Counter = 0 To oForm.Surface_Extents.ListCount - 1
+            For Counter = 0 To oForm.Surfaces_Added_List.ListCount - 1
                 oSurface = Nothing
                 oSurfaces = g_oDocument.Surfaces
                 oSurface = oSurfaces(oForm.Surfaces_Added_List.List(Counter))
@@ -257,6 +260,7 @@ Partial Class Create_Edit_Bay
                 End If
 
                 oSurface = oSurfaces(oForm.Surface_Extents.Text)
+                Elev = -999999
                 Elev = oSurface.FindElevationAtXY(Pt(0), Pt(1))
                 ' Points outside the picked polyline get a large negative elevation, so the check
                 ' below drops them.
@@ -272,7 +276,7 @@ Partial Class Create_Edit_Bay
                     Use_Point = False
                 End If
 
-                If oForm.OptionButton1.Value = True Then
+                If oForm.OptionButton1.Value = True And Use_Point Then
                     Use_Point = True
                     oSurface = oSurfaces(oForm.Surfaces_Added_List.List(0))
                     Elev = oSurface.FindElevationAtXY(Pt(0), Pt(1))
@@ -294,7 +298,7 @@ Partial Class Create_Edit_Bay
                             Lowest_Elev = Surf_Elev
                         End If
                     Next
-                    If Not (Lowest_Elev < 0) Then
+                    If Not (Lowest_Elev < 0) And Not (oForm.OptionButton1.Value = True And Lowest_Elev = 10000) Then
                         ' Temp_Bay_Points must hold at least as many entries as there are kept
                         ' points.
                         Module1.Temp_Bay_Points(Bay_Count).X = Pt(0)
