@@ -27,6 +27,7 @@ Partial Public Class Create_Edit_Bay
         Dim oXData As Object
         Dim oEntSub As Object
         Dim entType As String
+        Dim Is_Bay_Label As Boolean
 
         Dim AcadApp As AcadApplication
         AcadApp = ThisDrawing.Application
@@ -55,7 +56,9 @@ Partial Public Class Create_Edit_Bay
                 Else
                     ' Labels belong to a bay through the second XData item, the design surface
                     ' name written at creation, so only this bay's labels are removed.
-                    If oXData(1) = aDesign_Surface Then
+                    Is_Bay_Label = False
+                    Is_Bay_Label = (oXData(1) = aDesign_Surface)
+                    If Is_Bay_Label Then
                         m_oParsedMText.Delete()
                     End If
                 End If
@@ -452,9 +455,8 @@ Partial Public Class Create_Edit_Bay
 
         ' REPORTING
         Increment = FormatNumber(Increment, 4)
-        ' Increment is a Double, so this is a numeric test: both "no fit found" and a best grade
-        ' rounding to 0.0000 return 987654.
-        If Increment = "0" Then Increment = "987654"
+        ' Only "no fit found" returns 987654; a best grade rounding to 0.0000 is returned as is.
+        If Best_Fit_Status = False Then Increment = 987654
 
         'Stop processing and report results
         Balance_Earthworks_Grade = Increment
