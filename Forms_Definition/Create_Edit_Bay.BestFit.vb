@@ -131,9 +131,9 @@ Partial Public Class Create_Edit_Bay
                 Item = frm_BestFit_Report.BF_Report.Items.Add(CStr(aCounter))
                 Item.SubItems.Add(FormatNumber((aTotal_CUT_Balance), Global_Settings.Decimal_Places, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
                 Item.SubItems.Add(FormatNumber((aTotal_FILL_Balance), Global_Settings.Decimal_Places, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
-                Item.SubItems.Add(FormatNumber(System.Math.Abs(bestcutfillratio - 100), Global_Settings.Decimal_Places, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
-                Item.SubItems.Add(FormatNumber(Original_Hinge_Point_Z + best_elevation, Global_Settings.Decimal_Places, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
-                Item.SubItems.Add(FormatNumber(best_grade, Global_Settings.Decimal_Places, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
+                Item.SubItems.Add(FormatNumber(System.Math.Abs((System.Math.Min(System.Math.Abs(aTotal_CUT_Balance), System.Math.Abs(aTotal_FILL_Balance)) / System.Math.Max(System.Math.Abs(aTotal_CUT_Balance), System.Math.Abs(aTotal_FILL_Balance)) * 100) - 100), Global_Settings.Decimal_Places, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
+                Item.SubItems.Add(FormatNumber(Original_Hinge_Point_Z + Hinge2_Z, Global_Settings.Decimal_Places, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
+                Item.SubItems.Add(FormatNumber(frm_Grade_Feature_Line.a_Grade.Text, Global_Settings.Decimal_Places, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
                 Item.SubItems.Add(FormatNumber(aTotal_FILL_Balance + aTotal_CUT_Balance, Global_Settings.Decimal_Places, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
                 If Not IsNumeric(frm_Grade_Feature_Line.Import_Export.Text) Then
                     frm_Grade_Feature_Line.Import_Export.Text = CStr(0)
