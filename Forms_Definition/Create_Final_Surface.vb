@@ -116,6 +116,8 @@ Partial Public Class Create_Final_Surface
 			End If
 
 		Catch ex As Exception
+			MsgBox("Error trying to create surface: " + ex.Message)
+			Exit Sub
 		End Try
 
 		MsgBox("Final Surface created.")
@@ -239,8 +241,8 @@ Partial Public Class Create_Final_Surface
 			Site_List.Items.Add(objSite.Name)
 		Next
 
-		' This needs at least one site in the drawing, or Item(0) fails.
-		Site_List.Text = objSites.Item(0).Name
+		' With no site in the drawing the site combo stays empty.
+		If objSites.Count > 0 Then Site_List.Text = objSites.Item(0).Name
 
 	End Function
 End Class
