@@ -40,11 +40,16 @@ Partial Public Class Define_NS
 			Surfaces = ws.Surfaces
 			' Looks up the surface by the combo's text, which the user can type as well as pick,
 			' so it must match a surface name exactly.
-			With Surfaces(Surface_List.Text)
-				' The load filter skips surfaces whose description starts with "n-" in any case,
-				' so this surface will not be listed again.
-				.Description = "n-"
-			End With
+			Try
+				With Surfaces(Surface_List.Text)
+					' The load filter skips surfaces whose description starts with "n-" in any case,
+					' so this surface will not be listed again.
+					.Description = "n-"
+				End With
+			Catch ex As Exception
+				MsgBox("No surface named """ & Surface_List.Text & """ could be found.", 48, "Site Leveller")
+				Exit Sub
+			End Try
 			Close()
 		End If
 
