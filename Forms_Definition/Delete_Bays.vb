@@ -199,9 +199,8 @@ Partial Public Class Delete_Bays
             FinalDatPath = Me.ThisDrawing.Path & System.IO.Path.DirectorySeparatorChar & FileName & "-SL"
 
             FinalDatPath = FinalDatPath & System.IO.Path.DirectorySeparatorChar & aname & ".dat"
-            ' Kill raises an error when the file does not exist. Nothing here catches it, so the
-            ' surface below is then left in place.
-            Kill((FinalDatPath))
+            ' A file that does not exist is skipped, so the surface below is still removed.
+            If Len(Dir(FinalDatPath)) > 0 Then Kill((FinalDatPath))
         End If
         ' The surface is looked up by the bay name and removed last. A missing surface raises an
         ' error back to the caller.
@@ -249,7 +248,7 @@ Partial Public Class Delete_Bays
         ' Anything other than Yes leaves the drawing unchanged.
         response = MsgBox("Are you 'sure you want to delete Bay: " & frm_Bay_Selection.Bay_List.Text & "?", vbYesNo)
         If response = vbYes Then
-            For LineCnt = 2 To Me.ThisDrawing.ModelSpace.Count - 1
+            For LineCnt = 0 To Me.ThisDrawing.ModelSpace.Count - 1
                 objEnt = Me.ThisDrawing.ModelSpace.Item(LineCnt)
                 If Found = False Then
                     objEntType = objEnt.ObjectName
@@ -310,9 +309,12 @@ Partial Public Class Delete_Bays
             For t = 0 To ListBox1.Items.Count - 1
                 ' The counter starts at 0, so the first of five bays shows "Delete Bay 0 of 5".
                 Me.Text = "Delete Bay " & t & " of " & ListBox1.Items.Count
-                ' An error from DeleteBay is not caught here. It ends the loop, so the remaining
-                ' bays and the site itself are not deleted.
-                DeleteBay((ListBox1.Items(t).ToString), True)
+                ' An error from one bay is reported, and the loop goes on with the remaining bays.
+                Try
+                    DeleteBay((ListBox1.Items(t).ToString), True)
+                Catch ex As Exception
+                    MsgBox(ex.Message)
+                End Try
             Next
         End If
         If response <> vbYes Then Exit Sub
@@ -435,17 +437,20 @@ Partial Public Class Delete_Bays
                         Dim SurfName As String
 
                         SurfName = AeccXSite.FeatureLines.Item(LineCnt).Name
-                        ' A feature line without a matching surface raises an error. That ends the
-                        ' listing, and the names added so far stay in the list.
-                        eTemp = AeccXSurfs.Item(SurfName)
-                        ' A description shorter than two characters yields fewer characters and
-                        ' never matches. For example, "b-north" becomes "B-" and matches, while ""
-                        ' does not.
-                        Rule = Mid$(eTemp.Description, 1, 2)
-                        Rule = UCase(Rule)
-                        If Rule = "B-" Then
-                            ListBox1.Items.Add(eTemp.Name)
-                        End If
+                        ' A feature line without a matching surface is skipped, and the listing
+                        ' goes on with the next feature line.
+                        Try
+                            eTemp = AeccXSurfs.Item(SurfName)
+                            ' A description shorter than two characters yields fewer characters and
+                            ' never matches. For example, "b-north" becomes "B-" and matches, while ""
+                            ' does not.
+                            Rule = Mid$(eTemp.Description, 1, 2)
+                            Rule = UCase(Rule)
+                            If Rule = "B-" Then
+                                ListBox1.Items.Add(eTemp.Name)
+                            End If
+                        Catch ex As Exception
+                        End Try
                     Next
                 End If
 
