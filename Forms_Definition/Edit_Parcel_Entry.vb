@@ -89,8 +89,12 @@ Partial Public Class Edit_Parcel_Entry
 
         ' Hides the dialog while points are picked and restores it on dispose.
         Using doc As EditorUserInteraction = ed.StartUserInteraction(Forms_Definition.frm_Edit_Parcel_Entry.Handle)
-            Pint1 = ThisDrawing.Utility.GetPoint(, "Select First Point: ")
-            Pint2 = ThisDrawing.Utility.GetPoint(Pint1, "Select Second Point: ")
+            Try
+                Pint1 = ThisDrawing.Utility.GetPoint(, "Select First Point: ")
+                Pint2 = ThisDrawing.Utility.GetPoint(Pint1, "Select Second Point: ")
+            Catch ex As Exception
+                Exit Sub
+            End Try
             'Draw line from user point to reference
             aLine = ThisDrawing.ModelSpace.AddLine(Pint1, Pint2)
             ' Radians to degrees (180/π), e.g. 1.5708 gives 90.
@@ -127,7 +131,7 @@ Partial Public Class Edit_Parcel_Entry
         Dim cGrade As Double
         Try
             If a_Slope1.Focused = True Then
-                cGrade = a_Grade.Text
+                cGrade = Val(a_Grade.Text)
                 ' Grade is 100 / slope to 4 places, e.g. 1:700 gives 0.1429%.
                 cGrade = CStr(1.0# / a_Slope1.Text * 100)
                 a_Grade.Text = FormatNumber(cGrade, 4, TriState.False)
