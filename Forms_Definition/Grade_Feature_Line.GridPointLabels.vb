@@ -98,7 +98,7 @@ Partial Public Class Grade_Feature_Line
         Next Counter
 
         ' vContainer holds the group's point numbers.
-        For vCounter = 0 To UBound(vContainer) - 1
+        For vCounter = 0 To UBound(vContainer)
 
 
             Point_Number = CInt(vContainer(vCounter))
@@ -159,6 +159,7 @@ Partial Public Class Grade_Feature_Line
                     ' current entry.
                     label_ID_start = -1
                     label_ID_end = -1
+                    temp_label_1 = False
                     ' An entry with no variable is an empty slot. Nothing is drawn and the
                     ' stacking offset is unchanged.
                     If LForm_Label_Styles(Label_Location).Label_Entries(Label_ID).v_Variable = "" Then
