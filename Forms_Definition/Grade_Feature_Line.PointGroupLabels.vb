@@ -134,7 +134,7 @@ Partial Public Class Grade_Feature_Line
 
             ' Each element of the group's Points array is a point number, looked up among the
             ' drawing's points.
-            For i = 0 To UBound(pointgroupnumbers) - 1
+            For i = 0 To UBound(pointgroupnumbers)
                 Dim aPNumber As Integer
                 aPNumber = pointgroupnumbers(i)
 
@@ -198,6 +198,7 @@ Partial Public Class Grade_Feature_Line
 g88:
                     Winning_Entry = -1
                     L_Next_Winning_Entry = -1
+                    Trigger = False
                     ' Entries with no variable produce no text.
                     If LForm_Label_Styles(LSI).Label_Entries(aEntry).v_Variable = "" Then
                     Else
