@@ -90,6 +90,7 @@ Partial Public Class Grade_Feature_Line
                 ' other failure, skips only that entity.
                 For j = 0 To Points_Selection.Count - 1
                     Entity_TYPE = Points_Selection.Item(j).ObjectName
+                    k = Total_Output_Points
                     Try
 
                         If Entity_TYPE = "AcDbMText" Then
@@ -164,7 +165,10 @@ Partial Public Class Grade_Feature_Line
                             End If
                         End If
                     Catch ex As Exception
-
+                        If Total_Output_Points <> k Then
+                            Total_Output_Points = k
+                            MsgBox("Label not updated: " & ex.Message)
+                        End If
                     End Try
                 Next
             End If
@@ -177,6 +181,7 @@ Partial Public Class Grade_Feature_Line
                 Do
                     A = -1
                     Next_Point = -1
+                    Neg_PositiveCut = False
                     ' An entry with an empty variable is skipped entirely. It draws no label and
                     ' does not change DV or RFresh.
                     If LForm_Label_Styles(LSI).Label_Entries(j).v_Variable = "" Then 'ok
