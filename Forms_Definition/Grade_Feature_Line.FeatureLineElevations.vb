@@ -181,7 +181,12 @@ Partial Public Class Grade_Feature_Line
                 End If
             End If
         Next i
-        If Hinge_Point_Ch.SelectedIndex = 0 Then k = 0 Else k = (Hinge_Point_Ch.SelectedIndex + 1) * 3
+        If Points_To_Grade Is Nothing Then
+            MsgBox("No feature line named " & Feature_Line.Text & " was found in the selection.")
+            Me.Show()
+            Exit Sub
+        End If
+        If Hinge_Point_Ch.SelectedIndex = 0 Then k = 0 Else k = Hinge_Point_Ch.SelectedIndex * 3
         Point_1(0) = Points_To_Grade(k) ' This is used as the base point for the hinge point
         Point_1(1) = Points_To_Grade(k + 1)
         Point_1(2) = Points_To_Grade(k + 2)
@@ -235,6 +240,7 @@ Partial Public Class Grade_Feature_Line
         ReDim bEntityc(0)
         If Create_Surface.CheckState = CheckState.Checked Then
             On Error Resume Next
+            sName = Design_Surface.Text
             tsurfaces.Remove(sName)
             tsurface2 = tsurfaces.Item(sName)
             ' Avoid an error.
