@@ -119,8 +119,8 @@ Partial Public Class Grade_Feature_Line
 
                 Text = "Applying Bay Arrow..."
 
-                ' index_BL is reused for the arrow style. If no arrow name matches, it keeps the
-                ' label index found earlier, or 0.
+                ' index_BL is reused for the arrow style. If no arrow name matches, it is 0.
+                index_BL = 0
                 For Bay_Arrow_Index = 0 To 122
 
                     If Global_Settings.BA_Arrow = LForm_Bay_Arrow_Styles(Bay_Arrow_Index).Bay_Arrow_Name Then
@@ -136,7 +136,7 @@ Partial Public Class Grade_Feature_Line
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message & vbCrLf & ex.StackTrace)
         End Try
 
         Try
@@ -150,7 +150,7 @@ Partial Public Class Grade_Feature_Line
                 OBTPC = ThisDrawing.ModelSpace.Count - 1
                 ' Walks model space from the end so that deleting an entity does not shift the
                 ' indices still to be visited.
-                For i = OBTPC To 1 Step -1
+                For i = OBTPC To 0 Step -1
                     Try
                         oObject = ThisDrawing.ModelSpace.Item(i)
                         sTextString = oObject.ObjectName
@@ -221,7 +221,7 @@ Partial Public Class Grade_Feature_Line
             End If
 
         Catch ex As Exception
-
+            MsgBox(ex.Message & vbCrLf & ex.StackTrace)
         End Try
 
         Text = "Create/Edit Bay"
@@ -312,8 +312,8 @@ finalstep:
         oSurfaces = g_oDocument.Surfaces
         oSurface = oSurfaces.Item(Natural_Surface.Text)
 
-        ' Volume_Center stays True until the end of the try block. An exception swallowed below
-        ' leaves it set.
+        ' Volume_Center stays True until the end of the try block, or until an exception is
+        ' reported below.
         frm_Create_Edit_Bay.Volume_Center = True
 
         frm_Grade_Feature_Line.BestGradeFromAlignment(oFeature, (frm_Grade_Feature_Line.Feature_Line.Text), (frm_Grade_Feature_Line.Hinge_Point_Ch.SelectedIndex), CDbl(frm_Grade_Feature_Line.GA_X.Text), CDbl(frm_Grade_Feature_Line.GA_Y.Text), (oFeature.PointsCount + 1), CDbl(frm_Grade_Feature_Line.a_Grade.Text), CDbl(Hinge_Point_Z.Text), (Design_Surface.Text))
@@ -383,9 +383,10 @@ finalstep:
                     frm_VolTri.Best_Fit_Elevation(frm_Grade_Feature_Line.Feature_Line.Text + "_Volume", dblHeight, 1000, 0.001, (Calc_Settings.CF_Ratio - Calc_Settings.CF_Buffer), (Calc_Settings.CF_Ratio + Calc_Settings.CF_Buffer), 0, dblHeight, bx)
                 End If
 
-                frm_Create_Edit_Bay.Delete_Volume_Surface(frm_Grade_Feature_Line.Feature_Line.Text + "_Volume")
             Catch ex As System.Exception
-
+                MsgBox(ex.Message & vbCrLf & ex.StackTrace)
+            Finally
+                frm_Create_Edit_Bay.Delete_Volume_Surface(frm_Grade_Feature_Line.Feature_Line.Text + "_Volume")
             End Try
 
             ' dblHeight is a change in height, not an elevation. The "+" here turns the label text
@@ -415,7 +416,8 @@ finalstep:
             Text = "Create/Edit Bay"
 
         Catch ex As System.Exception
-
+            frm_Create_Edit_Bay.Volume_Center = False
+            MsgBox(ex.Message & vbCrLf & ex.StackTrace)
         End Try
 
     End Sub
