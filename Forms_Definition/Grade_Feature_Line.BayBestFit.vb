@@ -54,8 +54,10 @@ Partial Public Class Grade_Feature_Line
                     Save_Grade_Form()
                     Me.Text = "Calculating Balance..."
                     Dim MyFound As Boolean
+                    Dim MyBuilt As Boolean = False
                     Try
                         frm_Create_Edit_Bay.Build_Volume_Surface()
+                        MyBuilt = True
                         New_Grade = 0
                         ' The search for an elevation offset runs on the "_Volume" surface. A
                         ' ratio is accepted only inside CF_Ratio ± CF_Buffer; for example, ratio
@@ -75,10 +77,13 @@ Partial Public Class Grade_Feature_Line
                             New_Grade = New_Grade - 0.5
                             frm_VolTri.Best_Fit_Elevation(frm_Grade_Feature_Line.Feature_Line.Text & "_Volume", New_Grade, 1000, 0.001, Calc_Settings.CF_Ratio - Calc_Settings.CF_Buffer, Calc_Settings.CF_Ratio + Calc_Settings.CF_Buffer, 0, New_Grade, MyFound)
                         End If
-                        ' The deletion sits inside the Try, so it runs only when every search call
-                        ' returns without an exception.
+                        ' The deletion runs here when every search call returns without an
+                        ' exception. Otherwise the Catch deletes the surface and drops the offset.
                         frm_Create_Edit_Bay.Delete_Volume_Surface(frm_Grade_Feature_Line.Feature_Line.Text & "_Volume")
                     Catch ex As Exception
+                        New_Grade = 0
+                        frm_Grade_Feature_Line.Add_Event("Grade_Bay balance search failed: " & ex.Message)
+                        If MyBuilt Then frm_Create_Edit_Bay.Delete_Volume_Surface(frm_Grade_Feature_Line.Feature_Line.Text & "_Volume")
                     End Try
                     ' This rounds the offset to 4 decimals, for example 0.123456 becomes 0.1235.
                     New_Grade = FormatNumber(New_Grade, 4)
@@ -202,8 +207,8 @@ Partial Public Class Grade_Feature_Line
             Grade_Sign.Visible = True
             Change_GS.Text = "Grade            -"
         End If
-        ' From here on, a cancelled pick or a failed surface lookup does not stop the handler.
-        ' Execution continues with whatever values are set.
+        ' From here on, a failed surface lookup does not stop the handler. Execution continues
+        ' with whatever values are set. A cancelled pick reshows the form and changes nothing.
         On Error Resume Next
         Dim MyElev1 As Double
         Dim MyElev2 As Double
@@ -213,6 +218,10 @@ Partial Public Class Grade_Feature_Line
             Me.Hide()
             Dim MyPoint1 As Object = Me.ThisDrawing.Utility.GetPoint(System.Reflection.Missing.Value, "Select First Point From Surface: ")
             Dim MyPoint2 As Object = Me.ThisDrawing.Utility.GetPoint(MyPoint1, "Select Second Point From Surface: ")
+            If MyPoint1 Is Nothing Or MyPoint2 Is Nothing Then
+                Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(frm_Grade_Feature_Line)
+                Exit Sub
+            End If
             MyDist = frm_Create_Edit_Bay.Distance(MyPoint1, MyPoint2)
             MyElev1 = Nat_Surface.FindElevationAtXY(MyPoint1(0), MyPoint1(1))
             MyElev2 = Nat_Surface.FindElevationAtXY(MyPoint2(0), MyPoint2(1))
