@@ -91,6 +91,7 @@ L1:
 
             If g_oCivilApp Is Nothing Then
                 MsgBox("Error creating AeccXUiLand.AeccApplication.13.3, exit.")
+                GoTo Exit_Sub_3
             End If
 
             g_oDocument = g_oCivilApp.ActiveDocument
@@ -275,7 +276,7 @@ Grade_Point_11_X:
 
 
             Catch
-
+                Throw
             End Try
 
             'Now define the lines formed by the intersection of the grade line and the 2 previous lines either side.
