@@ -13,6 +13,7 @@ Partial Public Class Grade_Feature_Line
         g_oCivilApp = oAcadApp.GetInterfaceObject("AeccXUiLand.AeccApplication.13.3")
         If g_oCivilApp Is Nothing Then
             MsgBox("Error creating AeccXUiLand.AeccApplication.13.3, exit.")
+            Exit Function
         End If
         g_oDocument = g_oCivilApp.ActiveDocument
 
@@ -189,6 +190,7 @@ EXIT_AVERAGE_Z:
 
         Catch ex As Exception
             MsgBox(ex.Message)
+            If LabelLine Is Nothing Then Exit Function
         End Try
 
         Dim oSites As AeccSites = g_oDocument.Sites
