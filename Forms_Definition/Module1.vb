@@ -576,10 +576,11 @@ Public Module Module1
             FileOpen(1, Setting_File, OpenMode.Output)
             ' Only styles 0–122 of the 1001 slots are stored. Each style is one 12-value header
             ' line followed by 21 entry lines (0–20), so the file holds 123 × 22 = 2,706 lines.
-            ' Label_Entries must already be allocated for every style saved.
+            ' A style whose Label_Entries was never allocated is given empty entries first.
             For i = 0 To 122  'Label Styles
                 WriteLine(1, LForm_Label_Styles(i).Colour_1.xBlue, LForm_Label_Styles(i).Colour_1.xGreen, LForm_Label_Styles(i).Colour_1.xRed, LForm_Label_Styles(i).Colour_2.xBlue,
                           LForm_Label_Styles(i).Colour_2.xGreen, LForm_Label_Styles(i).Colour_2.xRed, LForm_Label_Styles(i).Colour_Layer, LForm_Label_Styles(i).Entry_NO, LForm_Label_Styles(i).LS_Layer, LForm_Label_Styles(i).LS_Name, LForm_Label_Styles(i).Text_Height, LForm_Label_Styles(i).Text_Style)
+                If LForm_Label_Styles(i).Label_Entries Is Nothing Then LForm_Label_Styles(i).Initialize()
                 For aC = 0 To 20
                     ' The colour channels are written as Short. Open_Label_Styles reads these 11
                     ' values back in this same order.
@@ -588,7 +589,8 @@ Public Module Module1
             Next i
             FileClose(1)
         Catch aError As Exception
-
+            FileClose(1)
+            MsgBox(aError.Message)
         End Try
 
     End Function
@@ -638,6 +640,7 @@ Public Module Module1
             Next i
             FileClose(1)
         Catch aError As Exception
+            FileClose(1)
 
 
         End Try
@@ -692,6 +695,7 @@ Public Module Module1
             Next i
             FileClose(1)
         Catch aEx As Exception
+            FileClose(1)
             MsgBox(aEx.Message)
 
         End Try
@@ -806,9 +810,10 @@ Public Module Module1
         frm_Settings.Alternate_Grades_List.Items.Clear()
 
 
-        ' This reads in exactly the order of Save_Global_Settings. There is no error handling
-        ' here, so a missing or short file throws to the caller.
+        ' This reads in exactly the order of Save_Global_Settings. A missing or short file
+        ' throws to the caller, after the Finally has closed file number 1.
         FileOpen(1, aSetting_Path, OpenMode.Input)
+        Try
         Input(1, Global_Settings.ESR)
         Input(1, Global_Settings.GSR)
         Input(1, Global_Settings.GS)
@@ -887,7 +892,9 @@ Public Module Module1
         aGrade = aAlternate_Grades(0).aGrades(0)
 
 
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
 
         frm_Settings.aGrade_List.Text = frm_Settings.aGrade_List.Text
 
@@ -1008,7 +1015,7 @@ Public Module Module1
 
         aFound = False
         'Fill Block
-        For i = 0 To frm_Settings.Cut_Block.Items.Count - 1
+        For i = 0 To frm_Settings.Fill_Block.Items.Count - 1
             If frm_Settings.Fill_Block.Text = frm_Settings.Fill_Block.Items.Item(i) Then
                 aFound = True
             End If
@@ -1068,7 +1075,7 @@ Public Module Module1
         aFound = False
 
         For i = 0 To frm_Settings.Bay_Arrow_Layers.Items.Count - 1
-            If frm_Settings.Bay_Arrow_Layers.Text = frm_Settings.Table_Layers.Items.Item(i) Then
+            If frm_Settings.Bay_Arrow_Layers.Text = frm_Settings.Bay_Arrow_Layers.Items.Item(i) Then
                 aFound = True
             End If
         Next i
@@ -1343,7 +1350,7 @@ Public Module Module1
                     Call Application.ShowModelessDialog(frm_Bay_Selection)
                 End If
             Catch ex As Exception
-
+                MsgBox(ex.Message)
             End Try
 
         End Sub
@@ -1485,10 +1492,11 @@ Public Module Module1
             'get current prefix length
             Dim aPrefix As String = InputBox("Enter existing prefix length:")
 
+            If Not IsNumeric(aPrefix) Then Exit Sub
             Prefix = CInt(aPrefix)
 
             Dim Obj As Integer
-            For Obj = 2 To Module1.ThisDrawing.ModelSpace.Count - 1
+            For Obj = 0 To Module1.ThisDrawing.ModelSpace.Count - 1
                 aOb = Module1.ThisDrawing.ModelSpace.Item(Obj)
                 object_name = aOb.ObjectName
                 If object_name = "AcDbText" Then
