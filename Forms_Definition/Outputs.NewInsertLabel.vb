@@ -230,6 +230,7 @@ Partial Public Class Outputs
         Dim Editor As Autodesk.AutoCAD.EditorInput.Editor = Autodesk.AutoCAD.ApplicationServices.Core.Application.DocumentManager.MdiActiveDocument.Editor
         ' This lets the editor take the point pick while this modeless form is open. Disposing it
         ' hands control back.
+        Try
         Using acLckDoc As Autodesk.AutoCAD.EditorInput.EditorUserInteraction = Editor.StartUserInteraction(Forms_Definition.frm_Outputs.Handle)
 
             Me.Hide()
@@ -272,13 +273,15 @@ nexty:
             Next
 
         End Using
+        Finally
+            Me.Show()
+        End Try
 
         If BayFound Then
 
 
 
             Bay_List4.Text = vlabel_bayname
-            Me.Show()
 
 
         End If
@@ -372,11 +375,10 @@ nexty:
                     Elev_Temp = -1
                 End Try
 
-                ' A failure while placing one label is swallowed, so the loop keeps asking for
+                ' A failure while placing one label is reported, and the loop keeps asking for
                 ' points.
                 Try
-                    ' Unlike the bay search above, a label needs an elevation strictly above zero.
-                    If Elev_Temp > 0 Then
+                    If Elev_Temp >= 0 Then
 
                         Dim i1 As Integer
                         Dim ActiveSelectionSet1 As Autodesk.AutoCAD.Interop.AcadSelectionSet = Nothing
@@ -438,7 +440,7 @@ nexty:
 
                     End If
                 Catch ex As Exception
-
+                    MsgBox("Unable to label this point: " & ex.Message)
                 End Try
             End While
 
