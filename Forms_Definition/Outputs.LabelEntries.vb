@@ -61,6 +61,9 @@ Partial Public Class Outputs
     End Sub
     Private Sub C2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles C2.Click
 
+        frm_Colour_Picker.xR.Text = COL_2R.Text
+        frm_Colour_Picker.xG.Text = COL_2G.Text
+        frm_Colour_Picker.xB.Text = COL_2B.Text
         Dim Clue As Colours
         Clue = Pick_Colour()
         C2.BackColor = ColorTranslator.FromOle(RGB(Clue.xRed, Clue.xGreen, Clue.xBlue))
@@ -130,7 +133,7 @@ Partial Public Class Outputs
 		LItem.SubItems(3).Text = DP.Text
 		LItem.SubItems(4).Text = Condition.Text
 		LItem.SubItems(5).Text = Factor.Text
-        LItem.SubItems(6).Text = DV.CheckState
+        LItem.SubItems(6).Text = IIf(DV.CheckState = "1", "True", "False")
         LItem.SubItems(7).Text = COL_1R.Text
 		LItem.SubItems(8).Text = COL_1G.Text
         LItem.SubItems(9).Text = COL_1B.Text
@@ -148,6 +151,7 @@ Partial Public Class Outputs
         Dim NewName As String = ""
         Changefirst = True
         NewName = InputBox("Enter new name for style.")
+        If NewName = "" Then Exit Sub
         ' Scans the fixed slots 0 to 122. Changefirst limits the rename to the first style with a
         ' matching name when names repeat.
         For xx = 0 To 122
@@ -195,6 +199,7 @@ Partial Public Class Outputs
 		Try
 			Apply_Labels()
         Catch ex As System.Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 	Private Sub CommandButton21_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CommandButton21.Click
