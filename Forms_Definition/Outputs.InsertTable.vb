@@ -45,16 +45,18 @@ Partial Public Class Outputs
 		Dim Grade_Label_TO_ALL_BAYS As Object
 		If Grade_Label_TO_ALL_BAYS.Value = True Then
 		End If
-		' Hidden so the point can be picked in the drawing, and shown again modeless only after a
-		' table is made.
+		' Hidden so the point can be picked in the drawing, and shown again modeless after a table
+		' is made or the pick fails.
 		Me.Hide()
 
 		Dim ip As Object
+		Err.Clear()
 		ip = ThisDrawing.Utility.GetPoint(, "Pick a point to position table...")
 		' A cancelled or failed pick leaves a non-zero error, and no table is made.
 		If Err.Number Then
 			Err.Clear()
 			MsgBox("No Point Selected.", MsgBoxStyle.OkOnly, "Site_Leveller")
+			Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(Me)
 		Else
 
 			Dim Table_Type As Integer
@@ -195,7 +197,7 @@ Partial Public Class Outputs
 					If LForm_Table_Styles(Table_Type).COL_Entries(LB_Col - 1).Variable = "Reinstated Topsoil (in Cut) (VOL)" Then
 						Line_Text = Bays(1).Total_TTC
 					End If
-					If LForm_Table_Styles(Table_Type).COL_Entries(LB_Col - 1).Variable = "Reinstated Topsoil (in Cut) (VOL)" Then
+					If LForm_Table_Styles(Table_Type).COL_Entries(LB_Col - 1).Variable = "Reinstated Topsoil (in Fill) (VOL)" Then
 						Line_Text = Bays(1).Total_TTF
 					End If
 					If LForm_Table_Styles(Table_Type).COL_Entries(LB_Col - 1).Variable = "Total Cut (VOL)" Then
@@ -247,7 +249,7 @@ Partial Public Class Outputs
 					End If
 
 					Line_Text = Line_Text & " " & LForm_Table_Styles(Table_Type).COL_Entries(LB_Col - 1).Suffix
-					Line_Text2 = Line_Text2 & Line_Text & "," & LForm_Table_Styles(Table_Type).COL_Entries(LB_Col - 1).Suffix
+					Line_Text2 = Line_Text2 & Line_Text & ","
 					Table_One.SetText(Table_ROW, LB_Col - 1, Line_Text)
 
 				Next LB_Col
