@@ -99,13 +99,13 @@ Partial Public Class Outputs
 						elev = -1
 					End Try
 					
-					' Any failure while building one label is swallowed, and the loop asks for the
+					' Any failure while building one label is reported, and the loop asks for the
 					' next point.
 					Try
 						
 						'## find elevation of proposed surface and insert POints
 						'skeleton to build points
-						If elev > 0 Then
+						If elev >= 0 Then
 							found = False
 							Dim AeccSites As Autodesk.AECC.Interop.Land.AeccSites
 							AeccSites = TheDocument.Sites
@@ -160,7 +160,7 @@ Partial Public Class Outputs
 						End If
 						
 					Catch Ex As Exception
-						
+						MsgBox("Unable to label this point: " & Ex.Message)
 					End Try
 					
 				End While
