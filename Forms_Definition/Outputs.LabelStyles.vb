@@ -138,20 +138,21 @@ Partial Public Class Outputs
 
         Dim EMPTY_FOUND As Boolean = False
 
-        ' The Catch is empty, so a failed CBool or CShort or an index past the end of
-        ' Label_Entries silently ends the copy. Entry_List is still cleared and the styles are
-        ' still saved and reloaded below.
+        ' A failed CBool or CShort while copying the rows is reported, the saved styles are
+        ' reloaded, and the method returns before Entry_List is cleared. The outer Catch is
+        ' empty, so an index past the end of Label_Entries while blanking silently ends that
+        ' loop; Entry_List is still cleared and the styles are still saved and reloaded below.
         Try
 
             ' The first slot whose name is empty is taken for a new style. If none of the 123
-            ' slots is empty, TEMPY keeps its default 0 and slot 0 is used.
+            ' slots is empty, Label_Style_Index stays 9999 and nothing is saved.
             For i = 0 To 122
                 If LForm_Label_Styles(i).LS_Name = "" And EMPTY_FOUND = False Then
                     TEMPY = i
                     EMPTY_FOUND = True
                 End If
             Next
-            Label_Style_Index = TEMPY
+            If EMPTY_FOUND Then Label_Style_Index = TEMPY
 
             For i = 0 To Object_List.Items.Count - 1
                 If Object_List.Text = Object_List.Items(i) Then
@@ -172,6 +173,11 @@ Partial Public Class Outputs
                 End If
             Next
 
+            If Label_Style_Index = 9999 Then
+                MsgBox("No free style slot is available.")
+                Exit Sub
+            End If
+
             LForm_Label_Styles(Label_Style_Index).LS_Name = Object_List.Text
             LForm_Label_Styles(Label_Style_Index).LS_Layer = Text_Layer.Text
             LForm_Label_Styles(Label_Style_Index).Text_Style = Text_Style.Text
@@ -182,6 +188,7 @@ Partial Public Class Outputs
             LForm_Label_Styles(Label_Style_Index).Colour_2 = Temp_Colour2
             ' The SubItems order (prefix text, then 1 to 10) must match the order in which
             ' Object_List_TextChanged rebuilds the rows.
+            Try
             For i = 0 To Entry_List.Items.Count - 1
                 LForm_Label_Styles(Label_Style_Index).Label_Entries(i).v_Prefix = Entry_List.Items(i).Text
                 LForm_Label_Styles(Label_Style_Index).Label_Entries(i).v_Variable = Entry_List.Items(i).SubItems(1).Text
@@ -195,6 +202,11 @@ Partial Public Class Outputs
                 LForm_Label_Styles(Label_Style_Index).Label_Entries(i).cB = CShort(Entry_List.Items(i).SubItems(9).Text)
                 LForm_Label_Styles(Label_Style_Index).Label_Entries(i).aLayer = Entry_List.Items(i).SubItems(10).Text
             Next
+            Catch ex As Exception
+                MsgBox(ex.Message)
+                Call Open_Label_Styles()
+                Exit Sub
+            End Try
 
             ' Entries from Entry_List.Items.Count onward are blanked so that a shorter replacement
             ' leaves no rows from the old style behind. With 3 entries, this loop clears indices 3
