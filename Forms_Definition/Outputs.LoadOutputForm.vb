@@ -275,7 +275,6 @@ No_Alternate_Grade_List:
         COL_List.Items.Add("Topsoil Fill (Area)")
 
         COL_List.Items.Add("100mm Topsoil")
-        COL_List.Items.Add("Bay Width")
 
         COL_List.Items.Add("Application Rate (mm)")
         COL_List.Items.Add("Flow Rate (Ml/d)")
