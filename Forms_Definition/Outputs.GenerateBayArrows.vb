@@ -221,12 +221,12 @@ Partial Public Class Outputs
 
             oLine.Delete()
             ' Entries 0 to 40 are read, and an entry with an empty tag name is skipped. Final_Val
-            ' is not cleared between entries, so a value name that matches none of these keeps the
-            ' previous entry's value.
+            ' is cleared for each entry, so a value name that matches none of these gives blank.
             For I = 0 To 40
                 If LForm_Bay_Arrow_Styles(SI_Index).Attribute_Entries(I).aAttribute = "" Then
 
                 Else
+                    Final_Val = ""
                     If LForm_Bay_Arrow_Styles(SI_Index).Attribute_Entries(I).aValue = "Number" Then
                         Final_Val = ind
                     End If
@@ -344,9 +344,13 @@ Partial Public Class Outputs
                     If LForm_Bay_Arrow_Styles(SI_Index).Attribute_Entries(I).aValue = "Slope 1:" Then
                         ' Slope 1:X is 100 divided by the grade, sign dropped. A grade of -2 gives
                         ' 1:50, and 0.75 gives 133.33, which rounds to 133.
-                        Val_D = Math.Abs(1.0# / (-Bays(1).aGrade) * 100)
-                        Val_D = Math.Round(Val_D, 0, MidpointRounding.AwayFromZero)
-                        Final_Val = Val_D
+                        If Bays(1).aGrade = 0 Then
+                            Final_Val = ""
+                        Else
+                            Val_D = Math.Abs(1.0# / (-Bays(1).aGrade) * 100)
+                            Val_D = Math.Round(Val_D, 0, MidpointRounding.AwayFromZero)
+                            Final_Val = Val_D
+                        End If
                         If frm_Grade_Feature_Line.No_Labels.CheckState = CheckState.Checked Then
                             Final_Val = ""
                         End If
