@@ -39,7 +39,9 @@ Public Class PickSite
         Next
 
         ' Defaults the selection to the first site in collection order.
-        Site_List.Text = aecSites.Item(0).Name
+        If Site_List.Items.Count > 0 Then
+            Site_List.Text = aecSites.Item(0).Name
+        End If
     End Sub
 
     Private Sub CommandButton5_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles CommandButton5.Click
