@@ -28,8 +28,8 @@ Partial Public Class Select_Object
             Me.Hide()
             If aSource.Text = "FL" Then
                 ThisDrawing.Utility.GetEntity(AcadObject, oPoint, "Select a Feature Line (Create New Bay) Or Select a Surface...")
-                ' Exit Sub skips the ShowModelessDialog call below, so the dialog stays hidden
-                ' after a cancelled pick.
+                ' A cancelled pick's error is raised inside the Using block, so it resumes after
+                ' End Using and the dialog is shown again below; this test is not reached.
                 If Err.Number Then
                     Err.Clear()
                     Exit Sub
@@ -70,9 +70,9 @@ Partial Public Class Select_Object
             frm_Grade_Feature_Line = New Grade_Feature_Line
         End If
         Dim iCnt As Integer
-        ' Items 0 and 1 are never examined. If several feature lines share the name, the last one
+        ' Every item is examined. If several feature lines share the name, the last one
         ' wins. If none match, oFeature keeps its earlier value.
-        For iCnt = 2 To ThisDrawing.ModelSpace.Count - 1
+        For iCnt = 0 To ThisDrawing.ModelSpace.Count - 1
             oEntity = ThisDrawing.ModelSpace.Item(iCnt)
             Dim bEntity As String = oEntity.ObjectName
             If bEntity = "AeccDbFeatureLine" Then
