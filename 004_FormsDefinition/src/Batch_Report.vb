@@ -65,13 +65,15 @@ Public Class Batch_Report
         Dim elfeat As Short
         Dim elfeat2 As Integer
         Dim feature As Object
+        Dim createSurfaceState As System.Windows.Forms.CheckState = Forms_Definition.frm_Grade_Feature_Line.Create_Surface.CheckState
         For elfeat = 0 To Batch_Output.Items.Count - 1
             If Batch_Output.Items.Item(elfeat).Checked Then
 
                 Dim ss As Autodesk.AutoCAD.Interop.AcadSelectionSet = Nothing
                 ss = Forms_Definition.frm_Grade_Feature_Line.SetSelection("*FEATURE*")
+                Forms_Definition.frm_Grade_Feature_Line.oFeature = Nothing
 
-                For elfeat2 = 2 To ss.Count - 1
+                For elfeat2 = 0 To ss.Count - 1
                     feature = ss.Item(elfeat2)
 
                     Select Case feature.ObjectName
@@ -79,12 +81,16 @@ Public Class Batch_Report
                             oFeature = feature
 
                             ' The feature line is matched to the Bay text by name. If none
-                            ' matches, the grade form keeps the feature line it held before.
+                            ' matches, the row is skipped.
                             If oFeature.Name = Batch_Output.Items.Item(elfeat).Text Then
                                 Forms_Definition.frm_Grade_Feature_Line.oFeature = oFeature
                             End If
                     End Select
                 Next
+                If Forms_Definition.frm_Grade_Feature_Line.oFeature Is Nothing Then
+                    MsgBox("No feature line found for bay " & Batch_Output.Items.Item(elfeat).Text & ".")
+                    Continue For
+                End If
 
                 Forms_Definition.frm_Grade_Feature_Line.Load_Bay(Batch_Output.Items.Item(elfeat).Text)
                 Forms_Definition.frm_Grade_Feature_Line.Create_Surface.CheckState = System.Windows.Forms.CheckState.Checked
@@ -114,7 +120,7 @@ Public Class Batch_Report
             End If
         Next
 
-        Forms_Definition.frm_Grade_Feature_Line.Create_Surface.CheckState = System.Windows.Forms.CheckState.Checked
+        Forms_Definition.frm_Grade_Feature_Line.Create_Surface.CheckState = createSurfaceState
         Text = "Batch Report"
     End Sub
 
@@ -127,7 +133,9 @@ Public Class Batch_Report
             SaveFileDialog1.Filter = "TXT Files (.txt)|"
             SaveFileDialog1.FilterIndex = 3
             SaveFileDialog1.DefaultExt = "TXT"
-            SaveFileDialog1.ShowDialog()
+            If SaveFileDialog1.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then
+                Exit Sub
+            End If
             s1 = SaveFileDialog1.FileName
 
             objStreamWriter = New System.IO.StreamWriter(s1)
@@ -183,23 +191,22 @@ Public Class Batch_Report
         Dim add As Boolean
         Dim last As Short
 
-        ' The scan is seeded from row 2. That row is checked up front and unchecked later if a
-        ' cheaper row of the same bay follows.
-        bay = Batch_Output.Items.Item(2).Text
-        ab = CDbl(Batch_Output.Items.Item(2).SubItems.Item(12).Text)
-        Batch_Output.Items.Item(2).Checked = True
-        last = 2
+        ' The scan starts with no run open. The first eligible row starts one and is unchecked
+        ' later if a cheaper row of the same bay follows.
+        bay = ""
+        ab = 0
+        last = -1
         ' Rows are compared only with the previous eligible row, so a bay's rows must sit next to
         ' each other, as they do after a sort by bay name. Within each run, the row with the
         ' lowest ABS value (hidden column 12) stays checked. Because the test is "<=", a tie goes
         ' to the later row. Example: bay A with ABS 5, 3, 3 leaves only the third row checked.
-        For MyCount = 4 To Batch_Output.Items.Count
+        For MyCount = 0 To Batch_Output.Items.Count - 1
             add = True
             'Default Grades/Abs
             If Batch_Output.Items.Item(MyCount).SubItems.Item(13).Text = "Best Fit" Or Batch_Output.Items.Item(MyCount).SubItems.Item(13).Text = "Current" Then
                 add = False
             End If
-            If Batch_Output.Items.Item(MyCount).Text = bay And add Then
+            If last >= 0 And Batch_Output.Items.Item(MyCount).Text = bay And add Then
                 ab2 = CDbl(Batch_Output.Items.Item(MyCount).SubItems(12).Text)
                 If ab2 <= ab Then
                     Batch_Output.Items.Item(MyCount).Checked = True
@@ -413,7 +420,9 @@ Public Class Batch_Report
             SaveFileDialog1.Filter = "Lev Files (.lev)|"
             SaveFileDialog1.FilterIndex = 3
             SaveFileDialog1.DefaultExt = "LEV"
-            SaveFileDialog1.ShowDialog()
+            If SaveFileDialog1.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then
+                Exit Sub
+            End If
             MyFile = SaveFileDialog1.FileName
 
 
@@ -467,7 +476,9 @@ Public Class Batch_Report
             OpenFileDialog1.Filter = "Lev Files (.lev)|"
             OpenFileDialog1.FilterIndex = 3
             OpenFileDialog1.DefaultExt = "LEV"
-            OpenFileDialog1.ShowDialog()
+            If OpenFileDialog1.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then
+                Exit Sub
+            End If
             MyFile = OpenFileDialog1.FileName
 
             Dim num As Integer
