@@ -326,9 +326,9 @@ skip_blockdel1:
         Dim Extra_Label_Pos(1) As Object
 
         ' Slots start at 1 because the count is raised before each store. That leaves room for at
-        ' most 1000 labels across all points.
-        Dim Extra_Label_X(1000) As Double
-        Dim Extra_Label_Y(1000) As Double
+        ' most 100000 labels across all points.
+        Dim Extra_Label_X(100000) As Double
+        Dim Extra_Label_Y(100000) As Double
 
         Dim esm_gradient, esm_y_intercept As Double
 
@@ -389,14 +389,14 @@ skip_blockdel1:
                 Next
             Else
             End If
-            ' The second probe runs along the gradient itself. Its two ends are not symmetric
+            ' The second probe runs along the gradient itself. Its two ends are symmetric
             ' about the point.
             xchange = Temp_Bay_Points_Balance(k).X + (-5000 / esm_gradient)
             Start_Point(0) = xchange
-            Start_Point(1) = Temp_Bay_Points_Balance(k).Y + (Calc_Settings.DGS_X * 2.0#)
+            Start_Point(1) = Temp_Bay_Points_Balance(k).Y - 5000.0!
             xchange = Temp_Bay_Points_Balance(k).X - (-5000 / esm_gradient)
             End_Point(0) = xchange
-            End_Point(1) = Temp_Bay_Points_Balance(k).Y - 10000.0!
+            End_Point(1) = Temp_Bay_Points_Balance(k).Y + 5000.0!
             Max_Aerial_Line = ThisDrawing.ModelSpace.AddLine(Start_Point, End_Point)
             IntersectionPoints = Max_Aerial_Line.IntersectWith(frm_Grade_Feature_Line.Bay_Boundary, AcExtendOption.acExtendNone)
             Max_Aerial_Line.Delete()
@@ -435,7 +435,7 @@ Label_Loop1:
         ' Resetting this means the same points are not processed again on the next call.
         Total_Output_Points = 0
 
-        For k = 0 To extra_labels_count
+        For k = 1 To extra_labels_count
             Calculate_Extra_Label(k, Extra_Label_X(k), Extra_Label_Y(k))
         Next
 
