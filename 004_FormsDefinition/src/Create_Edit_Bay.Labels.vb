@@ -66,7 +66,7 @@ Partial Public Class Create_Edit_Bay
         ' never in it.
         Graded_Ents = frm_Grade_Feature_Line.SetSelection("MTEXT")
 
-        ' Any exception in here ends the function without a message. Labels already deleted or
+        ' Any exception in here ends the function with a message. Labels already deleted or
         ' drawn up to that point stay as they are.
         Try
             ' The grid is rebuilt only for a full run that is not an extra-labels pass. The point
@@ -97,8 +97,9 @@ Partial Public Class Create_Edit_Bay
                         GoTo Skip_Edit
                     End If
 
-                    Last_Entry = Graded_Ents.Count
-                    For Sel_Index = 1 To Last_Entry
+                    Last_Entry = Graded_Ents.Count - 1
+                    Sel_Index = 0
+                    Do While Sel_Index <= Last_Entry
                         ' If reading the name throws, ObjName keeps the value from the previous
                         ' item.
                         Try
@@ -137,7 +138,8 @@ Partial Public Class Create_Edit_Bay
                             End If
                         End If
 skip_single_point:
-                    Next
+                        Sel_Index = Sel_Index + 1
+                    Loop
                 End If
             End If
 
@@ -199,6 +201,7 @@ Skip_Edit:
 
                     Output_Layer = -1
                     al_entry = -1
+                    Positive_OK = False
 
                     ' An entry with no variable is skipped completely and adds no spacing.
                     If LForm_Label_Styles(LSI).Label_Entries(Entry_Count).v_Variable = "" Then
@@ -653,8 +656,9 @@ Skip_Labels:
                 Graded_Ents = frm_Grade_Feature_Line.SetSelection("MTEXT")
                 Dim iGG1 As Integer
                 Dim Last_BText As Integer = Graded_Ents.Count - 1
-                For iGG1 = 0 To Last_BText
-                    UD_Obj = ThisDrawing.ModelSpace.Item(iGG1)
+                iGG1 = 0
+                Do While iGG1 <= Last_BText
+                    UD_Obj = Graded_Ents.Item(iGG1)
                     ObjName = UD_Obj.ObjectName
                     If ObjName = "AcDbMText" Then
 
@@ -671,7 +675,8 @@ Skip_Labels:
                         End If
                     End If
 SkipBTextEdit:
-                Next
+                    iGG1 = iGG1 + 1
+                Loop
 
                 ' Non-numeric centre text throws here, after the old bay text has already been
                 ' removed.
@@ -694,7 +699,7 @@ SkipBTextEdit:
             End If
 
         Catch ex As Exception
-
+            MsgBox("Labels could not be completed: " & ex.Message)
         End Try
 
     End Function
