@@ -265,8 +265,16 @@ Partial Public Class Create_Edit_Bay
                     Calculated_Point.Topsoil_Reinst_Volume = 0
                     Calculated_Point.Total_CUT_Volume = 0
                     Calculated_Point.Total_FILL_Volume = 0
+                    Calculated_Point.Natural_Cut_Volume = 0
+                    Calculated_Point.Straight_Cut_Volume = 0
                     Calculated_Point.Design_Elevation = Current_Elevation
-                    Calculated_Point.Natural_Elevation = Bottom_Surface.FindElevationAtXY(Unsorted_Point.X, Unsorted_Point.Y)
+                    Try
+                        Calculated_Point.Natural_Elevation = Bottom_Surface.FindElevationAtXY(Unsorted_Point.X, Unsorted_Point.Y)
+                    Catch ex As Exception
+                        Calculated_Point.Natural_Elevation = -1
+                    End Try
+                    If Current_Elevation > Max_Elevation Then Max_Elevation = Current_Elevation
+                    If Current_Elevation < Min_Elevation Then Min_Elevation = Current_Elevation
                     ' A negative natural elevation skips all volume work. The point is still
                     ' stored below, with the values left from the reset.
                     If Calculated_Point.Natural_Elevation < 0 Then
@@ -400,7 +408,7 @@ Partial Public Class Create_Edit_Bay
                             End If
                             If Fill_Trigger = True Then
                                 Calculated_Point.Topsoil_Cut_Volume = (X_Spacing * Y_Spacing) * std_Fill_Depth * Calc_Settings.CFT
-                            Else
+                            ElseIf Cut_Trigger = False Then
                                 Calculated_Point.Topsoil_Cut_Volume = 0
                             End If
                             If Cut_Trigger = True Or Fill_Trigger = True Then
@@ -410,12 +418,12 @@ Partial Public Class Create_Edit_Bay
                             End If
                             If Is_Cut = True And Cut_Trigger = False Then
                                 Calculated_Point.Topsoil_Cut_Volume = Math.Abs(Calculated_Point.Design_Elevation - Calculated_Point.Natural_Elevation) * (X_Spacing * Y_Spacing) * Calc_Settings.CFT
-                            Else
+                            ElseIf Cut_Trigger = False And Fill_Trigger = False Then
                                 Calculated_Point.Topsoil_Cut_Volume = 0
                             End If
                             If Not Is_Cut = True And Fill_Trigger = False Then
                                 Calculated_Point.Standard_Fill_Volume = Math.Abs(Calculated_Point.Design_Elevation - Calculated_Point.Natural_Elevation) * (X_Spacing * Y_Spacing) * Calc_Settings.CFF
-                            Else
+                            ElseIf Fill_Trigger = False Then
                                 Calculated_Point.Standard_Fill_Volume = 0
                             End If
                         End If
@@ -467,9 +475,9 @@ Partial Public Class Create_Edit_Bay
 
         If Global_Settings.CF_Centroid = True Then
             ' Markers from earlier runs for this surface carry the XData tag surface name plus
-            ' "CF". They are deleted first, so recalculating does not stack markers. The first two
-            ' model space entities are never examined.
-            For Entity_Index As Integer = 2 To ThisDrawing.ModelSpace.Count - 1
+            ' "CF". They are deleted first, so recalculating does not stack markers. Model space is
+            ' walked from the end, so deleting an entity does not shift the ones still to be read.
+            For Entity_Index As Integer = ThisDrawing.ModelSpace.Count - 1 To 0 Step -1
                 Entity = ThisDrawing.ModelSpace.Item(Entity_Index)
                 Entity_Count = Entity.ObjectName
                 If Entity_Count = "AcDbBlockReference" Then
