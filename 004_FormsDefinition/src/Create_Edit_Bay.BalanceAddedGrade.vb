@@ -52,7 +52,8 @@ Partial Public Class Create_Edit_Bay
         ' Output mode truncates this file on every call, so after a sweep it holds only the last
         ' offset tested. File number 1 is closed before returning, which lets the caller reopen
         ' number 1 for its summary.
-        FileOpen(1, "C:\Data_Check22.txt", OpenMode.Output)
+        FileOpen(1, System.IO.Path.Combine(System.IO.Path.GetTempPath(), "Data_Check22.txt"), OpenMode.Output)
+        Try
 
 
         ' The loop takes its count from Bays(2).Total_Points but reads Temp_Bay_Points_Balance, so
@@ -128,7 +129,9 @@ Partial Public Class Create_Edit_Bay
 
         Next iNum
 
+        Finally
         FileClose(1)
+        End Try
 
     End Function
 
@@ -182,9 +185,8 @@ Partial Public Class Create_Edit_Bay
         temp_results = Volume_For_Balance_Added_Grade(Design_Surface.Text, Design_Surface.Text, "A", 0, 1)
 
 
-        ' Offset 0 is the baseline. Its total is the bar to beat, and sBestZ stays 0 when no swept
-        ' offset both beats it and passes the ratio test.
-        sBestVolume = Abs(aTotal_FILL_Balance + aTotal_CUT_Balance)
+        ' Offset 0 is not a bar to beat, since its ratio is never tested. sBestZ stays 0 when no
+        ' swept offset passes the ratio test.
 
         Dim bPicked As Double
 
@@ -237,9 +239,7 @@ Partial Public Class Create_Edit_Bay
                     aPercentChange = (Abs(aTotal_FILL_Balance) / Abs(aTotal_CUT_Balance)) * 100
                 End If
 
-                If Abs(aPercentChange - 100) < 10 Then
-                    aResult = True
-                End If
+                aResult = Abs(aPercentChange - 100) < 10
 
 
                 'Check out of range for new logic on 10th October.
@@ -266,7 +266,7 @@ Partial Public Class Create_Edit_Bay
 
         ' Append mode makes the summaries from every run accumulate in this file. BEST CUT and
         ' BEST FILL stay 0 when no offset was accepted.
-        FileOpen(1, "C:\Data_Check.txt", OpenMode.Append)
+        FileOpen(1, System.IO.Path.Combine(System.IO.Path.GetTempPath(), "Data_Check.txt"), OpenMode.Append)
 
         WriteLine(1, vbNewLine)
 
