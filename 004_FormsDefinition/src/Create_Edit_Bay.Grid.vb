@@ -136,8 +136,8 @@ Partial Public Class Create_Edit_Bay
 
             If Global_Settings.Display_Grid = True Then
                 ' Walks backward so that deleting an entity does not shift the indices still to be
-                ' visited. Indices 0 and 1 are never inspected.
-                For Entity_Index As Integer = ThisDrawing.ModelSpace.Count - 1 To 2 Step -1
+                ' visited.
+                For Entity_Index As Integer = ThisDrawing.ModelSpace.Count - 1 To 0 Step -1
                     Entity_Item = ThisDrawing.ModelSpace.Item(Entity_Index)
                     vartyp = Entity_Item.ObjectName
                     If vartyp = "AcDbLine" Then
@@ -177,7 +177,7 @@ Partial Public Class Create_Edit_Bay
                     newline_vertices(H_COUNTER + 1) = PL1(1)
                     H_COUNTER = H_COUNTER + 2
 
-                    If I = 1 Then
+                    If I = 0 Then
                         MaxX = PL1(0)
                         MinX = PL1(0)
                         MaxY = PL1(1)
@@ -252,8 +252,8 @@ Partial Public Class Create_Edit_Bay
                     ReDim BayPoints(pts.Count + 10)
                 Else
                     ' The loop runs VERTICAL_LOOP + 1 times because SCAN_COUNT starts at -1 and is
-                    ' checked after incrementing. 50 grid points give 51 passes.
-                    VERTICAL_LOOP = CInt(TOTAL_PTS)
+                    ' checked after incrementing. 50 grid points give 50 passes.
+                    VERTICAL_LOOP = CInt(TOTAL_PTS) - 1
                 End If
 
                 Do Until SCAN_COUNT = VERTICAL_LOOP  ' SCAN FOR END OF POINTS
@@ -348,7 +348,7 @@ Partial Public Class Create_Edit_Bay
                         End If
 
                         ' Only the first stored point is shifted by 0.1. The elevation lookup
-                        ' still uses the unshifted POINTSSS.
+                        ' uses the shifted point too.
                         If Bay_Point = 0 Then
                             POINT1.X = CSng(POINTSSS(0) + 0.1)
                             POINT1.Y = CSng(POINTSSS(1) + 0.1)
@@ -356,7 +356,7 @@ Partial Public Class Create_Edit_Bay
 
                         'FIND elevation at the bays X and Y coordinates.
                         Try
-                            end_point = g_oSurface.FindElevationAtXY(POINTSSS(0), POINTSSS(1))
+                            end_point = g_oSurface.FindElevationAtXY(POINT1.X, POINT1.Y)
                         Catch ex As Exception
                             ' A failed lookup becomes -1, so the check below drops it.
                             end_point = -1
@@ -365,7 +365,7 @@ Partial Public Class Create_Edit_Bay
                         ' Only positive design elevations are stored. Points off the surface, or
                         ' at zero or below, are skipped and do not advance Bay_Point.
                         If end_point > 0 Then
-                            end_point = g_oSurface.FindElevationAtXY(POINTSSS(0), POINTSSS(1))
+                            end_point = g_oSurface.FindElevationAtXY(POINT1.X, POINT1.Y)
                             ' Calculate_Point must run first, because the values copied below are
                             ' read from Calculated_Point.
                             VAR = Calculate_Point(POINT1, bay_surface, (Natural_Surface.Text), X_Spacing, Y_Spacing, end_point, True, 0, 0)
@@ -401,10 +401,10 @@ Partial Public Class Create_Edit_Bay
             ' This holds the last used index, not a count. With no stored points it is -1.
             Total_Output_Points = Bay_Point - 1
 
-            BayBorderPolyline.Delete()
-
         Catch ex As Exception
             frm_Grade_Feature_Line.Add_Event(ex.Message)
+        Finally
+            If BayBorderPolyline IsNot Nothing Then BayBorderPolyline.Delete()
         End Try
 
 
