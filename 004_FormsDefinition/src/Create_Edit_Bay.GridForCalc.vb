@@ -37,7 +37,7 @@ Partial Public Class Create_Edit_Bay
         Dim Message_Result As String
         Dim Temp_Point3D As POINT
 
-        Dim Temp_Bay_Index As Int16
+        Dim Temp_Bay_Index As Integer
         Dim Temp_Points_INDEX As Int16
         Dim Message_String As String
         Dim Temp_Bay_Index_Text As String
@@ -93,7 +93,7 @@ Partial Public Class Create_Edit_Bay
         Dim RotateToPoint, CenterPoint As POINT
         Dim RotatedPoint As POINT
 
-        Dim Updated_Counter As Int16 = 0
+        Dim Updated_Counter As Integer = 0
         Dim Temp_Calc_Result As String
 
         Dim Continue_Grid As Boolean
@@ -193,6 +193,7 @@ Partial Public Class Create_Edit_Bay
             Continue_Grid = True
         End If
 
+        Try
         If Continue_Grid = True Then
             Temp_Bay_Index = 1
 
@@ -233,14 +234,15 @@ Partial Public Class Create_Edit_Bay
                 pOrigin.Y = Grid_Points(1)
 
 
-                ' Rotation is applied only to the elevation lookup; Temp_Point3D keeps the
-                ' unrotated grid position. Text that is not numeric makes the conversion to Single
-                ' throw.
+                ' Temp_Point3D is moved to the rotated position used for the elevation lookup.
+                ' Text that is not numeric makes the conversion to Single throw.
                 rPoint.X = RotatePoint(pPoint, pOrigin, Grid_Rotation.Text).X ' Call function to rotate point
                 rPoint.Y = RotatePoint(pPoint, pOrigin, Grid_Rotation.Text).Y ' Call function to rotate point
 
                 Threed_Point_Collection(0) = rPoint.X
                 Threed_Point_Collection(1) = rPoint.Y
+                Temp_Point3D.X = rPoint.X + (Temp_Point3D.X - pPoint.X)
+                Temp_Point3D.Y = rPoint.Y + (Temp_Point3D.Y - pPoint.Y)
                 Threed_Point_Collection(2) = 0
 
                 Try
@@ -271,8 +273,10 @@ Partial Public Class Create_Edit_Bay
         End If
         ' This is a last index, not a count; it is -1 when no node was accepted.
         Total_Output_Points = Updated_Counter - 1
+        Finally
         Bay_PP.Delete()
         Acad_LWP.Delete()
+        End Try
 
     End Function
     Private Sub CommandButton10_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
