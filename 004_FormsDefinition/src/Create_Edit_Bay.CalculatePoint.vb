@@ -34,10 +34,15 @@ Partial Public Class Create_Edit_Bay
         oTinsurface = oSurfaces("" + Design_Surface + "")
         oTinsurface2 = oSurfaces("" + Natural_Surface + "")
 
-        ' Only these fields are zeroed. Total_CUT/FILL, Natural_Cut, Straight_Cut and the
-        ' Topsoil_in volumes are written only when their conditions below hold, so otherwise they
-        ' keep the value left by the previous point.
+        ' All result volumes are zeroed, so none keeps the value left by the previous point when
+        ' its condition below does not hold.
         Calculated_Point.Design_Elevation = 0
+        Calculated_Point.Total_CUT_Volume = 0
+        Calculated_Point.Total_FILL_Volume = 0
+        Calculated_Point.Natural_Cut_Volume = 0
+        Calculated_Point.Straight_Cut_Volume = 0
+        Calculated_Point.Topsoil_inCUT_Volume = 0
+        Calculated_Point.Topsoil_inFILL_Volume = 0
         Calculated_Point.Natural_Elevation = 0
         Calculated_Point.Standard_Cut_Volume = 0
         Calculated_Point.Standard_Fill_Volume = 0
@@ -58,6 +63,7 @@ Partial Public Class Create_Edit_Bay
         Dim ETD As Double
 
         Dim bPoint As POINT
+        bPoint = pPoint
         ' The loop body runs exactly once. Its condition never holds and the Exit Do at the end is
         ' the only way out, so an Exit Do placed earlier would skip every later step.
         Do Until 1 > 2
@@ -431,9 +437,8 @@ error_handler:
             Dim oSurfaces As AeccSurfaces
             oSurfaces = g_oDocument.Surfaces
 
-            oTinVolumeSurface = oSurfaces("" & aSurface_Name & "")
-
             Try
+                oTinVolumeSurface = oSurfaces("" & aSurface_Name & "")
                 oSurfaces.Remove("" & aSurface_Name & "")
             Catch ex As Exception
             End Try
@@ -562,6 +567,10 @@ error_handler:
         Try
             VSURFACE.SurfaceAnalysis.ElevationAnalysis.ElevationRegions(2).MaximumElevation = Global_Settings.R2_Max
             VSURFACE.SurfaceAnalysis.ElevationAnalysis.ElevationRegions(2).Color = "71"
+        Catch ex As Exception
+
+        End Try
+        Try
             VSURFACE.Update()
         Catch ex As Exception
 
@@ -586,7 +595,7 @@ error_handler:
                                        ByRef Balance_Type As Int16)
 
         Dim VOL As Double
-        Dim I As Int16
+        Dim I As Integer
         Dim AVOL As Double
         Dim Dummy_Cut_Volume As Double
         Dim Dummy_Fill_Volume As Double
@@ -739,7 +748,7 @@ error_handler:
                                                ByRef Added_Elevation As Double)
 
         Dim VOL As Double
-        Dim I As Int16
+        Dim I As Integer
         Dim AVOL As Double
         Dim Dummy_Cut_Volume As Double
         Dim Dummy_Fill_Volume As Double
@@ -862,7 +871,7 @@ error_handler:
             ' The mode is chosen by comparing the form caption with this exact text, spaces
             ' included.
             If frm_Grade_Feature_Line.Text = "Slope           -1:" Then
-                Grade_Percent = (1 / CDbl(frm_Grade_Feature_Line.a_Slope1.Text)) * 100
+                Grade_Percent = (1 / CDbl(frm_Grade_Feature_Line.a_Slope1.Text))
             Else
                 Grade_Percent = CDbl(frm_Grade_Feature_Line.a_Grade.Text) / 100
             End If
