@@ -101,6 +101,7 @@ Partial Public Class Create_Edit_Bay
         docs = g_oDocument.Surfaces
 
         Surface = docs.Item(bay_surface)
+        tinsurf = docs.Item(bay_surface)
         ReDim temp_variable(14)
         ReDim Cords(2)
         ReDim Cords_to(2)
@@ -187,6 +188,8 @@ Partial Public Class Create_Edit_Bay
                 Forms_Definition.frm_Grade_Feature_Line.plineObj = ThisDrawing.ModelSpace.AddPolyline(BDY_OBJ.Coordinates)
                 Forms_Definition.frm_Grade_Feature_Line.plineObj.Layer = Global_Settings.BDY_Layer
             Catch ex As System.Exception
+                MsgBox(ex.Message)
+                Exit Function
             End Try
             ' Cords2 holds X,Y pairs from 3D vertices of three values each. For 5 vertices, UBound
             ' is 14 and 14/3*2 is about 9.33, which rounds to 9, giving 10 slots. The loop bound
@@ -201,7 +204,7 @@ Partial Public Class Create_Edit_Bay
                 Hold_Loop = Hold_Loop + 2
 
 
-                If x = 1 Then
+                If x = 0 Then
                     Highest_X = CDbl(P(0))
                     Lowest_X = CDbl(P(0))
                     Highest_Y = CDbl(P(1))
@@ -289,8 +292,8 @@ Partial Public Class Create_Edit_Bay
             Center_X = (Highest_X + Lowest_X) / 2
             Center_Y = (Highest_Y + Lowest_Y) / 2
 
-            Bays(1).Center_X = Center_X
-            Bays(1).Center_Y = Center_Y
+            Bays(bay_index).Center_X = Center_X
+            Bays(bay_index).Center_Y = Center_Y
 
             screte = Max_X * Min_X
 
@@ -409,10 +412,16 @@ Partial Public Class Create_Edit_Bay
                         .Topsoil_Reinst_Volume = 0
                         .Total_CUT_Volume = 0
                         .Total_FILL_Volume = 0
+                        .Natural_Cut_Volume = 0
+                        .Straight_Cut_Volume = 0
                     End With
                     With Calculated_Point
                         .Design_Elevation = SBEL
-                        .Natural_Elevation = Surface_Version.FindElevationAtXY(M_Pt.X, M_Pt.Y)
+                        Try
+                            .Natural_Elevation = Surface_Version.FindElevationAtXY(M_Pt.X, M_Pt.Y)
+                        Catch ex As System.Exception
+                            .Natural_Elevation = -1
+                        End Try
                     End With
                     ' A negative base elevation skips the volume block, but the point is still
                     ' stored further down. Too_manyPoints is reused here as a per-point flag; the
@@ -738,7 +747,7 @@ Partial Public Class Create_Edit_Bay
                 Dim CF_Select_Set As AcadSelectionSet = Nothing
                 CF_Select_Set = Forms_Definition.frm_Grade_Feature_Line.SetSelection("INSERT")
                 For i As Integer = 0 To CF_Select_Set.Count - 1
-                    obavr = ThisDrawing.ModelSpace.Item(i)
+                    obavr = CF_Select_Set.Item(i)
                     strname = obavr.ObjectName
                     If strname = "AcDbBlockReference" Then
                         Dim Block_Object As AcadBlockReference
@@ -802,9 +811,11 @@ Partial Public Class Create_Edit_Bay
             Best_Fit_line.Delete()
 
 
-            ' With no cut weight, Cut_XCoord and Cut_YCoord keep whatever values they already
-            ' held. The same holds for fill below.
+            ' With no cut weight, Cut_XCoord and Cut_YCoord fall back to the centre of this bay.
+            ' The same holds for fill below.
             If Total_Cut = 0 Or Cut_X = 0 Then
+                Cut_XCoord = Center_X
+                Cut_YCoord = Center_Y
             Else
 
                 Cut_XCoord = Cut_X / Total_Cut
@@ -813,7 +824,8 @@ Partial Public Class Create_Edit_Bay
 
 
             If Total_Fill = 0 Or Fill_X = 0 Then
-
+                Fill_XCoord = Center_X
+                Fill_YCoord = Center_Y
             Else
                 Fill_XCoord = Fill_X / Total_Fill
                 Fill_YCoord = Fill_Y / Total_Fill
@@ -873,7 +885,7 @@ Partial Public Class Create_Edit_Bay
 
             ' Taken between the cut centroid and the fill centroid.
             Haulage_Distance = Distance(POINT_A, POINT_B)
-            Bays(1).Haulage_DIST = Haulage_Distance
+            Bays(bay_index).Haulage_DIST = Haulage_Distance
 
             If Volume_Center Then
                 ' Combined weighted centre of cut and fill. If both totals are zero this is 0/0,
