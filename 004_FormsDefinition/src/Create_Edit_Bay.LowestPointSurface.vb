@@ -16,7 +16,7 @@ Partial Public Class Create_Edit_Bay
 
     Public Function Lowest_Point_Surface(ByRef X_Spacing As Double, ByRef Y_Spacing As Double)
 
-        Dim Create_Edit_Bay As Object
+        Dim Create_Edit_Bay As Object = Me
         Dim AcadApp As Autodesk.AutoCAD.Interop.AcadApplication = ThisDrawing.Application
         g_oCivilApp = AcadApp.GetInterfaceObject("AeccXUiLand.AeccApplication.12.0")
         If g_oCivilApp Is Nothing Then
@@ -55,7 +55,7 @@ Partial Public Class Create_Edit_Bay
         Dim result As String
         Dim run_grid As Boolean
         Dim cords() As Object
-        Dim k3 As Short
+        Dim k3 As Integer
         Dim Point_to_check As Module1.POINT
         Dim tot_pts As Short = 0
 
@@ -84,6 +84,7 @@ Partial Public Class Create_Edit_Bay
         surf.ExtractBorder(AeccDisplayOrientation.aeccDisplayOrientationPlan)
         Dim boundary As Acad3DPolyline = ThisDrawing.ModelSpace.Item(ThisDrawing.ModelSpace.Count - 1)
         boundary.Layer = Global_Settings.BDY_Layer
+        Dim border_ok As Boolean = (Err.Number = 0)
 
         Dim lwboundary As AcadLWPolyline
 
@@ -100,6 +101,12 @@ Partial Public Class Create_Edit_Bay
 
         If Err.Number Then
             Err.Clear()
+            If border_ok Then
+                boundary.Delete()
+            End If
+            If Create_Edit_Bay.O2.Value = True Then
+                Create_Edit_Bay.Show()
+            End If
         Else
 
 
@@ -164,7 +171,7 @@ Partial Public Class Create_Edit_Bay
 
                     line_pts(tot_pts) = pt(0)
                     line_pts(tot_pts + 1) = pt(1)
-                    tot_pts = tot_pts + 1
+                    tot_pts = tot_pts + 2
                     If i = 0 Then
 
 
@@ -244,10 +251,10 @@ Partial Public Class Create_Edit_Bay
 
                 bay_num = 0
 
-                Dim k2 As Short = 0
+                Dim k2 As Integer = 0
                 FileOpen(1, ThisDrawing.Path & "\SurfacePoints.xyz", OpenMode.Output)
 
-                For k = 0 To Create_Edit_Bay.Surface_Extents.ListCount - 1
+                For k = 0 To Create_Edit_Bay.Surfaces_Added_List.ListCount - 1
                     surf = Nothing
 
                     bays = g_oDocument.Surfaces
@@ -255,7 +262,7 @@ Partial Public Class Create_Edit_Bay
 
                     Dim tempxyz As Object = surf.Points
 
-                    Dim pt_num As Short = (UBound(surf.Points) + 1) / 3
+                    Dim pt_num As Integer = (UBound(surf.Points) + 1) / 3
                     bay_num = bay_num + (pt_num)
 
                     For k3 = 0 To pt_num - 1
@@ -350,7 +357,8 @@ Partial Public Class Create_Edit_Bay
                     End If
 
                     surf = bays(Create_Edit_Bay.Surface_Extents.Text)
-                    Dim Elevation = surf.FindElevationAtXY(pts1(0), pts1(1))
+                    Dim Elevation As Double = -999999
+                    Elevation = surf.FindElevationAtXY(pts1(0), pts1(1))
 
                     ' A point outside the picked polyline gets -999999, a negative value that
                     ' drops it below.
@@ -362,6 +370,7 @@ Partial Public Class Create_Edit_Bay
                         End If
                     End If
 
+                    Dim placeholder_elev As Boolean = False
                     delete = True
                     ' Any negative elevation, including that marker, leaves delete False, so the
                     ' point is not kept.
@@ -371,14 +380,15 @@ Partial Public Class Create_Edit_Bay
                     End If
 
 
-                    ' On this path the outside test is ignored. A negative result from the first
-                    ' surface becomes 10000, so any positive elevation in the list replaces it.
-                    If Create_Edit_Bay.OptionButton1.Value = True Then
+                    ' On this path a kept point is seeded from the first surface. A negative result
+                    ' there becomes 10000, so any positive elevation in the list replaces it.
+                    If Create_Edit_Bay.OptionButton1.Value = True And delete Then
                         delete = True
                         surf = bays(Create_Edit_Bay.Surfaces_Added_List.List(0))
                         Elevation = surf.FindElevationAtXY(pts1(0), pts1(1))
                         If Elevation < 0 Then
                             Elevation = 10000
+                            placeholder_elev = True
                         End If
                     End If
 
@@ -396,14 +406,15 @@ Partial Public Class Create_Edit_Bay
                             second_min = temp_surf.FindElevationAtXY(pts1(0), pts1(1))
                             If second_min > 0 And second_min < temp_elevation Then
                                 temp_elevation = second_min
+                                placeholder_elev = False
 
                             End If
 
 
                         Next
-                        ' This can only stay negative when the starting value was negative and no
-                        ' surface gave a positive one. Such points are not kept.
-                        If temp_elevation < 0 Then
+                        ' This stays negative, or at the placeholder, when the starting value was
+                        ' negative and no surface gave a positive one. Such points are not kept.
+                        If temp_elevation < 0 Or placeholder_elev Then
 
                         Else
 
