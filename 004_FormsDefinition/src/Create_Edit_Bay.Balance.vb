@@ -50,9 +50,8 @@ Partial Public Class Create_Edit_Bay
         Dim K As Integer
 
 
-        ' Model space is walked from index 2, so the first two entities are never checked or
-        ' deleted.
-        For K = 2 To ThisDrawing.ModelSpace.Count - 1
+        ' Model space is walked from the end, so a delete does not shift an unchecked entity.
+        For K = ThisDrawing.ModelSpace.Count - 1 To 0 Step -1
             Ent_Data = ThisDrawing.ModelSpace.Item(K)
             Mtext_Line = (Ent_Data.ObjectName)
             If Mtext_Line = "AcDbMText" Then
@@ -67,7 +66,9 @@ Partial Public Class Create_Edit_Bay
                     ' Labels are found by the second XData item, which is the surface name written
                     ' below. Only labels for this design surface are removed before new ones are
                     ' added.
-                    If Data_Value(1) = aDesign_Surface Then
+                    Dim Is_Label As Boolean = False
+                    Is_Label = (Data_Value(1) = aDesign_Surface)
+                    If Is_Label Then
                         Mtext_Object.Delete()
                     End If
                 End If
@@ -459,9 +460,8 @@ Do_Grade1:
 
         Final_Answer = FormatNumber(Final_Answer, 4)
 
-        ' A best grade that rounds to exactly 0 is also returned as 987654, the same as no fit
-        ' found.
-        If Final_Answer = "0" Then Final_Answer = "987654"
+        ' 987654 is returned when no grade fell within tolerance.
+        If Final_Incr = 10000000 Then Final_Answer = "987654"
 
 
         Balance_Earthworks_Grade = Final_Answer
