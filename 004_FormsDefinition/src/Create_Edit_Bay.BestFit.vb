@@ -132,16 +132,6 @@ Partial Public Class Create_Edit_Bay
                 frm_VolTri.fixTriangles(0.0)
                 Call frm_VolTri.Calculate_Volumes(aTotal_FILL_Balance, aTotal_CUT_Balance)
 
-                LVI = frm_BestFit_Report.BF_Report.Items.Add(k2)
-                LVI.SubItems.Add(FormatNumber(aTotal_CUT_Balance, CInt(Global_Settings.Decimal_Places)))
-                LVI.SubItems.Add(FormatNumber(aTotal_FILL_Balance, CInt(Global_Settings.Decimal_Places)))
-                LVI.SubItems.Add(FormatNumber(Math.Abs(Balance_Percent - 100), CInt(Global_Settings.Decimal_Places)))
-                LVI.SubItems.Add(FormatNumber(aHP_Z + Best_Fit_Depth, CInt(Global_Settings.Decimal_Places)))
-                LVI.SubItems.Add(FormatNumber(Best_Grade_Acceptance, CInt(Global_Settings.Decimal_Places)))
-                LVI.SubItems.Add(FormatNumber((aTotal_FILL_Balance + aTotal_CUT_Balance), CInt(Global_Settings.Decimal_Places)))
-
-                If IsNumeric(frm_Grade_Feature_Line.Import_Export.Text) = False Then frm_Grade_Feature_Line.Import_Export.Text = 0
-
                 If Math.Abs(aTotal_CUT_Balance) < Math.Abs(aTotal_FILL_Balance) Then
                     ' This divides the smaller volume by the larger, so the result lies in 0 to
                     ' 100. For example, cut 80 and fill 100 give 80.
@@ -149,6 +139,16 @@ Partial Public Class Create_Edit_Bay
                 Else
                     Balance_Percent = (Math.Abs(aTotal_FILL_Balance) / Math.Abs(aTotal_CUT_Balance)) * 100
                 End If
+
+                LVI = frm_BestFit_Report.BF_Report.Items.Add(k2)
+                LVI.SubItems.Add(FormatNumber(aTotal_CUT_Balance, CInt(Global_Settings.Decimal_Places)))
+                LVI.SubItems.Add(FormatNumber(aTotal_FILL_Balance, CInt(Global_Settings.Decimal_Places)))
+                LVI.SubItems.Add(FormatNumber(Math.Abs(Balance_Percent - 100), CInt(Global_Settings.Decimal_Places)))
+                LVI.SubItems.Add(FormatNumber(aHP_Z + Objection_Ratio_B, CInt(Global_Settings.Decimal_Places)))
+                LVI.SubItems.Add(FormatNumber(frm_Grade_Feature_Line.a_Grade.Text, CInt(Global_Settings.Decimal_Places)))
+                LVI.SubItems.Add(FormatNumber((aTotal_FILL_Balance + aTotal_CUT_Balance), CInt(Global_Settings.Decimal_Places)))
+
+                If IsNumeric(frm_Grade_Feature_Line.Import_Export.Text) = False Then frm_Grade_Feature_Line.Import_Export.Text = 0
 
                 ' This is true only when the smaller volume is under 10% of the larger, that is,
                 ' far from balance.
