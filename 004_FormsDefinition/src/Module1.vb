@@ -486,15 +486,18 @@ Partial Module Module1
             '****************************************************************************************************************
             For Z = 0 To 122
                 WriteLine(1, LForm_Label_Styles(Z).Colour_1.xBlue, LForm_Label_Styles(Z).Colour_1.xGreen, LForm_Label_Styles(Z).Colour_1.xRed, LForm_Label_Styles(Z).Colour_2.xBlue, LForm_Label_Styles(Z).Colour_2.xGreen, LForm_Label_Styles(Z).Colour_2.xRed, LForm_Label_Styles(Z).Colour_Layer, LForm_Label_Styles(Z).Entry_NO, LForm_Label_Styles(Z).LS_Layer, LForm_Label_Styles(Z).LS_Name, LForm_Label_Styles(Z).Text_Height, LForm_Label_Styles(Z).Text_Style)
+                If LForm_Label_Styles(Z).Label_Entries Is Nothing Then LForm_Label_Styles(Z).Initialize()
                 For ZZ = 0 To 20
-                    ' This needs Initialize to have run for every style from 0 to 122. Otherwise
-                    ' Label_Entries is Nothing and the Try ends the save.
+                    ' A style whose entries were never initialised is given empty entries above,
+                    ' so every style writes its 21 entry lines.
                     WriteLine(1, LForm_Label_Styles(Z).Label_Entries(ZZ).Condition, LForm_Label_Styles(Z).Label_Entries(ZZ).DP, LForm_Label_Styles(Z).Label_Entries(ZZ).Factor, LForm_Label_Styles(Z).Label_Entries(ZZ).v_Prefix, LForm_Label_Styles(Z).Label_Entries(ZZ).v_Suffix, LForm_Label_Styles(Z).Label_Entries(ZZ).v_Variable, LForm_Label_Styles(Z).Label_Entries(ZZ).Display_Label, LForm_Label_Styles(Z).Label_Entries(ZZ).cR, LForm_Label_Styles(Z).Label_Entries(ZZ).cG, LForm_Label_Styles(Z).Label_Entries(ZZ).cB, LForm_Label_Styles(Z).Label_Entries(ZZ).aLayer)
                 Next
             Next
             '****************************************************************************************************************
             FileClose(1)
         Catch ex As Exception
+            FileClose(1)
+            MsgBox(ex.Message)
         End Try
     End Function
 
@@ -546,7 +549,7 @@ Partial Module Module1
             '****************************************************************************************************************
             FileClose(1)
         Catch ex As Exception
-
+            FileClose(1)
         End Try
     End Function
     ''' <summary>
@@ -603,6 +606,7 @@ Partial Module Module1
             FileClose(1)
         Catch ex As Exception
             ' Unlike the label style loader, a read failure here shows its message.
+            FileClose(1)
             MsgBox(ex.Message)
         End Try
     End Function
@@ -719,8 +723,9 @@ Partial Module Module1
         Forms_Definition.frm_Settings.aGrade_List.Items.Clear()
         Forms_Definition.frm_Settings.Alternate_Grades_List.Items.Clear()
 
-        ' There is no Try. A missing or short file raises an error into the calling command's Try,
-        ' which ends the command without a message.
+        ' A missing or short file closes file number 1 and raises an error into the calling
+        ' command's Try, which ends the command.
+        Try
         FileOpen(1, Settings_File, OpenMode.Input)
         '****************************************************************************************************************
         Input(1, Global_Settings.ESR)
@@ -803,6 +808,10 @@ Partial Module Module1
         Next
         aZZ = aAlternate_Grades(0).aGrades(0)
         FileClose(1)
+        Catch ex As Exception
+            FileClose(1)
+            Throw
+        End Try
         'Update the grade Form for the drawing based on the outputs
         Forms_Definition.frm_Settings.aGrade_List.Text = Forms_Definition.frm_Settings.aGrade_List.Text
         '*******************************************************************************************
@@ -903,7 +912,7 @@ Partial Module Module1
         End If
         '******************************
         aControl1 = False
-        For szz = 0 To Forms_Definition.frm_Settings.Cut_Block.Items.Count - 1
+        For szz = 0 To Forms_Definition.frm_Settings.Fill_Block.Items.Count - 1
             If Forms_Definition.frm_Settings.Fill_Block.Text = Forms_Definition.frm_Settings.Fill_Block.Items(szz) Then
                 aControl1 = True
             End If
@@ -953,7 +962,7 @@ Partial Module Module1
         '******************************
         aControl1 = False
         For szz = 0 To Forms_Definition.frm_Settings.Bay_Arrow_Layers.Items.Count - 1
-            If Forms_Definition.frm_Settings.Bay_Arrow_Layers.Text = Forms_Definition.frm_Settings.Table_Layers.Items(szz) Then
+            If Forms_Definition.frm_Settings.Bay_Arrow_Layers.Text = Forms_Definition.frm_Settings.Bay_Arrow_Layers.Items(szz) Then
                 aControl1 = True
             End If
         Next
@@ -1202,6 +1211,7 @@ Partial Module Module1
                     Application.ShowModelessDialog(Forms_Definition.frm_Bay_Selection)
                 End If
             Catch ex As Exception
+                MsgBox(ex.Message)
             End Try
 
         End Sub
@@ -1359,10 +1369,11 @@ Partial Module Module1
             Dim aPt As AcadPoint
             Dim aRL As Double
             Dim aString As String = InputBox("Enter existing prefix length:")
+            If Not IsNumeric(aString) Then Exit Sub
             Dim aString2 As Integer = CInt(aString)
             Dim z As Integer, aInsertion As Object
             '*********************************************************
-            For z = 2 To ThisDrawing.ModelSpace.Count - 1
+            For z = 0 To ThisDrawing.ModelSpace.Count - 1
                 aSub = ThisDrawing.ModelSpace.Item(z)
                 aLayerR = aSub.ObjectName
                 ' Only single-line text objects are handled. MText has a different object name and
