@@ -60,6 +60,7 @@ Public Class Batch_Report
         Dim oSet As Autodesk.AutoCAD.Interop.AcadSelectionSet
         Dim Dtype As String
         Dim _answer As String
+        Dim Surface_State As System.Windows.Forms.CheckState = frm_Grade_Feature_Line.Create_Surface.CheckState
 
         objAcCadApp = ThisDrawing.Application
         'create Rx-based Civil App last
@@ -81,8 +82,9 @@ Public Class Batch_Report
             If Batch_Output.Items.Item(i).Checked = True Then
                 oSet = Nothing
                 oSet = frm_Grade_Feature_Line.SetSelection("*FEATURE*")
+                frm_Grade_Feature_Line.oFeature = Nothing
 
-                For j = 2 To oSet.Count - 1
+                For j = 0 To oSet.Count - 1
 
                     oObject = oSet.Item(j)
 
@@ -91,7 +93,7 @@ Public Class Batch_Report
                     If Dtype = "AeccDbFeatureLine" Then
                         oFeature = oObject
                         ' The feature line whose name equals the bay name becomes the grade form's
-                        ' target. If none matches, the form keeps whatever feature it already had.
+                        ' target. If none matches, the row is skipped.
                         If oFeature.Name = Batch_Output.Items.Item(i).Text Then
                             frm_Grade_Feature_Line.oFeature = oFeature
                         End If
@@ -99,6 +101,10 @@ Public Class Batch_Report
 
 
                 Next j
+                If frm_Grade_Feature_Line.oFeature Is Nothing Then
+                    MsgBox("No feature line found for bay " & Batch_Output.Items.Item(i).Text & ".")
+                    Continue For
+                End If
 
                 frm_Grade_Feature_Line.Load_Bay(Batch_Output.Items.Item(i).Text)
 
@@ -133,7 +139,7 @@ Public Class Batch_Report
             End If
         Next i
 
-        frm_Grade_Feature_Line.Create_Surface.CheckState = 1
+        frm_Grade_Feature_Line.Create_Surface.CheckState = Surface_State
         Me.Text = "Batch Report"
 
     End Sub
@@ -148,7 +154,7 @@ Public Class Batch_Report
             SaveFileDialog1.Filter = "TXT Files (.txt)|"
             SaveFileDialog1.FilterIndex = 3
             SaveFileDialog1.DefaultExt = "TXT"
-            SaveFileDialog1.ShowDialog()
+            If SaveFileDialog1.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             file = SaveFileDialog1.FileName
             objstreamwriter = New IO.StreamWriter(file)
 
@@ -202,7 +208,7 @@ Public Class Batch_Report
     ''' Checks one row per run of equal bay names, picking the lowest subitem 12 value, e.g. costs
     ''' 5, 3, 3 for one bay leave the last 3 checked, since ties go to the later row. Rows of one
     ''' bay must be adjacent, or a later run is treated as a new bay. Rows tagged "Best Fit" or
-    ''' "Current" are never picked. Fewer than three rows makes Item(2) raise.
+    ''' "Current" are never picked.
     ''' </summary>
     Public Function Select_Best_Alt()
         Dim alpha As Boolean
@@ -210,21 +216,18 @@ Public Class Batch_Report
         Dim bestbay As String
         Dim next_cost As Double
         Dim last_bay As Short
-        bestbay = Batch_Output.Items.Item(2).Text
-        ' Text is converted to Double implicitly, so a non-numeric value raises here.
-        lowest = Batch_Output.Items.Item(2).SubItems(12).Text
-        Batch_Output.Items.Item(2).Checked = True
-        last_bay = 2
+        bestbay = ""
+        last_bay = -1
 
         Dim i As Short
 
-        For i = 4 To Batch_Output.Items.Count - 1 Step 1
+        For i = 0 To Batch_Output.Items.Count - 1 Step 1
 
             alpha = True
 
             If Batch_Output.Items.Item(i).SubItems(13).Text = "Best Fit" Or Batch_Output.Items.Item(i).SubItems(13).Text = "Current" Then alpha = False
 
-            If Batch_Output.Items.Item(i).Text = bestbay And alpha = True Then
+            If last_bay >= 0 And Batch_Output.Items.Item(i).Text = bestbay And alpha = True Then
 
                 next_cost = (Batch_Output.Items.Item(i).SubItems(12).Text)
 
@@ -436,7 +439,7 @@ Public Class Batch_Report
             SaveFileDialog1.Filter = "Lev Files (.lev)|"
             SaveFileDialog1.FilterIndex = 3
             SaveFileDialog1.DefaultExt = "LEV"
-            SaveFileDialog1.ShowDialog()
+            If SaveFileDialog1.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             file = SaveFileDialog1.FileName
             objstreamwriter = New IO.StreamWriter(file)
             ' The first line holds the highest index, not the count, which Button6_Click relies
@@ -491,7 +494,7 @@ Public Class Batch_Report
             OpenFileDialog1.Filter = "Lev Files (.lev)|"
             OpenFileDialog1.FilterIndex = 3
             OpenFileDialog1.DefaultExt = "LEV"
-            OpenFileDialog1.ShowDialog()
+            If OpenFileDialog1.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
             file = OpenFileDialog1.FileName
             objstreamreader = New IO.StreamReader(file)
             data = objstreamreader.ReadLine() 'get the first line of the file which holds the highest item index and store it in grade_count
@@ -525,8 +528,8 @@ Public Class Batch_Report
                 lvw.SubItems.Add(data)
                 data = objstreamreader.ReadLine()
                 lvw.SubItems.Add(data)
-                lvw.SubItems.Add(data)
                 data = objstreamreader.ReadLine()
+                lvw.SubItems.Add(data)
                 data = objstreamreader.ReadLine()
                 ' Row colour follows the Notes tag: Current is light blue, Best Fit light green,
                 ' Added light salmon. Any other tag keeps the default colour.
