@@ -95,10 +95,9 @@ Setting_G1:
         Colour_Database(1).xRed = xR.Text
         Colour_Database(1).xGreen = xG.Text
         Colour_Database(1).xBlue = xB.Text
-        ' Slot 1 is painted straight from the text boxes, with no On Error in this Sub. Text that
-        ' isn't a whole number from 0 to 255 fails here, after the slot has already been
-        ' overwritten.
-        g1.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(xR.Text, xG.Text, xB.Text))
+        ' Slot 1 is painted from the scroll bars, which hold the last box text that converted and
+        ' fitted 0 to 255.
+        g1.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(wR.Value, wG.Value, wB.Value))
 
 g1_Exit:
     End Sub
