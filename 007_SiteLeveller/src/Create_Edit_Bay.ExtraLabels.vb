@@ -96,8 +96,9 @@ Partial Public Class Create_Edit_Bay
                             lp2(1) = PLP(1)
 
                             ' n is raised before storing, so this loop fills rows 1 to n. pPoint
-                            ' has rows 0 to 1000, so n has to stay at or below 1000.
+                            ' is enlarged whenever n passes its last row.
                             n = n + 1
+                            If n > pPoint.GetUpperBound(0) Then pPoint = Grow_Points(pPoint)
 
                             t = PLP(0)
                             u = PLP(1)
@@ -120,12 +121,12 @@ Partial Public Class Create_Edit_Bay
                 ' one point can gain labels in two directions.
                 newXPos = Temp_Bay_Points_Balance(i).X + -5000 / Grad
                 lp1(0) = newXPos
-                lp1(1) = Temp_Bay_Points_Balance(i).Y + Calc_Settings.DGS_X * 2
+                lp1(1) = Temp_Bay_Points_Balance(i).Y - 5000
 
 
                 newXPos = Temp_Bay_Points_Balance(i).X - -5000 / Grad
                 lp2(0) = newXPos
-                lp2(1) = Temp_Bay_Points_Balance(i).Y - 10000
+                lp2(1) = Temp_Bay_Points_Balance(i).Y + 5000
 
                 Dim Lin2 As AcadLine = ThisDrawing.ModelSpace.AddLine(lp1, lp2) '(left to right)
                 Bnd_Int = Lin2.IntersectWith(frm_Grade_Feature_Line.Bay_Boundary, AcExtendOption.acExtendNone)
@@ -150,6 +151,7 @@ Partial Public Class Create_Edit_Bay
                             lp2(1) = PLP(1)
 
                             n = n + 1
+                            If n > pPoint.GetUpperBound(0) Then pPoint = Grow_Points(pPoint)
 
                             t = PLP(0)
                             u = PLP(1)
@@ -172,7 +174,7 @@ Partial Public Class Create_Edit_Bay
 
         ' Calculate_Extra_Label overwrites Temp_Bay_Points_Balance(i), the source points used
         ' above, so every position is collected before any is calculated.
-        For i = 0 To n Step 1
+        For i = 1 To n Step 1
             Calculate_Extra_Label(i, pPoint(i, 0), pPoint(i, 1))
         Next i
 
@@ -253,5 +255,11 @@ Partial Public Class Create_Edit_Bay
         End Try
 
     End Sub
+
+    Private Function Grow_Points(ByVal src As Double(,)) As Double(,)
+        Dim dst As Double(,) = New Double(src.GetUpperBound(0) * 2 + 1, 1) {}
+        Array.Copy(src, dst, src.Length)
+        Return dst
+    End Function
 
 End Class
