@@ -86,7 +86,7 @@ Partial Public Class Create_Edit_Bay
         'Generate a new selection set without entering the dialog
         aSelSet = frm_Grade_Feature_Line.SetSelection("MTEXT")
 
-        ' Any exception after this point ends the function without a message, and labels already
+        ' Any exception after this point ends the function with a message, and labels already
         ' added stay in the drawing.
         Try
 
@@ -114,7 +114,9 @@ Partial Public Class Create_Edit_Bay
                         Else
                             Dim g As Integer
                             aSel_Count = aSelSet.Count
-                            For g = 1 To aSel_Count
+                            For g = 0 To aSel_Count - 1
+                                ' A For bound is read once: the set shrinks by each text deleted below.
+                                If g > aSel_Count - 1 Then Exit For
                                 Try
                                     aString = aSelSet.Item(g).ObjectName
                                 Catch ex As Exception
@@ -188,6 +190,7 @@ Partial Public Class Create_Edit_Bay
                     ' read.
                     aTMin = -1
                     aTMax = -1
+                    Get_Bay_Trigger_Values = False
                     If LForm_Label_Styles(LSI).Label_Entries(iI).v_Variable = "" Then
                         Continue For
                     End If
@@ -504,10 +507,8 @@ Partial Public Class Create_Edit_Bay
                             Generate_Labels_Now = False
                         End If
                     End If
-                    ' Once any cut or fill entry has been read, this flag stays set for every
-                    ' later entry and every later point in this call, so elevations and volumes
-                    ' after it are also shown without sign. For example, a cut of -0.35 prints as
-                    ' 0.35.
+                    ' A cut or fill entry sets this flag, so its value is shown without sign. For
+                    ' example, a cut of -0.35 prints as 0.35.
                     If Get_Bay_Trigger_Values Then
                         aVar = Abs(aVar)
                     End If
@@ -639,7 +640,8 @@ Partial Public Class Create_Edit_Bay
                 ' same index is read again.
                 aSel_Last = aSelSet.Count - 1
                 For h = 0 To aSel_Last
-                    d = ThisDrawing.ModelSpace.Item(h)
+                    If h > aSel_Last Then Exit For
+                    d = aSelSet.Item(h)
                     aString = d.ObjectName
 
                     If aString = "AcDbMText" Then
@@ -681,7 +683,7 @@ Partial Public Class Create_Edit_Bay
             End If
 
         Catch ex As Exception
-
+            MsgBox("Labels could not be completed: " & ex.Message)
         End Try
 
     End Function
