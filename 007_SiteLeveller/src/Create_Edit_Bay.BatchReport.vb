@@ -9,7 +9,7 @@ Partial Public Class Create_Edit_Bay
     ''' <summary>
     ''' Builds the batch report: for each bay in BR_List it adds a current-design row, an optional
     ''' best-fit row when IncludeBF is checked, and one row per alternate grade, then restores the
-    ''' bay. Any exception ends the run with no message, but the report is still shown.
+    ''' bay. Any exception ends the run with a message, and the report so far is still shown.
     ''' </summary>
     Public Function Run_Batch_Report()
         Dim Vol As String
@@ -17,6 +17,7 @@ Partial Public Class Create_Edit_Bay
         Dim Antes As String
         Dim Oveja As Double
         Dim VolumeArc As Double
+        Dim Grade_Original As Double
         Dim Grade_Incline As Double
         Dim Elevation_Down As Double
         Dim New_item As ListViewItem
@@ -69,8 +70,9 @@ Partial Public Class Create_Edit_Bay
 
                 'Search for feature
                 Feature = frm_Grade_Feature_Line.SetSelection("*FEATURE*")
-                ' oFeature takes the last feature line whose name matches. If none matches, it
-                ' keeps whatever it held before.
+                ' oFeature takes the last feature line whose name matches. If none matches, the
+                ' bay is skipped.
+                frm_Grade_Feature_Line.oFeature = Nothing
                 For k = 0 To Feature.Count - 1
                     oEntity = Feature.Item(k)
                     Antes = oEntity.ObjectName
@@ -81,12 +83,17 @@ Partial Public Class Create_Edit_Bay
                         End If
                     End If
                 Next
+                If frm_Grade_Feature_Line.oFeature Is Nothing Then
+                    MsgBox("No feature line found for bay " & frm_Outputs.BR_List.Items(j).Text & ".")
+                    Continue For
+                End If
 
                 frm_Grade_Feature_Line.Load_Bay(frm_Outputs.BR_List.Items.Item(j).Text)
 
                 ' Grade and hinge elevation are kept here so they can be written back once the
                 ' alternates have changed them.
                 VolumeArc = frm_Grade_Feature_Line.a_Grade.Text
+                Grade_Original = VolumeArc
                 Elevation_Down = frm_Grade_Feature_Line.Hinge_Point_Z.Text
 
                 frm_Grade_Feature_Line.Save_Grade_Form_BU()
@@ -259,7 +266,7 @@ Partial Public Class Create_Edit_Bay
                 ' Puts back the grade and hinge kept before the alternates, then reloads the
                 ' backup saved for this bay.
                 Try
-                    frm_Grade_Feature_Line.a_Grade.Text = VolumeArc
+                    frm_Grade_Feature_Line.a_Grade.Text = Grade_Original
                     frm_Grade_Feature_Line.Hinge_Point_Z.Text = Elevation_Down
                     frm_Grade_Feature_Line.Load_Grade_Form_BU(frm_Outputs.BR_List.Items(j).Text)
                     frm_Grade_Feature_Line.Create_Surface.CheckState = CheckState.Checked
@@ -268,6 +275,7 @@ Partial Public Class Create_Edit_Bay
             Next
 
         Catch ex As Exception
+            MsgBox("Batch report stopped at bay " & (j + 1) & ", the report is incomplete: " & ex.Message)
         End Try
         ' Runs even after an exception, so the report shows every row added up to that point.
         frm_Outputs.Text = "Outputs"
