@@ -39,7 +39,7 @@ Partial Public Class Create_Edit_Bay
         Dim Topsoil_Option As Boolean
         Dim j As Short
         Dim zmax, zmin As Double
-        Dim Total_Points As Short
+        Dim Total_Points As Integer
         Dim Shape_Measurement_String As String
 
         Dim Max_X_Value1, Min_X_Value1, Max_Y_Value1, min_Y_value1 As Double
@@ -58,7 +58,7 @@ Partial Public Class Create_Edit_Bay
         Dim Column_Count, Row_Count As Short
         Dim Grid_YN As Boolean
         Dim Answer_YesNo As String
-        Dim Grid_Index As Short
+        Dim Grid_Index As Integer
         Dim Percent_Complete As Short
 
         Dim Temp_Cut_Trigger As Boolean, Temp_Fill_Trigger As Boolean
@@ -130,7 +130,7 @@ Partial Public Class Create_Edit_Bay
                 Points_X_Y(j + 1) = New_Point_Temp(1)
                 j = j + 2
 
-                If i = 1 Then
+                If i = 0 Then
                     Max_X_Value1 = New_Point_Temp(0)
                     Min_X_Value1 = New_Point_Temp(0)
                     Max_Y_Value1 = New_Point_Temp(1)
@@ -293,6 +293,9 @@ Partial Public Class Create_Edit_Bay
 
                     Current_Point = Grid_Point
 
+                    If Bay_Elevation > zmax Then zmax = Bay_Elevation
+                    If Bay_Elevation < zmin Then zmin = Bay_Elevation
+
                     Temp_Bay_Surface = ASurfaces.Item(bay_surface)
                     Base_Surface_Bay = ASurfaces.Item(Base_Surface)
 
@@ -311,9 +314,15 @@ Partial Public Class Create_Edit_Bay
                     Calculated_Point.Topsoil_Reinst_Volume = 0.0#
                     Calculated_Point.Total_CUT_Volume = 0.0#
                     Calculated_Point.Total_FILL_Volume = 0.0#
+                    Calculated_Point.Natural_Cut_Volume = 0.0#
+                    Calculated_Point.Straight_Cut_Volume = 0.0#
 
                     Calculated_Point.Design_Elevation = Bay_Elevation
-                    Calculated_Point.Natural_Elevation = Base_Surface_Bay.FindElevationAtXY(Current_Point.X, Current_Point.Y)
+                    Try
+                        Calculated_Point.Natural_Elevation = Base_Surface_Bay.FindElevationAtXY(Current_Point.X, Current_Point.Y)
+                    Catch ex As Exception
+                        Calculated_Point.Natural_Elevation = -1
+                    End Try
 
                     ' A negative natural elevation skips all volume work, but the point is still
                     ' stored below, with the volumes cleared just above.
@@ -456,8 +465,8 @@ Partial Public Class Create_Edit_Bay
                             Calculated_Point.Fill_Trigger = False
                         End If
 
-                        ' Topsoil_Cut_Volume is assigned three times in this block, and only the
-                        ' assignment at the Cut_Point_YN test below is kept.
+                        ' Topsoil_Cut_Volume is assigned three times in this block. A later test
+                        ' clears it only when no earlier one set it.
                         If Topsoil_Option Then
 
                             If Temp_Cut_Trigger Then
@@ -468,7 +477,7 @@ Partial Public Class Create_Edit_Bay
 
                             If Temp_Fill_Trigger Then
                                 Calculated_Point.Topsoil_Cut_Volume = X_Spacing * Y_Spacing * ETD * Calc_Settings.CFT
-                            Else
+                            ElseIf Not Temp_Cut_Trigger Then
                                 Calculated_Point.Topsoil_Cut_Volume = 0.0#
                             End If
 
@@ -480,14 +489,14 @@ Partial Public Class Create_Edit_Bay
 
                             If Cut_Point_YN And Not Temp_Cut_Trigger Then
                                 Calculated_Point.Topsoil_Cut_Volume = Math.Abs(Calculated_Point.Design_Elevation - Calculated_Point.Natural_Elevation) * (X_Spacing * Y_Spacing) * Calc_Settings.CFT
-                            Else
+                            ElseIf Not Temp_Cut_Trigger And Not Temp_Fill_Trigger Then
                                 Calculated_Point.Topsoil_Cut_Volume = 0.0#
                             End If
 
-                            ' This replaces any Standard_Fill_Volume set at the DD test above.
+                            ' This keeps any Standard_Fill_Volume set at the DD test above.
                             If Not Cut_Point_YN And Not Temp_Fill_Trigger Then
                                 Calculated_Point.Standard_Fill_Volume = Math.Abs(Calculated_Point.Design_Elevation - Calculated_Point.Natural_Elevation) * (X_Spacing * Y_Spacing) * Calc_Settings.CFF
-                            Else
+                            ElseIf Not Temp_Fill_Trigger Then
                                 Calculated_Point.Standard_Fill_Volume = 0.0#
                             End If
 
@@ -546,9 +555,8 @@ Partial Public Class Create_Edit_Bay
 
         If Global_Settings.CF_Centroid Then
 
-            ' Walks backwards because deleting an item shifts the indices after it. Items 0 and 1
-            ' are never checked.
-            For Item_Index = ThisDrawing.ModelSpace.Count - 1 To 2 Step -1
+            ' Walks backwards because deleting an item shifts the indices after it.
+            For Item_Index = ThisDrawing.ModelSpace.Count - 1 To 0 Step -1
 
                 Current_Item_Object = ThisDrawing.ModelSpace.Item(Item_Index)
                 Type_or_Object = Current_Item_Object.ObjectName
