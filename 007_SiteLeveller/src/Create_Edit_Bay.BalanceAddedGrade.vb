@@ -46,7 +46,8 @@ Partial Public Class Create_Edit_Bay
         Total_RT_Balance = "0"
 
 
-        FileOpen(1, "C:\Data_Check22.txt", OpenMode.Output)
+        FileOpen(1, System.IO.Path.Combine(System.IO.Path.GetTempPath(), "Data_Check22.txt"), OpenMode.Output)
+        Try
         Dim z As Short
 
         ' Temp_Bay_Points_Balance must hold at least Bays(2).Total_Points entries. With zero
@@ -107,7 +108,9 @@ Partial Public Class Create_Edit_Bay
 
 
         Next
+        Finally
         FileClose(1)
+        End Try
 
 
     End Function
@@ -157,8 +160,7 @@ Partial Public Class Create_Edit_Bay
 
         FIRST_NUMBER = Volume_For_Balance_Added_Grade(Design_Surface.Text, Design_Surface.Text, "A", 0, 1)
 
-        ' Baseline at zero offset. A trial offset must beat this before it is kept.
-        Spot2 = Abs(aTotal_FILL_Balance + aTotal_CUT_Balance)
+        ' The zero offset is not a bar to beat, since its ratio is never tested.
 
 
         Spot = 0
@@ -185,6 +187,7 @@ Partial Public Class Create_Edit_Bay
                 End If
                 ' Accepts trials where the smaller total is more than 90 % of the larger. Example:
                 ' cut 95, fill 100 gives 95.
+                USE_THIS = False
                 If Abs(The_Ratio - 100) < 10 Then
                     USE_THIS = True
                 End If
@@ -205,7 +208,7 @@ Partial Public Class Create_Edit_Bay
         Next
         Found_Value = Spot
 
-        FileOpen(1, "C:\Data_Check.txt", OpenMode.Append)
+        FileOpen(1, System.IO.Path.Combine(System.IO.Path.GetTempPath(), "Data_Check.txt"), OpenMode.Append)
         WriteLine(1, vbCrLf)
         WriteLine(1, "BAY NAME: " & Design_Surface.Text & vbCrLf)
         WriteLine(1, "GRADE: " & frm_Grade_Feature_Line.a_Grade.Text & vbCrLf)
@@ -403,7 +406,7 @@ Partial Public Class Create_Edit_Bay
 
         ' A feature line named aBayName must have been found above. Otherwise aFeatureLine and
         ' aFLPoints are Nothing here.
-        For II0 As Double = 0 To aFeatureLine.PointsCount - 1
+        For II0 As Double = 0 To aFeatureLine.PointsCount - 2
 
             ' Points are read as flat x, y, z triples, so point n starts at index n * 3.
             gX = aFLPoints((II0 * 3))
