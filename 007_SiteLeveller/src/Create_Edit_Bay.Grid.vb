@@ -202,9 +202,9 @@ Partial Public Class Create_Edit_Bay
                 'This section deletes all the Grid lines
                 If Module1.Global_Settings.Display_Grid = True Then
                     ' Walk model space backwards so deleting a line does not shift the indexes
-                    ' still to be visited. The loop stops at index 2, so the first two entries are
-                    ' never examined.
-                    For count = ThisDrawing.ModelSpace.Count - 1 To 2 Step -1
+                    ' still to be visited. The loop runs down to index 0, so every entry is
+                    ' examined.
+                    For count = ThisDrawing.ModelSpace.Count - 1 To 0 Step -1
                         imgObj = ThisDrawing.ModelSpace.Item(count)
                         OBJECTNAME = CStr(imgObj.ObjectName)
 
@@ -254,7 +254,7 @@ Partial Public Class Create_Edit_Bay
                         v = v + 2
 
 
-                        If i = 1 Then
+                        If i = 0 Then
                             Line_Start = BDY_Vertex(0)
                             End_Fl1X = BDY_Vertex(0)
                             Line_End = BDY_Vertex(1)
@@ -350,7 +350,7 @@ Partial Public Class Create_Edit_Bay
                         ReDim Point_array((tempPoints.Count + 10))
 
                     Else
-                        km = CInt(Point_w)
+                        km = CInt(Point_w) - 1
                     End If
 
 
@@ -453,8 +453,8 @@ Partial Public Class Create_Edit_Bay
                             End If
 
                             ' Until the first point is stored, the point passed to Calculate_Point
-                            ' is offset by 0.1 in X and Y. The surface lookup below still uses the
-                            ' unshifted coordinates.
+                            ' is offset by 0.1 in X and Y. The surface lookup below uses the
+                            ' shifted point too.
                             If Merge_Point_Count = 0 Then
                                 New_POINT.X = PointArrayToAdd(0) + 0.1
                                 New_POINT.Y = PointArrayToAdd(1) + 0.1
@@ -464,7 +464,7 @@ Partial Public Class Create_Edit_Bay
 
                             Try
                                 ' A position off the surface throws, and -1 marks it as rejected.
-                                Natural_elev = tempSurface.FindElevationAtXY(PointArrayToAdd(0), PointArrayToAdd(1))
+                                Natural_elev = tempSurface.FindElevationAtXY(New_POINT.X, New_POINT.Y)
                             Catch ex As System.Exception
                                 Natural_elev = -1
                             End Try
@@ -474,7 +474,7 @@ Partial Public Class Create_Edit_Bay
                             ' points at or below zero elevation, are both skipped.
                             If Natural_elev > 0 Then
 
-                                Natural_elev = tempSurface.FindElevationAtXY(PointArrayToAdd(0), PointArrayToAdd(1))
+                                Natural_elev = tempSurface.FindElevationAtXY(New_POINT.X, New_POINT.Y)
 
                                 'calculate the point
                                 likvariable = Calculate_Point(New_POINT, bay_surface, Natural_Surface.Text, X_Spacing, Y_Spacing, Natural_elev, True, 0, 0)
@@ -514,10 +514,13 @@ Partial Public Class Create_Edit_Bay
 
                 ' The boundary polyline is temporary and is removed once the grid walk ends.
                 Polyline.Delete()
+                Polyline = Nothing
 
             Catch exc As System.Exception
-                ' An exception ends the walk before the polyline is deleted, and the message is
-                ' passed to Add_Event.
+                ' An exception ends the walk early. The temporary polyline is removed, and the
+                ' message is passed to Add_Event.
+                If Polyline IsNot Nothing Then Polyline.Delete()
+                Total_Output_Points = Merge_Point_Count - 1
                 frm_Grade_Feature_Line.Add_Event(exc.Message)
             End Try
         End If
