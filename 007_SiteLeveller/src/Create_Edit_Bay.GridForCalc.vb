@@ -35,7 +35,7 @@ Partial Public Class Create_Edit_Bay
             Dim thispline3D As Autodesk.AutoCAD.Interop.Common.Acad3DPolyline
             Dim Zed As Double
             Dim Polypoint As Object
-            Dim Repnt_Index As Int16
+            Dim Repnt_Index As Integer
 
             Dim bound As Double
             Dim tmp_pnt As New POINT
@@ -70,9 +70,9 @@ Partial Public Class Create_Edit_Bay
                 ThisRepnt(Cntr3 + 1) = boundary_vertices(1)
                 Cntr3 = Cntr3 + 2
 
-                ' From vertex 1 on, min_X and min_Y keep the largest values and max_X and max_Y
+                ' From vertex 0 on, min_X and min_Y keep the largest values and max_X and max_Y
                 ' the smallest. The differences taken below are therefore positive.
-                If cntr = 1 Then
+                If cntr = 0 Then
                     min_X = boundary_vertices(0)
                     max_X = boundary_vertices(0)
                     min_Y = boundary_vertices(1)
@@ -139,9 +139,10 @@ Partial Public Class Create_Edit_Bay
                 Opt = "D"
                 TriPntResult = True
             End If
-            Dim Cntr4 As Int16
+            Dim Cntr4 As Integer
             Cntr4 = 1
 
+            Try
             If TriPntResult = True Then
 
                 For cntr = 1 To Area
@@ -184,6 +185,8 @@ Partial Public Class Create_Edit_Bay
                     Pnts1(0) = tmp_pnt3.X
                     Pnts1(1) = tmp_pnt3.Y
                     Pnts1(2) = 0
+                    ThisPoint.X = Pnts1(0) + (ThisPoint.X - tmp_pnt.X)
+                    ThisPoint.Y = Pnts1(1) + (ThisPoint.Y - tmp_pnt.Y)
 
                     ' A lookup that throws, such as one outside the surface, becomes -1. The test
                     ' below then drops that point.
@@ -214,10 +217,12 @@ Partial Public Class Create_Edit_Bay
             ' This is the index of the last stored point. It is -1 when no point was stored.
             Total_Output_Points = Repnt_Index - 1
 
+            Finally
             ' The bounding box and the 2D boundary are only temporary and are removed before
             ' returning.
             thisBDYmninmax.Delete()
             thisPoly.Delete()
+            End Try
 
 
         End If
