@@ -27,10 +27,14 @@ Partial Public Class Create_Edit_Bay
         myDesign = oSurfaces.Item(Design_Surface)
         myNatural = oSurfaces.Item(Natural_Surface)
 
-        ' Only these fields are zeroed per call; Total_CUT_Volume, Total_FILL_Volume,
-        ' Natural_Cut_Volume, Straight_Cut_Volume and the Topsoil_in* fields keep the previous
-        ' point's value whenever their branch below is skipped.
+        ' These fields are zeroed per call, so a branch skipped below does not leave the
+        ' previous point's value in them.
         Calculated_Point.Design_Elevation = 0
+        Calculated_Point.Total_CUT_Volume = 0
+        Calculated_Point.Total_FILL_Volume = 0
+        Calculated_Point.Straight_Cut_Volume = 0
+        Calculated_Point.Topsoil_inCUT_Volume = 0
+        Calculated_Point.Topsoil_inFILL_Volume = 0
         Calculated_Point.Natural_Elevation = 0
         Calculated_Point.Standard_Cut_Volume = 0
         Calculated_Point.Standard_Fill_Volume = 0
@@ -53,6 +57,8 @@ Partial Public Class Create_Edit_Bay
         bResult = True
 
         Dim LilPoint As New POINT
+        LilPoint.X = pPoint.X
+        LilPoint.Y = pPoint.Y
 
         Process = bResult
         If Process Then
@@ -400,7 +406,7 @@ Partial Public Class Create_Edit_Bay
         Dim Subgrade_Elevation As Double
         Dim aSurface_Code As String
         Dim aDesign_Elevation As POINT
-        Dim This_Shot As Short
+        Dim This_Shot As Integer
         Dim bResult As Boolean
         Dim Offset_Elevation As Double
         Dim Elevation_Difference As Double
