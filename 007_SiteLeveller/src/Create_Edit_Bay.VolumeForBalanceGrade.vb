@@ -78,8 +78,8 @@ Partial Public Class Create_Edit_Bay
 
             If frm_Grade_Feature_Line.Text = "Slope           -1:" Then
                 ' The form caption decides whether a_Slope1 or a_Grade is used. A slope of 4 gives
-                ' 25.
-                Gradient_for_intercept = 1 / frm_Grade_Feature_Line.a_Slope1.Text * 100
+                ' 0.25.
+                Gradient_for_intercept = 1 / frm_Grade_Feature_Line.a_Slope1.Text
             Else
                 ' A percent grade of 2 gives 0.02.
                 Gradient_for_intercept = frm_Grade_Feature_Line.a_Grade.Text / 100
