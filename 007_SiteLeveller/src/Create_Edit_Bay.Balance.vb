@@ -39,7 +39,7 @@ Partial Public Class Create_Edit_Bay
         Natural_Surface = cSurfaces.Item(aNatural_Surface)
 
         'Check to see if there is already Cut Fill Labels and Erease if True
-        For i = 2 To ThisDrawing.ModelSpace.Count - 1
+        For i = ThisDrawing.ModelSpace.Count - 1 To 0 Step -1
             Temp_Point1 = ThisDrawing.ModelSpace.Item(i)
             Alignment = Temp_Point1.ObjectName
             If Alignment = "AcDbMText" Then
@@ -50,10 +50,12 @@ Partial Public Class Create_Edit_Bay
                 ' Errors from MText that has no XData are ignored by the On Error above. Only
                 ' labels whose second XData value equals the design surface name are deleted,
                 ' which matches the "Land Form" XData written for each new label below.
+                Dim Is_Label As Boolean = False
                 Polyline1.GetXData("", Label, Value)
                 If (IsNothing(Value)) Then
                 Else
-                    If (Value(1) = aDesign_Surface) Then
+                    Is_Label = (Value(1) = aDesign_Surface)
+                    If (Is_Label) Then
                         Polyline1.Delete()
                     End If
                 End If
@@ -368,6 +370,7 @@ Partial Public Class Create_Edit_Bay
 
         Dim q As String
         Dim Best_Fit_Total As Double
+        Dim Best_Fit_Found As Boolean = False
         Dim BestFit_Delta_Level As Double
         Dim Base_Progress_Bar As Double
 
@@ -468,6 +471,7 @@ Partial Public Class Create_Edit_Bay
 
             If aValue = True Then
                 If Math.Abs(aTotal_FILL_Balance + aTotal_CUT_Balance) < Best_Fit_Total Then
+                    Best_Fit_Found = True
                     Best_Fit_Total = Math.Abs(aTotal_FILL_Balance + aTotal_CUT_Balance)
                     ' This records the grade itself, not the offset from aGrade.
                     BestFit_Delta_Level = aGrade + Low_Delta_Water_Level
@@ -500,11 +504,10 @@ Partial Public Class Create_Edit_Bay
 
         Next pY
 
-        ' The result is rounded to four places. When nothing balanced, or the best grade rounds to
-        ' 0, 987654 is returned instead.
+        ' The result is rounded to four places. When nothing balanced, 987654 is returned instead.
         BestFit_Delta_Level = CDbl(FormatNumber(BestFit_Delta_Level, 4))
 
-        If BestFit_Delta_Level = "0" Then
+        If Best_Fit_Found = False Then
             BestFit_Delta_Level = "987654"
         End If
 
