@@ -79,10 +79,11 @@ Partial Public Class Create_Edit_Bay
         Dim Sum_Y_X_ELE As Double = 0.0
 
         Dim Sum_ELE As Double = 0.0
+        Dim Sum_Pts As Double = 0.0
         '****************************************************************
 
         Dim nLoop As Double
-        Dim ptNumber As Int16
+        Dim ptNumber As Integer
         Dim xIndex As Short
         Dim percent As Short
         Dim current As String
@@ -135,7 +136,7 @@ Partial Public Class Create_Edit_Bay
         Total_Cut = 0.0
         Total_Fill = 0.0
 
-        Dim numBayPts As Short = 0
+        Dim numBayPts As Integer = 0
 
         Forms_Definition.frm_Grade_Feature_Line.Load_Grade_Form(bay_surface)
 
@@ -156,6 +157,8 @@ Partial Public Class Create_Edit_Bay
                 Forms_Definition.frm_Grade_Feature_Line.plineObj = ThisDrawing.ModelSpace.AddPolyline(Border_Line.Coordinates)
                 Forms_Definition.frm_Grade_Feature_Line.plineObj.Layer = Module1.Global_Settings.BDY_Layer
             Catch ex As System.Exception
+                MsgBox(ex.Message)
+                Exit Function
             End Try
 
             ' The border is a 3D polyline, so its coordinates come in XYZ triples and only XY
@@ -169,7 +172,7 @@ Partial Public Class Create_Edit_Bay
                 box_points(Along_Centerline + 1) = Point_Store(1)
                 Along_Centerline += 2
 
-                If nLoop = 1 Then
+                If nLoop = 0 Then
                     Highest_X = Point_Store(0)
                     Lowest_X = Point_Store(0)
                     Highest_Y = Point_Store(1)
@@ -246,9 +249,9 @@ Partial Public Class Create_Edit_Bay
             Center_X = (Highest_X + Lowest_X) / 2
             Center_Y = (Highest_Y + Lowest_Y) / 2
 
-            ' Center is written to Bays(1), not Bays(bay_index).
-            Module1.Bays(1).Center_X = Center_X
-            Module1.Bays(1).Center_Y = Center_Y
+            ' Center is written to Bays(bay_index).
+            Module1.Bays(bay_index).Center_X = Center_X
+            Module1.Bays(bay_index).Center_Y = Center_Y
 
             maxPoints = xCount * yCount
             ReDim pContainer(CInt(maxPoints + 1))
@@ -352,6 +355,8 @@ Partial Public Class Create_Edit_Bay
                     Module1.Calculated_Point.Topsoil_Reinst_Volume = 0.0
                     Module1.Calculated_Point.Total_CUT_Volume = 0.0
                     Module1.Calculated_Point.Total_FILL_Volume = 0.0
+                    Module1.Calculated_Point.Natural_Cut_Volume = 0.0
+                    Module1.Calculated_Point.Straight_Cut_Volume = 0.0
 
                     Module1.Calculated_Point.Design_Elevation = Bay_Elevation
                     Module1.Calculated_Point.Natural_Elevation = parentSurface.FindElevationAtXY(Current_Point.X, Current_Point.Y)
@@ -468,6 +473,7 @@ Partial Public Class Create_Edit_Bay
                         Sum_X_X_ELE += Test_Point.X * Module1.Calculated_Point.Natural_Elevation
                         Sum_Y_X_ELE += Test_Point.Y * Module1.Calculated_Point.Natural_Elevation
                         Sum_ELE += Module1.Calculated_Point.Natural_Elevation
+                        Sum_Pts += 1
 
                         ' Cut and fill centroids are weighted by the unfactored volume between
                         ' design and subgrade. Example: 10 at X=0 and 30 at X=40 give 1200 / 40 =
@@ -575,6 +581,7 @@ Partial Public Class Create_Edit_Bay
             ' numBayPts counts stored points from index 0, so this holds the highest index used.
             ' Example: 50 points stored gives 49.
             Module1.Bays(bay_index).Total_Points = numBayPts - 1
+            nsTin = g_oSurfaces.Item(bay_surface)
             Module1.Bays(bay_index).Max_Elevation = CDbl(FormatNumber(nsTin.Statistics.MaxElevation, CInt(Module1.Global_Settings.Decimal_Places)))
             Module1.Bays(bay_index).Min_Elevation = CDbl(FormatNumber(nsTin.Statistics.MinElevation, CInt(Module1.Global_Settings.Decimal_Places)))
             Module1.Bays(bay_index).Natural_Surface = Forms_Definition.frm_Grade_Feature_Line.Natural_Surface.Text
@@ -596,8 +603,8 @@ Partial Public Class Create_Edit_Bay
                 sset = Nothing
                 sset = Forms_Definition.frm_Grade_Feature_Line.SetSelection("INSERT")
 
-                For nIndex = 0 To sset.Count - 1
-                    vnt = ThisDrawing.ModelSpace.Item(nIndex)
+                For nIndex = sset.Count - 1 To 0 Step -1
+                    vnt = sset.Item(nIndex)
                     objName = vnt.ObjectName
 
                     If objName = "AcDbBlockReference" Then
@@ -620,8 +627,8 @@ Partial Public Class Create_Edit_Bay
 
             If Sum_X = 0 Or Sum_X_SQ = 0 Then
             Else
-                CentroX = Sum_X_SQ / Sum_X
-                CentroY = Sum_Y_SQ / Sum_Y
+                CentroX = Sum_X / Sum_Pts
+                CentroY = Sum_Y / Sum_Pts
                 Grid_Centroid(0) = CentroX
                 Grid_Centroid(1) = CentroY
             End If
@@ -702,9 +709,9 @@ Partial Public Class Create_Edit_Bay
 
         Try
             ' Haulage distance is measured between the cut and fill centroids and stored on
-            ' Bays(1).
+            ' Bays(bay_index).
             Haulage_Distance = Distance(Cut_Centroid, Fill_Centroid)
-            Module1.Bays(1).Haulage_DIST = Haulage_Distance
+            Module1.Bays(bay_index).Haulage_DIST = Haulage_Distance
 
             If Volume_Center Then
                 ' If both totals are zero, this Double division yields NaN rather than an
