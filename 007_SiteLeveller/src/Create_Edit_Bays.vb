@@ -19,7 +19,7 @@ Partial Public Class Create_Edit_Bay
         Dim NewPoints()
         Dim sstmp()
         Dim First_Call As Boolean
-        Dim Lowest_Surf_IW As Object
+        Dim Lowest_Surf_IW As Object = Me
         Dim Current_Elev As Double
         Dim Compare_Elev As Double
         Dim Lowest_Elev As Double
@@ -32,9 +32,9 @@ Partial Public Class Create_Edit_Bay
         Dim X_Point As Double
         Dim Y_Point As Double
         Dim Z_Point As Double
-        Dim Num_Points As Short
-        Dim Point_Offset As Short
-        Dim Point_Index As Short
+        Dim Num_Points As Integer
+        Dim Point_Offset As Integer
+        Dim Point_Index As Integer
         Dim Surf_Index As Short
         Dim Progress As Short
         Dim Response As String
@@ -103,6 +103,7 @@ Partial Public Class Create_Edit_Bay
         ' The border is taken as the newest model space entity, assumed to be the one
         ' ExtractBorder just added; anything added in between would be used and deleted instead.
         Bay3d.Layer = Global_Settings.BDY_Layer
+        Dim Border_OK As Boolean = (Err.Number = 0)
         If Lowest_Surf_IW.O2.Value = True Then
             Lowest_Surf_IW.Hide()
             ThisDrawing.Utility.GetEntity(Poly, j_Pt, "Select Polyline")
@@ -110,9 +111,12 @@ Partial Public Class Create_Edit_Bay
         End If
 
         ' Any error since On Error Resume Next, such as a missing surface or a cancelled
-        ' selection, ends the function here, before any entity is deleted or file written.
+        ' selection, ends the function here, with the extracted border removed and the form shown
+        ' again, before any file is written.
         If Err.Number Then
             Err.Clear()
+            If Border_OK Then Bay3d.Delete()
+            If Lowest_Surf_IW.O2.Value = True Then Lowest_Surf_IW.Show()
             Exit Function
         End If
         'Initialize the arrays
@@ -126,7 +130,7 @@ Partial Public Class Create_Edit_Bay
             Bay_3d_Poly_Points(Pt_Counter) = Vertex(0)
             Bay_3d_Poly_Points(Pt_Counter + 1) = Vertex(1)
             Pt_Counter = Pt_Counter + 2
-            If Z = 1 Then
+            If Z = 0 Then
                 x = Vertex(0)
                 Low_Pt = Vertex(0)
                 y = Vertex(1)
@@ -167,8 +171,8 @@ Partial Public Class Create_Edit_Bay
                 Vertex = Bay2d(Z)
                 Bay_3d_Poly_Points(Pt_Counter) = Vertex(0)
                 Bay_3d_Poly_Points(Pt_Counter + 1) = Vertex(1)
-                Pt_Counter = Pt_Counter + 1
-                If Z = 1 Then
+                Pt_Counter = Pt_Counter + 2
+                If Z = 0 Then
                     x = Vertex(0)
                     Low_Pt = Vertex(0)
                     y = Vertex(1)
@@ -254,14 +258,14 @@ Partial Public Class Create_Edit_Bay
 
             Dim CurSurfpts1 As Object
 
-            For Z = 0 To CDbl(Lowest_Surf_IW.Surface_Extents.ListCount - 1)
+            For Z = 0 To CDbl(Lowest_Surf_IW.Surfaces_Added_List.ListCount - 1)
                 CurSurf = Nothing
                 TmpSurfs = g_oDocument.Surfaces
                 CurSurf = TmpSurfs.Item(Lowest_Surf_IW.Surfaces_Added_List.List(Z))
                 CurSurfpts1 = CurSurf.Points
                 ' Points is a flat x,y,z array, so the count is its length divided by 3.
-                ' Point_Offset is a Short advanced by 3 per point.
-                Num_Points = CShort((UBound(CurSurf.Points) + 1) / 3)
+                ' Point_Offset is an Integer advanced by 3 per point.
+                Num_Points = CInt((UBound(CurSurf.Points) + 1) / 3)
                 counter = counter + Num_Points
                 For Point_Index = 0 To Num_Points - 1
                     WriteLine(1, CurSurfpts1(Point_Offset), CurSurfpts1(Point_Offset + 1), CurSurfpts1(Point_Offset + 2))
@@ -335,6 +339,7 @@ Partial Public Class Create_Edit_Bay
                 ' The extents surface is reselected here because the OptionButton1 branch below
                 ' leaves CurSurf on the first added surface from the previous pass.
                 CurSurf = TmpSurfs.Item(Lowest_Surf_IW.Surface_Extents.Text)
+                Current_Elev = -999999
                 Current_Elev = CurSurf.FindElevationAtXY(Coord(0), Coord(1))
 
                 If Lowest_Surf_IW.O2.Value = True Then
@@ -353,13 +358,13 @@ Partial Public Class Create_Edit_Bay
 
                 If Current_Elev < 0 Then
                     ' Any negative elevation, including the -999999 mark for points outside the
-                    ' picked polyline, skips the point unless OptionButton1 is set.
+                    ' picked polyline, skips the point.
                     Found_Bay = False
                 Else
                 End If
                 'This will then compare this point to the lowest surface
-                If Lowest_Surf_IW.OptionButton1.Value = True Then
-                    ' OptionButton1 keeps every point and seeds the comparison from the first
+                If Lowest_Surf_IW.OptionButton1.Value = True And Found_Bay Then
+                    ' OptionButton1 seeds the comparison for a kept point from the first
                     ' added surface; a negative value there becomes 10000 so any positive
                     ' elevation in the loop replaces it.
                     Found_Bay = True
@@ -389,7 +394,7 @@ Partial Public Class Create_Edit_Bay
                         End If
                     Next
                     'Store the lowest elevation found at this coordinate
-                    If Lowest_Elev < 0 Then
+                    If Lowest_Elev < 0 Or (Lowest_Surf_IW.OptionButton1.Value = True And Lowest_Elev = 10000) Then
 
                     Else
                         Temp_Bay_Points(Bay_Counter).X = CSng(Coord(0))
