@@ -116,6 +116,8 @@ Public Class Create_Final_Surface
             End If
 
         Catch ex As System.Exception
+            MsgBox("Error trying to create surface: " & ex.Message)
+            Exit Sub
         End Try
 
         MsgBox("Final Surface created.")
@@ -234,7 +236,9 @@ Public Class Create_Final_Surface
                 Call Site_List.Items.Add(ASite.Name)
             Next ASite
             'set texte vaut site 1
-            Site_List.Text = ASites.Item(0).Name
+            If ASites.Count > 0 Then
+                Site_List.Text = ASites.Item(0).Name
+            End If
         End If
     End Function
 End Class
