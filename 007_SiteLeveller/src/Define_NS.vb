@@ -28,7 +28,12 @@ Public Class Define_NS
         objSurfaces = thisDocument.Surfaces
 
         ' The surface is looked up by the combo box text.
-        objSurface = objSurfaces.Item(Surface_List.Text)
+        Try
+            objSurface = objSurfaces.Item(Surface_List.Text)
+        Catch
+            MsgBox("Select a surface to define as the Natural Surface.", MsgBoxStyle.Information, "Site Leveller")
+            Exit Sub
+        End Try
         ' This replaces the whole description, so the surface drops out of the list the next time
         ' the form loads.
         objSurface.Description = "n-"
