@@ -186,9 +186,10 @@ Partial Public Class Delete_Bays
             Dim rootname As String = Mid(ThisDrawing.Name, 1, Len(ThisDrawing.Name) - 4)
             fnm = ThisDrawing.Path & "\" & rootname & "-SL"
             fnm = fnm & "\" & aname & ".dat"
-            ' Kill throws if the file is missing. That ends DeleteBay before the surface below is
-            ' deleted.
-            Kill(fnm)
+            ' A missing file is skipped, so the surface below is still deleted.
+            If System.IO.File.Exists(fnm) Then
+                Kill(fnm)
+            End If
         End If
 
         ' Delete surface.
@@ -232,7 +233,7 @@ Partial Public Class Delete_Bays
         If dTopElev = vbYes Then
             ' The loop stops at the first feature line whose display name matches the chosen bay.
             ' If none matches, nothing is deleted and the form stays open.
-            For objNum As Integer = 2 To ThisDrawing.ModelSpace.Count - 1
+            For objNum As Integer = 0 To ThisDrawing.ModelSpace.Count - 1
                 objItem = ThisDrawing.ModelSpace.Item(objNum)
                 If Not Deleted Then
                     objtype = objItem.ObjectName
@@ -290,7 +291,12 @@ Partial Public Class Delete_Bays
             ' at zero, so the first pass of five shows "Delete Bay 0 of 5".
             For i = 0 To ListBox1.Items.Count - 1
                 Me.Text = "Delete Bay " & i & " of " & ListBox1.Items.Count
-                DeleteBay(ListBox1.Items(i).ToString, True)
+                ' An error from one bay is reported, and the loop goes on with the remaining bays.
+                Try
+                    DeleteBay(ListBox1.Items(i).ToString, True)
+                Catch ex As Exception
+                    MsgBox(ex.Message)
+                End Try
             Next
         Else
             Exit Sub
@@ -396,14 +402,17 @@ Partial Public Class Delete_Bays
                 If Site.Name = Site_List.Text Then
                     For i = 0 To Site.FeatureLines.Count - 1
                         SurfaceName = Site.FeatureLines.Item(i).Name
-                        ' A feature line with no surface of the same name throws here. The outer
-                        ' Catch then stops the listing, leaving only the bays found so far.
-                        Surface = Surfaces(SurfaceName)
-                        MaterialName = Mid(Surface.Description, 1, 2)
-                        MaterialName = UCase(MaterialName)
-                        If MaterialName = "B-" Then
-                            ListBox1.Items.Add(Surface.Name)
-                        End If
+                        ' A feature line with no surface of the same name throws here. That line
+                        ' is skipped and the listing goes on with the rest.
+                        Try
+                            Surface = Surfaces(SurfaceName)
+                            MaterialName = Mid(Surface.Description, 1, 2)
+                            MaterialName = UCase(MaterialName)
+                            If MaterialName = "B-" Then
+                                ListBox1.Items.Add(Surface.Name)
+                            End If
+                        Catch ex As Exception
+                        End Try
                     Next
                 End If
             Next
