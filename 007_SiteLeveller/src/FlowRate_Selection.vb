@@ -167,9 +167,10 @@ Public Class FlowRate_Selection
                 WriteLine(1, Flow_Rate_List.Items(i).Text)
                 WriteLine(1, Flow_Rate_List.Items(i).SubItems(1).Text)
             Next
-            FileClose(1)
         Catch ex As Exception
             MsgBox("Error saving file." & vbCrLf & ex.Message, vbCritical)
+        Finally
+            FileClose(1)
         End Try
 
         Me.Close()
@@ -195,16 +196,19 @@ Public Class FlowRate_Selection
         End Try
 
 
-        FileOpen(1, Temp_Path & "\Flow_Rate.dat", OpenMode.Input)
-        Input(1, Index)
-        For i = 0 To Index - 1
-            Input(1, Bay_Name(i))
-            Input(1, Flow_Rate(i))
-            If Bay_Name(i) = aBay_Name Then
-                Get_Flow_Rate = Flow_Rate(i)
-            End If
-        Next
-        FileClose(1)
+        Try
+            FileOpen(1, Temp_Path & "\Flow_Rate.dat", OpenMode.Input)
+            Input(1, Index)
+            For i = 0 To Index - 1
+                Input(1, Bay_Name(i))
+                Input(1, Flow_Rate(i))
+                If Bay_Name(i) = aBay_Name Then
+                    Get_Flow_Rate = Flow_Rate(i)
+                End If
+            Next
+        Finally
+            FileClose(1)
+        End Try
 
 
     End Function
