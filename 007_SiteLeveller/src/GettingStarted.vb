@@ -73,7 +73,10 @@ Public Class GettingStarted
                 TextBox1.Text = TextBox1.Text & vbNewLine & "Bay Arrow Style named '" & Global_Settings.BA_Arrow & "' not found."
                 AddBlocks = True
             End If
-            x = False
+            x = Not FOUND
+            x2 = Not FOUND
+            x3 = Not FOUND
+            x4 = Not FOUND
             ' One pass over the block table records which of the style's four arrow blocks exist.
             For Each MyBlock In doc.blocks
                 If MyBlock.name = LForm_Bay_Arrow_Styles(SLC_BAY_Index).aBlock Then
