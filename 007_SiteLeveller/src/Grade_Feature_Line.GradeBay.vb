@@ -112,9 +112,8 @@ Partial Public Class Grade_Feature_Line
         Else
             oExist_Surface = oSurfaces.Item(Natural_Surface.Text)
             oExist_TINSurface = oSurfaces.Item(Natural_Surface.Text)
+            Mean_Grade.Text = oExist_TINSurface.Statistics.MeanGrade
         End If
-
-        Mean_Grade.Text = oExist_TINSurface.Statistics.MeanGrade
 
         Added_By_Landform = False
 
@@ -140,6 +139,11 @@ Partial Public Class Grade_Feature_Line
 
             End If
         Next
+
+        If Added_By_Landform = False Then
+            MsgBox("Feature line " & aFeature_Line_Name & " not found, exit.")
+            Exit Function
+        End If
 
         If Hinge_Point_Index = 0 Then
             FL_X = 0
@@ -217,8 +221,8 @@ fixed_elevation:
         Line1.Delete()
 
         ' These project a far point 5000 units in Y along the gradient, on the side away from the
-        ' arrow point. If GA_X equals the hinge X, no case matches and the intercepts stay zero.
-        If GAPt1_X < GAPt2_X And GAPt1_Y < GAPt2_Y Then
+        ' arrow point. If GA_X equals the hinge X, the side is chosen from Y alone.
+        If GAPt1_X <= GAPt2_X And GAPt1_Y < GAPt2_Y Then
             y_ppt_intercept = Feature_Line_Array(FL_X + 1) - (5000)
             x_ppt_intercept = Feature_Line_Array(FL_X) - (5000 / Feature_Line_Pt)
         End If
@@ -233,7 +237,7 @@ fixed_elevation:
             x_ppt_intercept = Feature_Line_Array(FL_X) + (5000 / Feature_Line_Pt)
         End If
 
-        If GAPt1_X < GAPt2_X And GAPt1_Y > GAPt2_Y Then
+        If GAPt1_X <= GAPt2_X And GAPt1_Y > GAPt2_Y Then
             y_ppt_intercept = Feature_Line_Array(FL_X + 1) + (5000)
             x_ppt_intercept = Feature_Line_Array(FL_X) + (5000 / Feature_Line_Pt)
         End If
@@ -401,7 +405,7 @@ Create_Hinge_Line:
                     Design_Surface1.Boundaries.Remove(0, Land.AeccDeleteDefinitionFromType.aeccDeleteFromSurface)
                 Else
                     For j = 0 To (Design_Surface1.Boundaries.Count - 1)
-                        Design_Surface1.Boundaries.Remove(q, Land.AeccDeleteDefinitionFromType.aeccDeleteFromDrawingAndSurface)
+                        Design_Surface1.Boundaries.Remove(0, Land.AeccDeleteDefinitionFromType.aeccDeleteFromDrawingAndSurface)
                     Next j
                 End If
             End If
