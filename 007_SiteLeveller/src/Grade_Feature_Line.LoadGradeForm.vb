@@ -145,6 +145,8 @@ Partial Public Class Grade_Feature_Line
         If PathExists(Save_Path2, True) = True Then
         Else
             Save_Grade_Form()
+            Feature_Line.Text = Feature_Line1
+            Save_Grade_Form()
         End If
         FileOpen(1, Save_Path1 + "\" + Feature_Line1 + ".dat", OpenMode.Input)
         Input(1, A0)
@@ -229,7 +231,7 @@ Partial Public Class Grade_Feature_Line
         Import_Export.Text = AG
         To_CUT.Text = AB
         To_FILL.Text = AC
-        Centre_X_Value = AE
+        aCenter_X.Text = AE
         aCenter_Y.Text = AF
         Defined_BDY.Text = U
         DF1X.Text = W
@@ -392,7 +394,7 @@ Partial Public Class Grade_Feature_Line
         To_CUT.Text = AB
         To_FILL.Text = AC
         Import_Export.Text = AG
-        Centre_X_Value = AE
+        aCenter_X.Text = AE
         aCenter_Y.Text = AF
         Defined_BDY.Text = U
         DF1X.Text = W
@@ -430,10 +432,10 @@ Partial Public Class Grade_Feature_Line
             NV_Text.ForeColor = ColorTranslator.FromOle(128)
         End If
         ' The restored values are written back to a per-line .dat file named from
-        ' Feature_Line.Text, which is set to Feature_Line1 only after this call.
+        ' Feature_Line.Text, which is set to Feature_Line1 before this call.
+        Feature_Line.Text = Feature_Line1
         Save_Grade_Form()
 
-        Feature_Line.Text = Feature_Line1
 
     End Function
     Public Function Height_Via_Grade(ByRef dist_extension As Double, ByRef Y_Intercept2 As Double, ByRef The_Gradient As Double, ByRef Perp_Gradient As Double, ByRef X As Double, ByRef Y As Double) As Double
@@ -464,7 +466,7 @@ Partial Public Class Grade_Feature_Line
         ' The mode is recognised by the exact caption of Change_GS, spaces included. Any other
         ' caption falls through to percent grade.
         If Change_GS.Text = "Slope           -1:" Then
-            Grade1 = 1 / a_Slope1.Text * 100
+            Grade1 = 1 / a_Slope1.Text
         Else
             ' Percent becomes a fraction here, so a grade of 2 becomes 0.02.
             Grade1 = a_Grade.Text / 100
@@ -507,7 +509,7 @@ Partial Public Class Grade_Feature_Line
         Centre_y = (The_Gradient * Centre_x) + Y_Intercept
         Radius = Sqrt((X - Centre_x) * (X - Centre_x) + (Y - Centre_y) * (Y - Centre_y))
         If Change_GS.Text = "Slope           -1:" Then
-            Grade1 = 1 / a_Slope1.Text * 100
+            Grade1 = 1 / a_Slope1.Text
         Else
             Grade1 = a_Grade.Text / 100
         End If
