@@ -28,6 +28,7 @@ Partial Public Class Grade_Feature_Line
         If g_oCivilApp Is Nothing Then
             MsgBox("Error creating AeccXUiLand.AeccApplication.10.3, exit.")
             oApp = False
+            Exit Function
         End If
         g_oDocument = g_oCivilApp.ActiveDocument
 
@@ -192,7 +193,8 @@ Partial Public Class Grade_Feature_Line
 
             aReturn = Save_Grade_Form()
         Catch ex As Exception
-
+            Me.Text = "Create/Edit Bay"
+            MsgBox(ex.Message)
         End Try
 
     End Function
@@ -234,6 +236,7 @@ Partial Public Class Grade_Feature_Line
         ' Fields are read in exactly the order Save_Current_Bay_Information writes them, 26 in
         ' all. Adding, removing or reordering a field on one side shifts every later value on the
         ' other. Only Bays(1) is filled.
+        Try
         FileOpen(1, aBay_Folder & "\" & Bay_Name & ".txt", OpenMode.Input)
         Input(1, sDesign_Surface)
         Input(1, sMax_Elevation)
@@ -262,6 +265,10 @@ Partial Public Class Grade_Feature_Line
         Input(1, sCenter_Y)
         Input(1, sNoLabels)
         FileClose(1)
+        Catch ex As Exception
+            FileClose(1)
+            Throw
+        End Try
 
         Bays(1).Design_Surface = sDesign_Surface
         Bays(1).Max_Elevation = sMax_Elevation
@@ -315,6 +322,7 @@ Partial Public Class Grade_Feature_Line
             ' File number 1 is closed on failure too, so the next FileOpen(1, ...) in either bay
             ' routine can reuse it.
             FileClose(1)
+            MsgBox(ex.Message)
         End Try
     End Function
 #End Region
@@ -365,7 +373,11 @@ Partial Public Class Grade_Feature_Line
                 ' new results.
                 Save_Current_Bay_Information()
             Catch ex As Exception
-
+                Try
+                    frm_Create_Edit_Bay.Delete_Volume_Surface(frm_Grade_Feature_Line.Feature_Line.Text & "_Volume")
+                Catch
+                End Try
+                MsgBox(ex.Message)
             End Try
         Else
             aAnswer = MsgBox("No Grade Angle has been set.", vbOKOnly, "Create/Edit Bay")
@@ -403,7 +415,7 @@ Partial Public Class Grade_Feature_Line
 
         If System.IO.File.Exists(Settings_Path & "\AlternateGrades.txt") = True Then
             aCheckFile = Settings_Path & "\AlternateGrades.txt"
-            Dim sr As New System.IO.StreamReader(aCheckFile)
+            Using sr As New System.IO.StreamReader(aCheckFile)
 
             Do
                 aString = sr.ReadLine()
@@ -416,6 +428,7 @@ Partial Public Class Grade_Feature_Line
                     End If
                 End If
             Loop Until aString Is Nothing
+            End Using
         Else
             aAltGrade = aGrade
         End If
