@@ -97,7 +97,12 @@ Partial Public Class Grade_Feature_Line
         ' interaction.
         Using userInteraction As EditorUserInteraction = ed.StartUserInteraction(Forms_Definition.frm_Grade_Feature_Line.Handle)
             Me.Hide()
-            selectPT = ThisDrawing.Utility.GetPoint(Type.Missing, "Pick Point Inside Bay: ")
+            Try
+                selectPT = ThisDrawing.Utility.GetPoint(Type.Missing, "Pick Point Inside Bay: ")
+            Catch ex As Exception
+                Me.Show()
+                Exit Sub
+            End Try
             For aX As Short = 0 To Change_Bay.Items.Count - 1
 
                 oTestSurface = oSurfs.Item(Change_Bay.Items.Item(aX))
@@ -162,6 +167,8 @@ Partial Public Class Grade_Feature_Line
 
             End Try
 
+        Else
+            Me.Show()
         End If
     End Sub
 
