@@ -105,7 +105,7 @@ Partial Public Class Grade_Feature_Line
             If Global_Settings.BL_Style = LForm_Label_Styles(Q).LS_Name Then t = Q
         Next
 
-        For Q = 0 To UBound(PG_Content) - 1
+        For Q = 0 To UBound(PG_Content)
 
             Dim TPT As Land.AeccPoint
 
@@ -169,6 +169,7 @@ Partial Public Class Grade_Feature_Line
                 For SLA = 0 To 20
                     Cut_Label_Start = -1
                     Cut_Label_End = -1
+                    Absolute_Value = False
                     ' An entry with an empty variable is skipped completely. It produces no text
                     ' and no displacement.
                     If LForm_Label_Styles(t).Label_Entries(SLA).v_Variable = "" Then
