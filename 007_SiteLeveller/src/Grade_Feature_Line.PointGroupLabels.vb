@@ -137,7 +137,7 @@ Partial Public Class Grade_Feature_Line
         ' or extra labels.
         If frm_Grade_Feature_Line.No_Labels.Checked = False Then
 
-            For j = 0 To UBound(nPoint_array, 1) - 1
+            For j = 0 To UBound(nPoint_array, 1)
                 ' The group's Points array holds point numbers, which are resolved to point
                 ' objects through the drawing's point collection.
                 Cnt = nPoint_array(j)
@@ -203,6 +203,7 @@ Partial Public Class Grade_Feature_Line
                     For b_var = 0 To 20
                         Bay_var1 = -1
                         Bay_var2 = -1
+                        BlYes = False
                         If LForm_Label_Styles(LSI).Label_Entries(b_var).v_Variable = "" Then GoTo Do_Next_Label
                         If LForm_Label_Styles(LSI).Label_Entries(b_var).v_Variable = "Cut (Design - Natural)" Then
                             bd = Temp_Bay_Points_Balance(Bay_num).Design_Elevation - Temp_Bay_Points_Balance(Bay_num).Natural_Elevation
