@@ -81,7 +81,8 @@ Partial Public Class Grade_Feature_Line
                 For Sel_Index = 0 To oSelection.Count - 1
                     Sel_Object = oSelection.Item(Sel_Index)
                     Object_Name = Sel_Object.ObjectName
-                    ' Any failure on one selected object is swallowed so the rest of the selection
+                    Counter = Module1.Total_Output_Points
+                    ' Any failure on one selected object skips only that object, so the rest of the selection
                     ' is still processed. If a failure happens after the Delete above, that point
                     ' ends up without a new label.
                     Try
@@ -143,6 +144,10 @@ Partial Public Class Grade_Feature_Line
                             End If
                         End If
                     Catch ex As Exception
+                        If Module1.Total_Output_Points <> Counter Then
+                            Module1.Total_Output_Points = Counter
+                            MsgBox("Label not updated: " & ex.Message)
+                        End If
                     End Try
                 Next
             End If
@@ -156,6 +161,9 @@ Partial Public Class Grade_Feature_Line
                 For Entry = 0 To 20
                     Value_Entry = -1
                     Following_Entry = -1
+                    Is_Difference = False
+                    Show_Label = False
+                    Label_Value = 0
                     If Module1.LForm_Label_Styles(LSI).Label_Entries(Entry).v_Variable = "" Then
                     Else
                         ' Cut and Fill both measure design minus natural, and only the sign
