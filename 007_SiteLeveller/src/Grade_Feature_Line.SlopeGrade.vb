@@ -53,7 +53,7 @@ Partial Public Class Grade_Feature_Line
         Dim i As Integer
         Try
             If a_Slope1.Focused Then
-                a1 = CDbl(a_Grade.Text)
+                a1 = CDbl(a_Slope1.Text)
 
 
                 ' Grade percent is 100 divided by the 1:n ratio; 1:40 gives 2.5.
@@ -76,14 +76,20 @@ Partial Public Class Grade_Feature_Line
 
             ' Switching to slope keeps four decimals, so grade 3 shows as 33.3333, unlike typing,
             ' which rounds.
-            a_Slope1.Text = CStr(1 / CDbl(a_Grade.Text) * 100)
-            a_Slope1.Text = FormatNumber(a_Slope1.Text, 4, TriState.False)
+            Dim gradeVal As Double
+            If Double.TryParse(a_Grade.Text, gradeVal) Then
+                a_Slope1.Text = CStr(1 / gradeVal * 100)
+                a_Slope1.Text = FormatNumber(a_Slope1.Text, 4, TriState.False)
+            End If
             Grade_Sign.Visible = False
             Change_GS.Text = "Slope           -1:"
         Else
             ' The grade is rebuilt from the slope box, so it carries that box's rounding.
-            a_Grade.Text = CStr(1 / CDbl(a_Slope1.Text) * 100)
-            a_Grade.Text = FormatNumber(a_Grade.Text, 4, TriState.False)
+            Dim slopeVal As Double
+            If Double.TryParse(a_Slope1.Text, slopeVal) Then
+                a_Grade.Text = CStr(1 / slopeVal * 100)
+                a_Grade.Text = FormatNumber(a_Grade.Text, 4, TriState.False)
+            End If
             Grade_Sign.Visible = True
             Change_GS.Text = "Grade            -"
         End If
