@@ -79,8 +79,8 @@ Partial Public Class Grade_Feature_Line
         Surfaces = g_oDocument.Surfaces
         NatualSurface = Surfaces.Item(Natural_Surface.Text)
 
-        ' Set here and reset at the end of the Try, so it stays True if anything throws before
-        ' that point.
+        ' Set here and reset at the end of the Try or in its Catch, so it stays True only if
+        ' anything throws before the Try.
         frm_Create_Edit_Bay.Volume_Center = True ' This forces code in the bay creation to use the Calculation center, not DS.
 
         Calc_Ele = frm_Grade_Feature_Line.BestGradeFromAlignment(oFeature, frm_Grade_Feature_Line.Feature_Line.Text, frm_Grade_Feature_Line.Hinge_Point_Ch.SelectedIndex, frm_Grade_Feature_Line.GA_X.Text, frm_Grade_Feature_Line.GA_Y.Text, oFeature.PointsCount + 1, frm_Grade_Feature_Line.a_Grade.Text, Hinge_Point_Z.Text, Design_Surface.Text)
@@ -144,11 +144,12 @@ Partial Public Class Grade_Feature_Line
                     Call frm_VolTri.Best_Fit_Elevation(frm_Grade_Feature_Line.Feature_Line.Text & "_Volume", bstfit, 1000, 0.001, Calc_Settings.CF_Ratio - Calc_Settings.CF_Buffer, Calc_Settings.CF_Ratio + Calc_Settings.CF_Buffer, 0, bstfit, Not_Right_Answer)
                 End If
 
-                ' If any Best_Fit_Elevation call throws, this delete is skipped, and the empty
-                ' Catch keeps bstfit at its last value (0 if nothing was set).
+                ' If any Best_Fit_Elevation call throws, this delete is skipped, and the Catch
+                ' deletes the surface and passes the error to the outer Catch.
                 frm_Create_Edit_Bay.Delete_Volume_Surface(frm_Grade_Feature_Line.Feature_Line.Text & "_Volume")
             Catch ex1 As Exception
-
+                frm_Create_Edit_Bay.Delete_Volume_Surface(frm_Grade_Feature_Line.Feature_Line.Text & "_Volume")
+                Throw
             End Try
             ' FormatNumber rounds to 4 decimals and returns text, which converts back into the
             ' Double.
@@ -177,7 +178,9 @@ Partial Public Class Grade_Feature_Line
             Me.Text = "Create/Edit Bay"
 
         Catch ex As Exception
-
+            frm_Create_Edit_Bay.Volume_Center = False
+            Me.Text = "Create/Edit Bay"
+            MsgBox(ex.Message)
         End Try
     End Sub
 
