@@ -89,15 +89,17 @@ Partial Public Class Grade_Feature_Line
     Private Sub Hinge_Point_Ch_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Hinge_Point_Ch.TextChanged
         Dim mInd As Short
         Dim cInd As Boolean = False
+        Dim hInd As Short = 0
         For mInd = 0 To Hinge_Point_Ch.Items.Count - 1
             If Hinge_Point_Ch.Text = Hinge_Point_Ch.Items(mInd) Then
                 cInd = True
+                hInd = mInd
             End If
         Next mInd
         ' Text that matches no listed chainage falls back to the start point.
         If cInd = False Then Hinge_Point_Ch.Text = "0.000"
-        ' After the loop mInd equals Items.Count, not the matched index.
-        jHP.Text = mInd
+        ' hInd holds the matched index, or 0 for the start point.
+        jHP.Text = hInd
     End Sub
 
     Private Sub L1_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles L1.CheckStateChanged
