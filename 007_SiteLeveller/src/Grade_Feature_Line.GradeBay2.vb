@@ -201,7 +201,8 @@ Partial Public Class Grade_Feature_Line
 
 
         Catch ex As Exception
-            ' VOID
+            MsgBox("Error grading feature line: " & ex.Message)
+            Exit Function
         End Try
 
         ' ************
@@ -398,14 +399,14 @@ Partial Public Class Grade_Feature_Line
             Try
 
                 ' Existing boundaries are removed so the new polyline becomes the only outer
-                ' boundary. Any failure here or in Add is swallowed.
+                ' boundary. Any failure here or in Add is reported to the user.
                 If Design_Surface.Boundaries.Count > 0 Then
 
                     If Design_Surface.Boundaries.Count = 1 Then
                         Design_Surface.Boundaries.Remove(0, AeccDeleteDefinitionFromType.aeccDeleteFromSurface)
                     Else
-                        For s = 0 To Design_Surface.Boundaries.Count - 1
-                            Design_Surface.Boundaries.Remove(i, AeccDeleteDefinitionFromType.aeccDeleteFromDrawingAndSurface) ' Remove outer border
+                        For s = Design_Surface.Boundaries.Count - 1 To 0 Step -1
+                            Design_Surface.Boundaries.Remove(s, AeccDeleteDefinitionFromType.aeccDeleteFromDrawingAndSurface) ' Remove outer border
 
                         Next
                     End If
@@ -414,7 +415,7 @@ Partial Public Class Grade_Feature_Line
 
                 boundary = Design_Surface.Boundaries.Add(en_des, "Outer", AeccBoundaryType.aeccBoundaryOuter, True, width) ' Add the new poly as the new outer poly
             Catch ex As Exception
-
+                MsgBox("Error updating surface boundary: " & ex.Message)
             End Try
 
             ' MAKE A BOUNDARY POLYLINE
