@@ -32,6 +32,7 @@ Partial Public Class Grade_Feature_Line
         If g_oCivilApp Is Nothing Then
             MsgBox("Error creating AeccXUiLand.AeccApplication.10.3, exit.")
             oToPoint = False
+            Exit Function
         End If
 
         'As is the way with the Object Model the Document Object is central to all the work we do with the Data.
@@ -192,7 +193,7 @@ Partial Public Class Grade_Feature_Line
 
         Catch ex As Exception
             MsgBox(ex.Message)
-
+            If oLine Is Nothing Then Exit Function
         End Try
 
 
