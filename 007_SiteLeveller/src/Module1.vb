@@ -514,8 +514,9 @@ Module Module1
     ''' <summary>
     ''' The file holds 123 styles (0 to 122). Each has one header record of 12 values, then 21 entry
     ''' records (0 to 20) of 11 values. The arrays hold more slots than this, and those extra slots
-    ''' are neither saved nor loaded. Label_Entries stays Nothing until Initialize runs, so each
-    ''' style must have been loaded before it can be saved. Any exception ends the write silently.
+    ''' are neither saved nor loaded. Label_Entries stays Nothing until Initialize runs, so a
+    ''' style never loaded is given empty entries before it is saved. An exception ends the write
+    ''' with its message.
     ''' </summary>
     Function Save_Label_Styles()
         Dim File_Name As String
@@ -529,6 +530,7 @@ Module Module1
                 WriteLine(1, LForm_Label_Styles(x).Colour_1.xBlue, LForm_Label_Styles(x).Colour_1.xGreen, LForm_Label_Styles(x).Colour_1.xRed, _
                           LForm_Label_Styles(x).Colour_2.xBlue, LForm_Label_Styles(x).Colour_2.xGreen, LForm_Label_Styles(x).Colour_2.xRed, LForm_Label_Styles(x).Colour_Layer, LForm_Label_Styles(x).Entry_NO, _
                           LForm_Label_Styles(x).LS_Layer, LForm_Label_Styles(x).LS_Name, LForm_Label_Styles(x).Text_Height, LForm_Label_Styles(x).Text_Style)
+                If LForm_Label_Styles(x).Label_Entries Is Nothing Then LForm_Label_Styles(x).Initialize()
                 For y = 0 To 20
                     WriteLine(1, LForm_Label_Styles(x).Label_Entries(y).Condition, LForm_Label_Styles(x).Label_Entries(y).DP, LForm_Label_Styles(x).Label_Entries(y).Factor, _
                               LForm_Label_Styles(x).Label_Entries(y).v_Prefix, LForm_Label_Styles(x).Label_Entries(y).v_Suffix, LForm_Label_Styles(x).Label_Entries(y).v_Variable, LForm_Label_Styles(x).Label_Entries(y).Display_Label, LForm_Label_Styles(x).Label_Entries(y).cR, LForm_Label_Styles(x).Label_Entries(y).cG, LForm_Label_Styles(x).Label_Entries(y).cB, LForm_Label_Styles(x).Label_Entries(y).aLayer)
@@ -536,6 +538,8 @@ Module Module1
             Next x
             FileClose(1)
         Catch ex As System.Exception
+            FileClose(1)
+            MsgBox(ex.Message)
         End Try
     End Function
 
@@ -580,7 +584,7 @@ Module Module1
             Next x
             FileClose(1)
         Catch ex As System.Exception
-
+            FileClose(1)
         End Try
     End Function
 #End Region
@@ -635,6 +639,7 @@ Module Module1
             Next x
             FileClose(1)
         Catch ex As System.Exception
+            FileClose(1)
             MsgBox(ex.Message)
         End Try
     End Function
@@ -754,6 +759,7 @@ Module Module1
         ' Reads follow the order Save_Global_Settings writes: 59 values on one record, then 46
         ' grade sets of one name and 19 grades each.
         FileOpen(1, File_Name, OpenMode.Input)
+        Try
         Input(1, Global_Settings.ESR)
         Input(1, Global_Settings.GSR)
         Input(1, Global_Settings.GS)
@@ -830,7 +836,9 @@ Module Module1
             Next y
         Next x
         aGrade = aAlternate_Grades(0).aGrades(0)
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
 
         Forms_Definition.frm_Settings.aGrade_List.Text = Forms_Definition.frm_Settings.aGrade_List.Text
         Forms_Definition.frm_Outputs.aGrade_List.Text = Forms_Definition.frm_Settings.aGrade_List.Text
@@ -907,7 +915,7 @@ Module Module1
             Global_Settings.Cut_Block = "Not Found"
         End If
         b = False
-        For x = 0 To Forms_Definition.frm_Settings.Cut_Block.Items.Count - 1
+        For x = 0 To Forms_Definition.frm_Settings.Fill_Block.Items.Count - 1
             If Forms_Definition.frm_Settings.Fill_Block.Text = Forms_Definition.frm_Settings.Fill_Block.Items(x) Then b = True
         Next x
         If Not b = True And Not Global_Settings.Fill_Block = "Not Found" Then
@@ -943,7 +951,7 @@ Module Module1
         End If
         b = False
         For x = 0 To Forms_Definition.frm_Settings.Bay_Arrow_Layers.Items.Count - 1
-            If Forms_Definition.frm_Settings.Bay_Arrow_Layers.Text = Forms_Definition.frm_Settings.Table_Layers.Items(x) Then b = True
+            If Forms_Definition.frm_Settings.Bay_Arrow_Layers.Text = Forms_Definition.frm_Settings.Bay_Arrow_Layers.Items(x) Then b = True
         Next x
         If Not b = True Then
             aBoolean = True
@@ -1142,7 +1150,7 @@ Module Module1
             ' Order matters. Set_Paths_Registry must run before the style and global files are
             ' read, because they are built from Settings_Path. Open_Global_Settings comes last
             ' among the loaders because it fills frm_Settings and then saves the global file. Any
-            ' exception stops the command and is swallowed.
+            ' exception stops the command and shows its message.
             Try
                 If CheckLic() = True Then
                     Call Open_Settings_File()
@@ -1168,6 +1176,7 @@ Module Module1
 
                 End If
             Catch ex As System.Exception
+                MsgBox(ex.Message)
             End Try
         End Sub
         <CommandMethod("BaySettings")> _
@@ -1294,9 +1303,10 @@ Module Module1
 
             Layer_Name = InputBox("Enter AutoCAD Layer:")
             aPrefix = InputBox("Enter existing prefix length:")
+            If Not IsNumeric(aPrefix) Then Exit Sub
             x_Suffix = aPrefix
-            ' Model space is indexed from 0. This loop begins at item 2.
-            For y = 2 To ThisDrawing.ModelSpace.Count - 1
+            ' Model space is indexed from 0. This loop begins at item 0.
+            For y = 0 To ThisDrawing.ModelSpace.Count - 1
                 aX = ThisDrawing.ModelSpace.Item(y)
                 aName = aX.ObjectName
                 If aName = "AcDbText" Then
