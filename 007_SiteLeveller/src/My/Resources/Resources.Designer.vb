@@ -20,7 +20,7 @@ Namespace My.Resources
         Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
             Get
                 If Object.ReferenceEquals(resourceMan, Nothing) Then
-                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("Resources", GetType(Resources).Assembly)
+                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager(GetType(Resources).Namespace.Substring(0, GetType(Resources).Namespace.Length - "My.Resources".Length) & "Resources", GetType(Resources).Assembly)
                     resourceMan = temp
                 End If
                 Return resourceMan
