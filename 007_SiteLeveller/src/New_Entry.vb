@@ -33,7 +33,7 @@ Public Class New_Entry
 
         ' If several feature lines share the bay name, the last one wins. If none matches,
         ' oFeature keeps whatever it held before.
-        For I = 2 To ThisDrawing.ModelSpace.Count - 1
+        For I = 0 To ThisDrawing.ModelSpace.Count - 1
             Temp1 = ThisDrawing.ModelSpace.Item(I)
             X = Temp1.ObjectName
             If X = "AeccDbFeatureLine" Then
@@ -186,8 +186,6 @@ Public Class New_Entry
 
             itmY.SubItems.Add("")
             itmY.SubItems.Add("")
-            'Mark This As Changed
-            frm_Batch_Report.Batch_Output.Items.Item(frm_Batch_Report.Batch_Output.Items.Count - 1).SubItems(12).Text = frm_Grade_Feature_Line.a_Grade.Text & "%"
             'Change Text
             frm_Batch_Report.Batch_Output.Items.Item(frm_Batch_Report.Batch_Output.Items.Count - 1).SubItems(13).Text = "Added"
 
@@ -276,7 +274,7 @@ Public Class New_Entry
             ' Only the box the user is typing in drives the other one. This stops the two
             ' TextChanged handlers from updating each other in a loop.
             If a_Slope1.Focused Then
-                ROUND1 = a_Grade.Text
+                ROUND1 = Val(a_Grade.Text)
                 ' 700 gives 0.142857…, which is shown as 0.1429. Blank or partial input fails to
                 ' convert and is ignored by the Catch.
                 ROUND1 = (1 / a_Slope1.Text) * 100
@@ -331,8 +329,12 @@ Public Class New_Entry
         ' block ends.
         Using docInteraction As Autodesk.AutoCAD.EditorInput.EditorUserInteraction = ed.StartUserInteraction(frm_NewEntry.Handle)
 
-            Vert1 = ThisDrawing.Utility.GetPoint(, "Select First Point: ")
-            Vert2 = ThisDrawing.Utility.GetPoint(Vert1, "Select Second Point: ")
+            Try
+                Vert1 = ThisDrawing.Utility.GetPoint(, "Select First Point: ")
+                Vert2 = ThisDrawing.Utility.GetPoint(Vert1, "Select Second Point: ")
+            Catch ex As Exception
+                Exit Sub
+            End Try
 
             ' A temporary line is drawn only to read its angle, and it is deleted straight after.
             AcadLine1 = ThisDrawing.ModelSpace.AddLine(Vert1, Vert2)
