@@ -246,6 +246,7 @@ Partial Public Class Outputs
         ' many. Entries with no attribute tag are skipped.
         Do
             If Not LForm_Bay_Arrow_Styles(SI_Index).Attribute_Entries(j).aAttribute = "" Then
+                bname = ""
                 If LForm_Bay_Arrow_Styles(SI_Index).Attribute_Entries(j).aValue = "Number" Then
                     bname = CInt(Bay_Number)
                 End If
@@ -354,10 +355,14 @@ Partial Public Class Outputs
                 If LForm_Bay_Arrow_Styles(SI_Index).Attribute_Entries(j).aValue = "Slope 1:" Then
                     ' Slope 1:N is 100 divided by the grade percentage, unsigned and rounded to a
                     ' whole number. For example, a grade of 0.25 gives 400, shown as 1:400. A zero
-                    ' grade gives an infinite double rather than an exception.
-                    Slope_Percentage = System.Math.Abs(1 / CDbl(Bays(1).aGrade * -1) * 100)
-                    Slope_Percentage = System.Math.Round(CDbl(Slope_Percentage), 0, MidpointRounding.AwayFromZero)
-                    bname = Slope_Percentage
+                    ' grade gives a blank value.
+                    If Bays(1).aGrade = 0 Then
+                        bname = ""
+                    Else
+                        Slope_Percentage = System.Math.Abs(1 / CDbl(Bays(1).aGrade * -1) * 100)
+                        Slope_Percentage = System.Math.Round(CDbl(Slope_Percentage), 0, MidpointRounding.AwayFromZero)
+                        bname = Slope_Percentage
+                    End If
                     If frm_Grade_Feature_Line.No_Labels.CheckState = CheckState.Checked Then bname = ""
                 End If
 
