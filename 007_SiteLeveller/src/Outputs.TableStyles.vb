@@ -57,7 +57,11 @@ Partial Public Class Outputs
         Dim j As Short
         Dim aName As String
         Dim aType As String
-        aAECCApp = ThisDrawing.Application.GetInterfaceObject("AeccXUiLand.AeccApplication.10.3") ' Used to work with Civil drawings in overall project.
+        Try
+            aAECCApp = ThisDrawing.Application.GetInterfaceObject("AeccXUiLand.AeccApplication.10.3") ' Used to work with Civil drawings in overall project.
+        Catch ex As Exception
+            aAECCApp = Nothing
+        End Try
         If aAECCApp Is Nothing Then ' If getting the interface object fails, exit macro.
             MsgBox("Error creating AeccXUiLand.AeccApplication.10.3, exit.")
         Else
@@ -125,7 +129,7 @@ Partial Public Class Outputs
                     aFound = True
                 End If
             Next
-            aNEXT = aINDEX
+            If aFound = True Then aNEXT = aINDEX
             ' A name already in the list is written to its existing slot instead, after
             ' confirmation. 6 is the Yes result of MsgBox.
             For i = 0 To Table_List.Items.Count - 1
@@ -145,6 +149,10 @@ Partial Public Class Outputs
                     End If
                 End If
             Next
+            If aNEXT = 9999 Then
+                MsgBox("No free table style slot is left. Delete a style first.")
+                Exit Sub
+            End If
             LForm_Table_Styles(aNEXT).Table_Name = Table_List.Text
             LForm_Table_Styles(aNEXT).Table_Title = Table_Title.Text
             LForm_Table_Styles(aNEXT).ACAD_Style = ACAD_Styles.Text
@@ -154,7 +162,7 @@ Partial Public Class Outputs
                 LForm_Table_Styles(aNEXT).COL_Entries(i).Variable = Cols_List.Items.Item(i).Text
                 LForm_Table_Styles(aNEXT).COL_Entries(i).COL_Heading = Cols_List.Items.Item(i).SubItems(1).Text
                 ' CShort throws on blank or non-numeric width or DP text. The Catch then skips the
-                ' save and reload below, so fields already assigned change only in memory.
+                ' save below and reloads the saved styles, so fields already assigned are discarded.
                 LForm_Table_Styles(aNEXT).COL_Entries(i).Width = CShort(Cols_List.Items.Item(i).SubItems(2).Text)
                 LForm_Table_Styles(aNEXT).COL_Entries(i).Suffix = Cols_List.Items.Item(i).SubItems(3).Text
                 LForm_Table_Styles(aNEXT).COL_Entries(i).DP = CShort(Cols_List.Items.Item(i).SubItems(4).Text)
@@ -180,6 +188,8 @@ Partial Public Class Outputs
             aWrite = Load_Output_Form()
         Catch ex As Exception
             ' No styles available
+            MsgBox("The table style could not be saved: " & ex.Message)
+            Call Open_Table_Styles()
         End Try
     End Sub
 
@@ -369,16 +379,18 @@ Partial Public Class Outputs
 
         Try
             frm_Batch_Report.Close()
-            ' aUpdate and cINDEX are set before the run. An exception skips the reset below,
-            ' leaving aUpdate at "11" and the progress bar as it was.
+            ' aUpdate and cINDEX are set before the run. aUpdate and the progress bar are reset
+            ' after it, whether or not it fails.
             aUpdate.Text = "11"
             ' SelectedIndex is -1 when no grade is chosen.
             cINDEX.Text = aGrade_List.SelectedIndex
             Forms_Definition.frm_Create_Edit_Bay.Run_Batch_Report()
-            aUpdate.Text = "0"
-            Me.ProgressBar1.Value = 0
         Catch ex As Exception
             ' No data available
+            MsgBox("The batch report could not be completed: " & ex.Message)
+        Finally
+            aUpdate.Text = "0"
+            Me.ProgressBar1.Value = 0
         End Try
 
     End Sub
