@@ -54,6 +54,7 @@ Partial Public Class Outputs
             ' The row text is the bay name, which is also used as the feature line name.
             For IDX = 0 To Label_Output.Items.Count - 1
                 ''''''Get label style for bay
+                Label_Style_IDX = -1
                 For P = 0 To 122
                     ' SubItems(1) holds the style name. The loop never exits early, so if a name
                     ' is repeated, the last matching index wins.
@@ -61,6 +62,10 @@ Partial Public Class Outputs
                         Label_Style_IDX = P
                     End If
                 Next P
+                If Label_Style_IDX = -1 Then
+                    ThisDrawing.Utility.Prompt("No label style found for bay " & Label_Output.Items(IDX).Text & vbCrLf)
+                    Continue For
+                End If
                 ' IDX is zero-based, so 1 is added for the progress count.
                 Me.Text = "Applying Labels for Bay " & IDX + 1 & " of " & Label_Output.Items.Count
                 ThisDrawing.Utility.Prompt("Applying Labels for Bay " & IDX + 1 & " of " & Label_Output.Items.Count & vbCrLf)
@@ -85,8 +90,8 @@ Partial Public Class Outputs
 
                 frm_Grade_Feature_Line.Load_Bay((Label_Output.Items(IDX).Text))
                 Layout = frm_Grade_Feature_Line.Calculate_Volumes(Label_Output.Items(IDX).Text, (frm_Grade_Feature_Line.Natural_Surface.Text))
-                PG = PGS.Item(Point_Group_List.Text)
                 If UsePG.CheckState = System.Windows.Forms.CheckState.Checked Then 'Use a point group to calculate average grades etc
+                    PG = PGS.Item(Point_Group_List.Text)
                     frm_Grade_Feature_Line.Label_Bay_PG(Label_Style_IDX, PG, True)
                 Else
                     Layout = frm_Create_Edit_Bay.Generate_Labels(Label_Output.Items(IDX).Text, Label_Style_IDX, False, False, True)
@@ -135,8 +140,8 @@ Partial Public Class Outputs
 
         For Idx = 0 To 122
             ' Only the first slot matching the name is renamed, as in the style delete above.
-            If Table_List.Text = LForm_Table_Styles(Idx).Table_Name And First_Time = True Then
-                Table_List.Text = ""
+            If Me.Table_List.Text = LForm_Table_Styles(Idx).Table_Name And First_Time = True Then
+                Me.Table_List.Text = ""
                 LForm_Table_Styles(Idx).Table_Name = Txt
                 First_Time = False
             End If
