@@ -65,6 +65,7 @@ On Error Resume Next
         Dim Forms_Defn_Val
         If Forms_Defn_Val.Value = True Then
         End If
+        Err.Clear()
         ' The form is hidden so the user can pick in the drawing; it is shown again at the end.
         Me.Hide()
         Dim pt As Object
@@ -74,6 +75,7 @@ On Error Resume Next
         If Err.Number <> 0 Then
             Err.Clear()
             MsgBox("No Point Selected.", , "Site_Leveller")
+            Autodesk.AutoCAD.ApplicationServices.Application.ShowModelessDialog(Me)
             Exit Sub
         End If
 
@@ -195,7 +197,7 @@ On Error Resume Next
                 If LForm_Table_Styles(Style_Index).COL_Entries(jj - 1).Variable = "Reinstated Topsoil (in Cut) (VOL)" Then
                     ADHOCDATA = Bays(1).Total_TTC
                 End If
-                If LForm_Table_Styles(Style_Index).COL_Entries(jj - 1).Variable = "Reinstated Topsoil (in Cut) (VOL)" Then
+                If LForm_Table_Styles(Style_Index).COL_Entries(jj - 1).Variable = "Reinstated Topsoil (in Fill) (VOL)" Then
                     ADHOCDATA = Bays(1).Total_TTF
                 End If
                 If LForm_Table_Styles(Style_Index).COL_Entries(jj - 1).Variable = "Total Cut (VOL)" Then
@@ -245,7 +247,7 @@ On Error Resume Next
                 End If
 
                 ADHOCDATA = ADHOCDATA & " " & LForm_Table_Styles(Style_Index).COL_Entries(jj - 1).Suffix
-                Table_Data = Table_Data & ADHOCDATA & "," & LForm_Table_Styles(Style_Index).COL_Entries(jj - 1).Suffix
+                Table_Data = Table_Data & ADHOCDATA & ","
 
                 oTable.SetText(I, jj - 1, ADHOCDATA)
             Next
