@@ -133,7 +133,7 @@ Partial Public Class Outputs
                     Natural_Elevation = -1
                 End Try
                 Try
-                    If Natural_Elevation > 0 Then
+                    If Natural_Elevation >= 0 Then
                         Marker = False
                         oSite = oLandDoc.Sites
                         Dim N As Integer
@@ -187,6 +187,7 @@ Partial Public Class Outputs
                         Call Forms_Definition.frm_Create_Edit_Bay.Generate_Labels((Bay_Name), S, True, False, False)
                     End If
                 Catch Err As Exception
+                    MsgBox("Unable to label this point: " & Err.Message)
 
                 End Try
             Loop
