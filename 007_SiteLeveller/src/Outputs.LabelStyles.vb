@@ -11,6 +11,9 @@ Partial Public Class Outputs
         Dim Output_List As Object
         Dim Site_List As Object
         Dim Style_List As Object
+        Output_List = BA_List
+        Site_List = BA_Site_List
+        Style_List = Bay_Arrow_List
         Dim oDSwg As AcadApplication
         Dim AeccApp As Object
         Dim aa As Object
@@ -47,11 +50,10 @@ Partial Public Class Outputs
                     Cadastre = Mid(AeccSurface.Description, 1, 2)
                     Cadastre = UCase(Cadastre)
                     If Cadastre = "B-" Then
-                        ' The new item's index is one past the current count, so items are
-                        ' appended in scan order.
-                        Output_List.ListItems.Add(Output_List.ListItems.Count + 1, , FLNAME)
+                        ' Items are appended in scan order.
+                        Output_List.Items.Add(FLNAME)
                         ' The newest item receives the selected style name as its first subitem.
-                        Output_List.ListItems.Item(Output_List.ListItems.Count).SubItems(1) = Style_List.Text
+                        Output_List.Items.Item(Output_List.Items.Count - 1).SubItems.Add(Style_List.Text)
                     End If
                 Next
             End If
@@ -227,9 +229,8 @@ Partial Public Class Outputs
                     Cadastre = True
                 End If
             Next LS
-            ' This always replaces the starting value of 9999, so Style_No is never 9999 from here
-            ' on.
-            Style_No = LE
+            ' This replaces the starting value of 9999 only when an empty slot was found.
+            If Cadastre Then Style_No = LE
 
             For LS = 0 To Object_List.Items.Count - 1
                 If Object_List.Text = Object_List.Items(LS) Then
@@ -251,6 +252,11 @@ Partial Public Class Outputs
                     End If
                 End If
             Next LS
+
+            If Style_No = 9999 Then
+                MsgBox("No free style slot is available.")
+                Exit Sub
+            End If
 
             'load style and entries into array
 
@@ -278,7 +284,9 @@ Partial Public Class Outputs
 
             ' Each row needs 11 columns in this order: prefix, variable, suffix, DP, condition,
             ' factor, display flag, R, G, B and layer. CBool on column 6 needs True, False or
-            ' numeric text.
+            ' numeric text. A failed conversion is reported, the saved styles are reloaded and
+            ' nothing is saved.
+            Try
             For LS = 0 To Entry_List.Items.Count - 1
 
                 LForm_Label_Styles(Style_No).Label_Entries(LS).v_Prefix = Entry_List.Items(LS).Text
@@ -295,6 +303,11 @@ Partial Public Class Outputs
 
 
             Next LS
+            Catch ex As Exception
+                MsgBox(ex.Message)
+                Call Open_Label_Styles()
+                Exit Sub
+            End Try
             ' Blanks the 20 slots after the last copied entry so that entries left from an
             ' earlier, longer version of this style do not carry over. For example, with 3 rows,
             ' indices 3 to 22 are reset. Label_Entries must hold at least the row count plus 20
