@@ -2,7 +2,7 @@ Partial Public Class Outputs
     Inherits System.Windows.Forms.Form
 
     Private Sub MultiPage1_Click(ByVal Index As Integer)
-        Dim lColour, Text_Height, Text_Layer, Text_Style As Object
+        Dim lColour As Object = Me.lColour, Text_Height As Object = Me.Text_Height, Text_Layer As Object = Me.Text_Layer, Text_Style As Object = Me.Text_Style
 
         Label_Output.Visible = False
         Entry_List.Visible = False
