@@ -29,7 +29,7 @@ Public Class Override_Entry
         Dim Redraw_Surface As Boolean = False
         ' Only feature lines named aBay_Name are used; if several match, the last one wins, and if
         ' none match, oFeature keeps its earlier value.
-        For a = 2 To ThisDrawing.ModelSpace.Count - 1
+        For a = 0 To ThisDrawing.ModelSpace.Count - 1
             Dim oItem As Object = ThisDrawing.ModelSpace.Item(a)
             Dim ObjName As String = oItem.ObjectName
             If ObjName = "AeccDbFeatureLine" Then
@@ -135,8 +135,8 @@ Public Class Override_Entry
             frm_Batch_Report.Batch_Output.SelectedItems(Bay_Index).SubItems(12).Text = frm_Grade_Feature_Line.ABS_CUTFILL.Text
 
 
-            ' Puts back the grade and hinge Z saved before grading. A failure while writing the
-            ' row skips this too, since both share one Try.
+            ' Puts back the grade and hinge Z saved before grading. If writing the row fails,
+            ' the Catch below puts them back instead.
             frm_Grade_Feature_Line.a_Grade.Text = a_Grade_bu
             frm_Grade_Feature_Line.Hinge_Point_Z.Text = Hinge_Point_Z_bu
             frm_Grade_Feature_Line.Bearing.Text = Percent
@@ -146,7 +146,9 @@ Public Class Override_Entry
             frm_Grade_Feature_Line.Load_Grade_Form_BU(frm_Grade_Feature_Line.Design_Surface.Text)
             ASR = frm_Grade_Feature_Line.Calculate_Volumes(frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text)
         Catch ex As Exception
-
+            frm_Grade_Feature_Line.a_Grade.Text = a_Grade_bu
+            frm_Grade_Feature_Line.Hinge_Point_Z.Text = Hinge_Point_Z_bu
+            frm_Create_Edit_Bay.Volume_Center = False
         End Try
 
     End Sub
@@ -183,7 +185,7 @@ Public Class Override_Entry
 
                 Dim ABearing As Double
                 Dim aGrade As Double
-                aGrade = a_Grade.Text
+                aGrade = Val(a_Grade.Text)
                 ' The inverse of the grade-to-slope step, for example 200 gives 0.5000 to four
                 ' places.
                 ABearing = CStr(1 / a_Slope1.Text * 100)
@@ -249,8 +251,12 @@ Public Class Override_Entry
 
             ' Your code is executed within the user interaction
 
-            Point1 = ThisDrawing.Utility.GetPoint(, "Select First Point: ")
-            Point2 = ThisDrawing.Utility.GetPoint(Point1, "Select Second Point: ")
+            Try
+                Point1 = ThisDrawing.Utility.GetPoint(, "Select First Point: ")
+                Point2 = ThisDrawing.Utility.GetPoint(Point1, "Select Second Point: ")
+            Catch ex As Exception
+                Exit Sub
+            End Try
 
 
             ' The line exists only to read its angle and is deleted right after.
