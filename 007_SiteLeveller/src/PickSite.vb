@@ -56,8 +56,10 @@ Public Class PickSite
         For Each mySite In MySites
             Site_List.Items.Add(mySite.Name)
         Next
-        ' Requires at least one site in the drawing. The first site becomes the default choice.
-        Site_List.Text = MySites.Item(0).Name
+        ' When the drawing has sites, the first site becomes the default choice.
+        If Site_List.Items.Count > 0 Then
+            Site_List.Text = MySites.Item(0).Name
+        End If
     End Sub
     Private Sub CommandButton5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommandButton5.Click
         ' The form is hidden rather than closed, so the caller can still read Site_List after
