@@ -38,7 +38,8 @@ Partial Public Class Select_Object
                 ' Prompt User To Pick Feature Line.
                 ThisDrawing.Utility.GetEntity(ent, Temp, "Select a Feature Line (Create New Bay) " _
                  & "Or Select a Surface...")
-                ' A cancelled or failed pick returns here, before the form is shown again.
+                ' A cancelled or failed pick's error is raised inside the Using block, so it
+                ' resumes after End Using and the form is shown again; this test is not reached.
                 If Err.Number Then
                     Err.Clear()
                     Exit Sub
@@ -95,7 +96,7 @@ Partial Public Class Select_Object
         End If
 
         ' Find Feature Line That Was Flagged As BAY From Select Object Form
-        For ctr As Integer = 2 To ThisDrawing.ModelSpace.Count - 1
+        For ctr As Integer = 0 To ThisDrawing.ModelSpace.Count - 1
             objfeat = ThisDrawing.ModelSpace.Item(ctr)
             ObjName = objfeat.ObjectName
             If ObjName = "AeccDbFeatureLine" Then
