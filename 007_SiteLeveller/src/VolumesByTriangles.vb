@@ -71,7 +71,7 @@ Public Class VolumesByTriangles
         Dim Vertice As Integer = 1
         Dim Tri_Count As Integer = 0
         Triangle_Count = UBound(aTriangles)
-        Triangle_Count2 = ((Triangle_Count - 1) / 3)
+        Triangle_Count2 = ((Triangle_Count + 1) \ 9) - 1
         Triangle_Count = Triangle_Count2
         Backup_Triangle_Count = Triangle_Count2
 
@@ -108,7 +108,7 @@ Public Class VolumesByTriangles
         Dim Vertice As Integer = 1
         Dim Tri_Count As Integer = 0
         Triangle_Count = UBound(aTriangles)
-        Triangle_Count2 = ((Triangle_Count - 1) / 3)
+        Triangle_Count2 = ((Triangle_Count + 1) \ 9) - 1
         Triangle_Count = Triangle_Count2
         Backup_Triangle_Count = Triangle_Count2
 
@@ -194,7 +194,7 @@ Public Class VolumesByTriangles
         Dim Vertice As Integer = 1
         Dim Tri_Count As Integer = 0
         Triangle_Count = UBound(aTriangles)
-        Triangle_Count2 = ((Triangle_Count - 1) / 3)
+        Triangle_Count2 = ((Triangle_Count + 1) \ 9) - 1
         Triangle_Count = Triangle_Count2
         Backup_Triangle_Count = Triangle_Count2
 
@@ -305,7 +305,7 @@ Public Class VolumesByTriangles
             Dim Vertice As Integer = 1
             Dim Tri_Count As Integer = 0
             Triangle_Count = UBound(aTriangles)
-            Triangle_Count2 = ((Triangle_Count - 1) / 3)
+            Triangle_Count2 = ((Triangle_Count + 1) \ 9) - 1
             Triangle_Count = Triangle_Count2
             Backup_Triangle_Count = Triangle_Count2
 
@@ -396,7 +396,7 @@ Public Class VolumesByTriangles
     ''' before volumes are summed.
     ''' </summary>
     Public Sub fixTriangles(ByVal value As Double)
-        For i = 1 To Triangle_Count2
+        For i = 0 To Triangle_Count2
             Dim splitted As Boolean = splitTriangles(value, i)
             If splitted Then splitTriangles(value, i)
         Next
@@ -409,7 +409,7 @@ Public Class VolumesByTriangles
     ''' </summary>
     Public Function splitTriangles(ByVal value, ByVal triangleNumber) As Boolean
         ' p1, p2 and p3 are the corners before any edit. The extra triangle built in each case
-        ' uses these, not the corners left by an earlier edge in this pass.
+        ' uses the corners as they stand when that edge is split.
         Dim p1 As Double = New_Triangles(triangleNumber).P1
         Dim p2 As Double = New_Triangles(triangleNumber).P2
         Dim p3 As Double = New_Triangles(triangleNumber).P3
@@ -455,25 +455,25 @@ Public Class VolumesByTriangles
                     ' The extra piece is appended after the last triangle, which raises
                     ' Triangle_Count, so Calculate_Volumes and Draw_Tri include it.
                     Triangle_Count = Triangle_Count + 1
-                    New_Triangles(Triangle_Count).P1 = p1
+                    New_Triangles(Triangle_Count).P1 = Point_Count
                     New_Triangles(Triangle_Count).P2 = p2
-                    New_Triangles(Triangle_Count).P3 = Point_Count
+                    New_Triangles(Triangle_Count).P3 = p3
                     New_Triangles(Triangle_Count).aEdited = True
                 Case 2
                     New_Triangles(triangleNumber).P3 = Point_Count
                     New_Triangles(triangleNumber).aEdited = True
 
                     Triangle_Count = Triangle_Count + 1
-                    New_Triangles(Triangle_Count).P1 = p3
-                    New_Triangles(Triangle_Count).P2 = p1
+                    New_Triangles(Triangle_Count).P1 = p02
+                    New_Triangles(Triangle_Count).P2 = New_Triangles(triangleNumber).P1
                     New_Triangles(Triangle_Count).P3 = Point_Count
                     New_Triangles(Triangle_Count).aEdited = True
                 Case 3
                     New_Triangles(triangleNumber).P3 = Point_Count
                     New_Triangles(triangleNumber).aEdited = True
                     Triangle_Count = Triangle_Count + 1
-                    New_Triangles(Triangle_Count).P1 = p2
-                    New_Triangles(Triangle_Count).P2 = p3
+                    New_Triangles(Triangle_Count).P1 = New_Triangles(triangleNumber).P2
+                    New_Triangles(Triangle_Count).P2 = p01
                     New_Triangles(Triangle_Count).P3 = Point_Count
                     New_Triangles(Triangle_Count).aEdited = True
             End Select
@@ -672,6 +672,7 @@ Public Class VolumesByTriangles
         If bFileExists Then
             aFile = New System.IO.StreamWriter("c:\bestfitcheck.txt")
         End If
+        Try
         aResult_CF = 100
 
         'Set the place for the start of the search
@@ -788,10 +789,12 @@ Public Class VolumesByTriangles
         ' Result_Found stays False when no trial was valid, and Best_Increment then holds the
         ' lowest-total trial.
         If Result_Found = False Then Best_Increment = aResult_Incr
+        Finally
         bFileExists = System.IO.File.Exists("c:\bestfitcheck.txt")
         If bFileExists Then
             aFile.Close()
         End If
+        End Try
 
     End Sub
 
