@@ -82,6 +82,11 @@ Partial Public Class Grade_Feature_Line
 				End If
 			End If
 		Next
+		If aPointList Is Nothing Then
+			MsgBox("No feature line named " & Feature_Line.Text & " was found in the selection.")
+			Me.Show()
+			Exit Sub
+		End If
 		If Hinge_Point_Ch.SelectedIndex = 0 Then
 			nPointIndex = 0
 		Else
@@ -145,6 +150,7 @@ Partial Public Class Grade_Feature_Line
 			' From here every error is resumed silently, so the Nothing check below is the only
 			' failure report.
 			On Error Resume Next
+			Old_Surface = Design_Surface.Text
 			Surface.Remove(Old_Surface)
 			o_Surface = Surface(Surface_Key)
 			On Error Resume Next
