@@ -416,8 +416,8 @@ Partial Public Class Grade_Feature_Line
 
             If Global_Settings.Bay_Arrow = True And FL.Checked = True Then
                 Text = "Applying Bay Arrow..."
-                ' CYcle is reused here, so an arrow name with no match leaves the index found for
-                ' the labels.
+                ' CYcle is reused here. An arrow name with no match gives 0.
+                CYcle = 0
                 For Bay_Cycle_count = 0 To 122
                     If Global_Settings.BA_Arrow = LForm_Bay_Arrow_Styles(Bay_Cycle_count).Bay_Arrow_Name Then CYcle = Bay_Cycle_count
                 Next Bay_Cycle_count
@@ -430,7 +430,7 @@ Partial Public Class Grade_Feature_Line
             End If
 
         Catch ex As Exception
-            ' Some error not important
+            MsgBox(ex.Message & vbCrLf & ex.StackTrace)
         End Try
 
         'Add Bay Elevation Labels
@@ -446,7 +446,7 @@ Partial Public Class Grade_Feature_Line
                 Dim AppName2 As Object
                 Dim XDataValue10 As Object
 
-                For i10 = 1 To ThisDrawing.ModelSpace.Count - 1
+                For i10 = 0 To ThisDrawing.ModelSpace.Count - 1
                     Try
                         oOBJECT = ThisDrawing.ModelSpace.Item(i10)
                         Dim tempType As String
@@ -516,7 +516,7 @@ Partial Public Class Grade_Feature_Line
             End If
 
         Catch ex As Exception
-            ' Some error not important
+            MsgBox(ex.Message & vbCrLf & ex.StackTrace)
         End Try
 
         Me.Text = "Create/Edit Bay"
