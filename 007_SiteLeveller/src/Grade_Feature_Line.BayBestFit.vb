@@ -89,10 +89,11 @@ Partial Class Grade_Feature_Line
                     tempGrade = Save_Grade_Form()
 
                     Me.Text = "Calculating Balance..."
-                    ' If the search throws, the exception is swallowed and tempelev keeps whatever
-                    ' value it had, so the hinge still moves by it below.
+                    ' If the search throws, the Catch deletes the surface and drops the offset.
+                    Dim Built As Boolean = False
                     Try
                         frm_Create_Edit_Bay.Build_Volume_Surface()
+                        Built = True
 
                         tempelev = 0
                         ' Searches for the offset that keeps cut/fill within CF_Ratio plus or
@@ -121,7 +122,9 @@ Partial Class Grade_Feature_Line
                         frm_Create_Edit_Bay.Delete_Volume_Surface(frm_Grade_Feature_Line.Feature_Line.Text & "_Volume")
 
                     Catch ex As Exception
-
+                        tempelev = 0
+                        frm_Grade_Feature_Line.Add_Event("Grade_Bay balance search failed: " & ex.Message)
+                        If Built Then frm_Create_Edit_Bay.Delete_Volume_Surface(frm_Grade_Feature_Line.Feature_Line.Text & "_Volume")
                     End Try
 
 
