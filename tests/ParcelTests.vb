@@ -15,7 +15,7 @@ Public Class ParcelTests
             "PARCEL	name=Lot 2	layer=0	site=Lots	corners=50,10,0;80,10,0;80,30,0;50,30,0",
             "PARCEL	name=Lot 3	layer=0	site=Lots	corners=10,50,0;30,50,0;30,90,0;10,90,0",
             "COGOPOINT	layer=0	number=1	x=25	y=20	z=0", "COGOPOINT	layer=0	number=2	x=20	y=70	z=0", "COGOPOINT	layer=0	number=3	x=90	y=90	z=0",
-            "POINTGROUP	handle=102	name=Labels	layer=0	points=1,2,3",
+            "POINTGROUP	handle=102	name=Labels	layer=0	points=1,3,2", ' the group's last point lies on a bay
             "BLOCK	handle=103	name=ARROW	attdef=BAY"}))
         ' The Default label style shows the design elevation.
         Dim ls = IO.Path.Combine(Module1.Settings_Path, "Label_Styles.dat")
