@@ -25,4 +25,26 @@ Public Class TextToPointsTests
         Assert.That(points(2), [Is].EqualTo(New Double() {13, 23, 9.75}))
     End Sub
 
+    ''' <summary>Text that is the first entity in model space gets its point too.</summary>
+    <Test>
+    Public Sub First_text_in_model_space_becomes_a_point()
+        Dim doc = TestDrawing.Open(String.Join(vbLf, "LAYER	name=0", "LAYER	name=RL", "TEXT	layer=RL	at=10,20,0	height=1	text=RL12.50"))
+        Dialogs.Reset()
+        Dialogs.Answer(Dialogs.Type("RL"), Dialogs.Type("3"))
+        Call New Module1.SL_Commands().ContentsToHeight()
+        Dim points = doc.ModelSpace.Cast(Of Object)().OfType(Of AcadPoint)().Select(Function(p) p.Coordinates).ToList()
+        Assert.That(points, [Is].EqualTo({New Double() {10, 20, 12.5}}))
+    End Sub
+
+    ''' <summary>A cancelled prefix prompt ends the command without an error.</summary>
+    <Test>
+    Public Sub Cancelled_prefix_ends_the_command()
+        Dim doc = TestDrawing.Open(String.Join(vbLf, "LAYER	name=0", "LAYER	name=RL", "TEXT	layer=RL	at=10,20,0	height=1	text=RL12.50"))
+        Dialogs.Reset()
+        Dialogs.Answer(Dialogs.Type("RL"), Dialogs.Click("Cancel"))
+        Call New Module1.SL_Commands().ContentsToHeight()
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
+        Assert.That(doc.ModelSpace.Cast(Of Object)().OfType(Of AcadPoint)(), [Is].Empty)
+    End Sub
+
 End Class
