@@ -50,4 +50,17 @@ Public Class SettingsTests
         Assert.That(Module1.Global_Settings.ESR, [Is].EqualTo(4))
     End Sub
 
+    ''' <summary>A short Label_Styles.dat ends its own load only: the table and arrow styles still load.</summary>
+    <Test>
+    Public Sub Short_label_styles_file_does_not_stop_the_chain()
+        TestDrawing.OpenSample()
+        Dim file = IO.Path.Combine(Module1.Settings_Path, "Label_Styles.dat")
+        IO.File.WriteAllLines(file, IO.File.ReadAllLines(file).Take(100))
+        Dialogs.Reset()
+        BehindCheck.LoadChain()
+        Assert.That(Dialogs.Seen, [Is].Empty)
+        Assert.That(Module1.LForm_Table_Styles(0).Table_Name, [Is].EqualTo("Default"))
+        Assert.That(Module1.LForm_Bay_Arrow_Styles(0).Bay_Arrow_Name, [Is].EqualTo("Default"))
+    End Sub
+
 End Class
