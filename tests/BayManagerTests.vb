@@ -138,4 +138,23 @@ Public Class BayManagerTests
         g.Hide()
     End Sub
 
+    ''' <summary>A cancelled pick in Select_Object brings the dialog back; a feature line first in model space is found.</summary>
+    <Test>
+    Public Sub New_bay_from_the_first_entity_after_a_cancelled_pick()
+        TestDrawing.Open(String.Join(vbLf, {
+            "LAYER	name=0", "LINETYPE	name=Continuous", "TEXTSTYLE	name=Standard", "TABLESTYLE	name=Standard", "SURFACESTYLE	name=Standard",
+            "SITE	handle=100	name=Site 1	layer=0",
+            "FEATURELINE	handle=104	name=B1	layer=0	site=Site 1	vertices=10,10,100.5;30,10,100.5;30,30,100.5;10,30,100.5;10,10,100.5",
+            "TINSURFACE	handle=101	name=Natural	layer=0	description=N-	style=Standard	points=0,0,100;100,0,101;100,100,103;0,100,102"}))
+        BehindCheck.BayVolumes()
+        frm_Bay_Selection.CommandButton8.PerformClick()
+        CivilHost.Picks.Add("ESC")
+        frm_Select_Object.CommandButton2.PerformClick()
+        Assert.That(frm_Select_Object.Visible, "dialog back after a cancelled pick")
+        frm_Select_Object.Object_List.Text = "B1"
+        frm_Select_Object.CommandButton5.PerformClick()
+        Assert.That(frm_Grade_Feature_Line.oFeature?.Name, [Is].EqualTo("B1"))
+        frm_Grade_Feature_Line.Hide()
+    End Sub
+
 End Class
