@@ -180,7 +180,7 @@ Partial Public Class Convert_Parcel_To_Bay
                 For i = 0 To g
                     ' n8 starts at 1 and counts matched parcels. Example: 4 rows with 2 already
                     ' matched give 3 / 4 * 100 = 75.
-                    ProgressBar1.Value = (n8 / Parcel_List.Items.Count) * 100
+                    If n8 <= Parcel_List.Items.Count Then ProgressBar1.Value = (n8 / Parcel_List.Items.Count) * 100
                     Try
                         TextBox2.Text = TextBox2.Text & vbCrLf & vbCrLf & "BAY " & i & vbCrLf
                         oParcel = oSite.Parcels.Item(i)
@@ -833,7 +833,7 @@ Partial Public Class Convert_Parcel_To_Bay
                     Slope = CDbl(CStr(1 / PI * 100))
 
                     Slope = System.Math.Round(Slope, 0, MidpointRounding.AwayFromZero)
-                    If FormatNumber(PI * 100, 3) = "0.00" Then
+                    If FormatNumber(PI * 100, 3) = "0.000" Then
                         PI = 0.0001
                     End If
 
@@ -876,9 +876,10 @@ Partial Public Class Convert_Parcel_To_Bay
                             ' skipped. With the strict < an earlier entry wins a tie: for 2.5 and
                             ' 3.5 against 3.0, 2.5 is kept. If nothing qualifies, or no set is
                             ' selected and the lookup throws, 100 is stored.
+                            Dim altIdx As Integer = Selected_Alt_Grade_Index()
                             For i44 = 0 To 18
-                                If IsNumeric(aAlternate_Grades(Alt_Grades.SelectedIndex).aGrades(i44)) Then
-                                    Alt_Grade = CDbl(aAlternate_Grades(Alt_Grades.SelectedIndex).aGrades(i44))
+                                If IsNumeric(aAlternate_Grades(altIdx).aGrades(i44)) Then
+                                    Alt_Grade = CDbl(aAlternate_Grades(altIdx).aGrades(i44))
                                     If Alt_Grade = 0 Then
                                     Else
                                         diff1 = Math.Abs(PI - Alt_Grade)
@@ -929,8 +930,8 @@ Partial Public Class Convert_Parcel_To_Bay
     End Function
 
     ''' <summary>
-    ''' Returns half the sum of arrPts(i)*arrPts(i+3) - arrPts(i+1)*arrPts(i+2), stepping i by 2,
-    ''' plus a closing term built from the last two and first two elements. Callers use only the
+    ''' Returns the signed shoelace area of the flat x,y,z array, stepping i by 3 over
+    ''' arrPts(i)*arrPts(i+4) - arrPts(i+1)*arrPts(i+3), plus the closing term. Callers use only the
     ''' sign of the result, to choose the offset direction. On Error Resume Next lets an
     ''' out-of-range index skip its term instead of throwing.
     ''' </summary>
@@ -944,13 +945,27 @@ Partial Public Class Convert_Parcel_To_Bay
         j = LBound(arrPts)
         i = UBound(arrPts)
 
-        For iPoint = j To i - 2 Step 2
-            total = total + arrPts(iPoint) * arrPts(iPoint + 3) - arrPts(iPoint + 1) * arrPts(iPoint + 2)
+        For iPoint = j To i - 5 Step 3
+            total = total + arrPts(iPoint) * arrPts(iPoint + 4) - arrPts(iPoint + 1) * arrPts(iPoint + 3)
         Next
 
-        total = total + arrPts(i - 1) * arrPts(1) - arrPts(i) * arrPts(0)
+        total = total + arrPts(i - 2) * arrPts(1) - arrPts(i - 1) * arrPts(0)
 
         polyArea = total / 2
+    End Function
+
+    ' Maps the Alt_Grades position to the aAlternate_Grades index, skipping unnamed sets as Init does.
+    Private Function Selected_Alt_Grade_Index() As Integer
+        If Alt_Grades.SelectedIndex < 0 Then Return -1
+        Dim named As Integer = -1
+        Dim n9 As Integer
+        For n9 = 0 To 45
+            If Not (aAlternate_Grades(n9).aName = "") Then
+                named = named + 1
+                If named = Alt_Grades.SelectedIndex Then Return n9
+            End If
+        Next
+        Return -1
     End Function
 
     Private Sub Convert_Parcel_To_Bay_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
