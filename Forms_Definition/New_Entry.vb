@@ -27,7 +27,7 @@ Public Class New_Entry
         Dim o_obj As Object
 
         Dim i As Integer
-        For i = 2 To ThisDrawing.ModelSpace.Count - 1
+        For i = 0 To ThisDrawing.ModelSpace.Count - 1
             o_obj = ThisDrawing.ModelSpace(i)
             Dim strObjectName As String
             strObjectName = o_obj.ObjectName
@@ -248,7 +248,7 @@ Public Class New_Entry
             ' TextChanged handlers from driving each other.
             If a_Slope1.Focused Then
                 Dim c_grade As Double
-                c_grade = CType(a_Grade.Text, Double)
+                c_grade = Val(a_Grade.Text)
                 ' Slope 1:N becomes a grade of 100 / N percent with four decimals and no leading
                 ' zero. 700 gives ".1429".
                 c_grade = CType(CStr(1 / CType(a_Slope1.Text, Double) * 100), Double)
@@ -294,10 +294,14 @@ Public Class New_Entry
         '' any commands user input, so in this case we can
         '' start user interaction right away.
         Using acDocLock As Autodesk.AutoCAD.EditorInput.EditorUserInteraction = ed.StartUserInteraction(frm_NewEntry.Handle)
-            strPt = ThisDrawing.Utility.GetPoint(, "Select First Point: ")
-            ' Passing the first point as base gives a rubber-band line while the second point is
-            ' picked.
-            strSecondPt = ThisDrawing.Utility.GetPoint(strPt, "Select Second Point: ")
+            Try
+                strPt = ThisDrawing.Utility.GetPoint(, "Select First Point: ")
+                ' Passing the first point as base gives a rubber-band line while the second point is
+                ' picked.
+                strSecondPt = ThisDrawing.Utility.GetPoint(strPt, "Select Second Point: ")
+            Catch ex As Exception
+                Exit Sub
+            End Try
             ' The line exists only so its Angle can be read from the two picked points; it is
             ' deleted straight after.
             Bearing_Line = ThisDrawing.ModelSpace.AddLine(strPt, strSecondPt)
