@@ -22,7 +22,7 @@ Public Class Override_Entry
         'Get Feature line here
         Dim aEnt As Object
         Dim objnames As String
-        For i = 2 To ThisDrawing.ModelSpace.Count - 1
+        For i = 0 To ThisDrawing.ModelSpace.Count - 1
             aEnt = ThisDrawing.ModelSpace.Item(i)
 
             Select Case aEnt.ObjectName
@@ -143,8 +143,8 @@ Public Class Override_Entry
             frm_Batch_Report.Batch_Output.SelectedItems(Bay_Index).SubItems(11).Text = frm_Grade_Feature_Line.Haul_Text.Text
             frm_Batch_Report.Batch_Output.SelectedItems(Bay_Index).SubItems(12).Text = frm_Grade_Feature_Line.ABS_CUTFILL.Text
 
-            ' Puts back the values read before grading. Because these lines sit inside the Try,
-            ' they are skipped if a row write above throws.
+            ' Puts back the values read before grading. If a row write above throws, the Catch
+            ' below puts back the grade and hinge Z instead.
             frm_Grade_Feature_Line.a_Grade.Text = CType(a_Grade, String)
             frm_Grade_Feature_Line.Hinge_Point_Z.Text = CType(Hinge_Point_Z, String)
             frm_Grade_Feature_Line.Bearing.Text = CType(tBearing, String)
@@ -152,7 +152,9 @@ Public Class Override_Entry
             frm_Grade_Feature_Line.Load_Grade_Form_BU(frm_Grade_Feature_Line.Design_Surface.Text)
             frm_Grade_Feature_Line.Calculate_Volumes(frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text)
         Catch ex As Exception
-
+            frm_Grade_Feature_Line.a_Grade.Text = CType(a_Grade, String)
+            frm_Grade_Feature_Line.Hinge_Point_Z.Text = CType(Hinge_Point_Z, String)
+            frm_Create_Edit_Bay.Volume_Center = False
         End Try
 
 
@@ -189,7 +191,7 @@ Public Class Override_Entry
         Try
             If a_Slope1.Focused Then
                 Dim aKey As Double
-                aKey = CType(a_Grade.Text, Double)
+                aKey = Val(a_Grade.Text)
                 aKey = CType(1 / CType(a_Slope1.Text, Double) * 100, String)
                 ' Shown to four places with no leading zero, so a slope of 700 shows as .1429.
                 a_Grade.Text = FormatNumber(aKey, 4, TriState.False)
@@ -239,10 +241,15 @@ Public Class Override_Entry
 
         ' Hands input to the drawing editor for the two point picks while this dialog is open.
         Using docLock As EditorUserInteraction = ed.StartUserInteraction(frm_OverrideEntry.Handle)
-            Dim pt1 = ThisDrawing.Utility.GetPoint(,
-               "Select First Point: ")
-            Dim pt2 = ThisDrawing.Utility.GetPoint(pt1,
-               "Select Second Point: ")
+            Dim pt1, pt2
+            Try
+                pt1 = ThisDrawing.Utility.GetPoint(,
+                   "Select First Point: ")
+                pt2 = ThisDrawing.Utility.GetPoint(pt1,
+                   "Select Second Point: ")
+            Catch ex As Exception
+                Exit Sub
+            End Try
             ' The line exists only to read its angle and is deleted straight after.
             Dim l = ThisDrawing.ModelSpace.AddLine(pt1, pt2)
             Dim ak As Double
