@@ -135,6 +135,7 @@ Public Class BaySurfacesTests
         frm_Bay_Selection.CommandButton16.PerformClick()
         d = frm_Delete_Bays
         Assert.That(d.ListBox1.Items, [Is].EqualTo({"B2", "B3"}))
+        IO.File.Delete(TestDrawing.SL(doc, "B2.dat")) ' a bay without its file still goes
         Dialogs.Answer(Dialogs.Click("Yes"), Dialogs.Click("OK"))
         d.CommandButton17.PerformClick()
         Assert.That(d.IsDisposed And Dialogs.Unanswered.Count = 0)

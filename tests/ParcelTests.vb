@@ -73,6 +73,10 @@ Public Class ParcelTests
         Dim e = frm_Edit_Parcel_Entry
         Assert.That(e.Visible And e.aBay_Name.Text = "B (3)" And e.a_Grade.Text = "2.000")
         e.aBay_Name.Text = "Pad 3"
+        Dim bearing0 = e.Bearing.Text
+        CivilHost.Picks.Add("ESC") ' Esc at the first pick leaves the dialog as it was
+        e.CommandButton10.PerformClick()
+        Assert.That(e.Visible And e.Bearing.Text = bearing0)
         CivilHost.Picks.Add("30,90")
         CivilHost.Picks.Add("30,50")
         e.CommandButton10.PerformClick()
@@ -141,6 +145,16 @@ Public Class ParcelTests
         f.CommandButton4.PerformClick()
         frm_Events.CommandButton4.PerformClick()
     End Sub
+    ''' <summary>The outline's x,y,z array: clockwise gives a negative area, counter-clockwise a positive one.</summary>
+    <Test>
+    Public Sub Outline_area_sign_follows_its_direction()
+        Dim cw As Double() = {10, 10, 0, 10, 30, 0, 40, 30, 0, 40, 10, 0, 10, 10, 0}
+        Dim ccw As Double() = {10, 10, 0, 40, 10, 0, 40, 30, 0, 10, 30, 0, 10, 10, 0}
+        Dim f As New Convert_Parcel_To_Bay()
+        Assert.That({f.polyArea(cw), f.polyArea(ccw)}, [Is].EqualTo({-600, 600}))
+        f.Dispose()
+    End Sub
+
     ''' <summary>An empty Offset_Distance: CDbl fails before Parcel_To_Bay, the handler swallows it, nothing is made and the log shows only the start.</summary>
     <Test>
     Public Sub An_empty_offset_converts_nothing()
