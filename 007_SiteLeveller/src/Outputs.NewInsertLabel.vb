@@ -224,8 +224,8 @@ Partial Public Class Outputs
             Call Me.Hide()
             Dim vSurfPt
 
-            ' If the pick is cancelled, GetPoint throws. The Finally still runs, and the form
-            ' stays hidden.
+            ' If the pick is cancelled, GetPoint throws. The Finally still runs and shows the form
+            ' again.
             vSurfPt = ThisDrawing.Utility.GetPoint(, "Pick Point Inside Bay: ")
 
 
@@ -262,12 +262,11 @@ Partial Public Class Outputs
             If Not euui Is Nothing Then
                 euui.Dispose()
             End If
+            Me.Show()
         End Try
         If found = True Then
 
             Bay_List4.Text = Bayno_s
-            ' The form is shown again only when a bay was found.
-            Me.Show()
         End If
 
 
@@ -357,9 +356,8 @@ Partial Public Class Outputs
 
                 '==================================================================================
                 Try
-                    ' A label is placed only for an elevation above zero. A point at exactly 0
-                    ' finds a bay but gets no label.
-                    If elev > 0 Then
+                    ' A label is placed for any elevation that found a bay, 0 included.
+                    If elev >= 0 Then
                         Dim Feature_Count As Integer
                         Dim sFeature As Object
 
@@ -421,7 +419,7 @@ Partial Public Class Outputs
 
                     End If
                 Catch ex As Exception
-
+                    MsgBox("Unable to label this point: " & ex.Message)
                 End Try
 
             Loop
