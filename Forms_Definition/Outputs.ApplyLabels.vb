@@ -67,13 +67,17 @@ Partial Public Class Outputs
 		For X = 0 To Label_Output.Items.Count - 1
 			
 			' The second column holds the label style name. All 123 slots are scanned, so the last
-			' matching slot wins. With no match, DefStyle keeps the previous bay's value, or 0 for
-			' the first bay.
+			' matching slot wins. With no match, the bay is skipped.
+			DefStyle = -1
 			For i = 0 To 122
 				If Label_Output.Items.Item(X).SubItems(1).Text = LForm_Label_Styles(i).LS_Name Then
 					DefStyle = i
 				End If
 			Next i
+			If DefStyle = -1 Then
+				ThisDrawing.Utility.Prompt("No label style found for bay " & Label_Output.Items.Item(X).Text & vbCrLf)
+				Continue For
+			End If
 			
 			Me.Text = "Applying Labels for Bay " & CStr(X + 1) & " of " & CStr(Label_Output.Items.Count)
 			ThisDrawing.Utility.Prompt("Applying Labels for Bay " & CStr(X + 1) & " of " & CStr(Label_Output.Items.Count) & vbCrLf)
@@ -108,11 +112,9 @@ Partial Public Class Outputs
 
 			' The natural surface is taken from the grading form's Natural_Surface text.
 			Forms_Definition.frm_Grade_Feature_Line.Calculate_Volumes(Label_Output.Items.Item(X).Text, (Forms_Definition.frm_Grade_Feature_Line.Natural_Surface.Text))
-			' The point group is looked up even when UsePG is unchecked, but only Label_Bay_PG
-			' uses it.
-			PP = PPs.Item(Point_Group_List.Text)
 			'Create the label and add to drawing
 			If UsePG.CheckState = CheckState.Checked Then
+				PP = PPs.Item(Point_Group_List.Text)
 				Forms_Definition.frm_Grade_Feature_Line.Label_Bay_PG(DefStyle, PP, True)
 			Else
 				Forms_Definition.frm_Create_Edit_Bay.Generate_Labels(Label_Output.Items.Item(X).Text, DefStyle, False, False, True)
