@@ -131,6 +131,23 @@ Public Class OutputsLabelsTests
         Assert.That(Dialogs.Seen, [Is].Empty)
     End Sub
 
+    <Test>
+    Public Sub Cancelled_rename_keeps_the_style_name()
+        TestDrawing.Open(Drawing)
+        Dialogs.Reset()
+        Dialogs.Answer()
+        BehindCheck.BayOutputs()
+        GridStyle()
+        Dim f = frm_Outputs
+        f.TabControl2.SelectedTab = f.TabPage6
+        f.Object_List.Text = "Grid"
+        Dialogs.Answer(Dialogs.Click("Cancel"))
+        f.CommandButton14.PerformClick()
+        Assert.That(f.Object_List.Items.Cast(Of Object).Select(Function(o) o.ToString()), [Is].EqualTo({"Default", "Grid"}))
+        f.Hide()
+        Assert.That(Dialogs.Seen.Count & "|" & String.Join("|", Dialogs.Unanswered), [Is].EqualTo("1|"))
+    End Sub
+
     ''' <summary>Label style "Grid" made on the Styles tab: design, natural and cut lines, 3 DP; leaves the Output tab shown.</summary>
     Private Shared Sub GridStyle()
         Dim f = frm_Outputs
