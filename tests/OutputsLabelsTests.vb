@@ -148,6 +148,20 @@ Public Class OutputsLabelsTests
         Assert.That(Dialogs.Seen.Count & "|" & String.Join("|", Dialogs.Unanswered), [Is].EqualTo("1|"))
     End Sub
 
+    <Test>
+    Public Sub Pick_in_no_bay_shows_the_outputs_form_again()
+        TestDrawing.Open(Drawing)
+        Dialogs.Reset()
+        Dialogs.Answer()
+        BehindCheck.BayOutputs()
+        Dim f = frm_Outputs
+        CivilHost.Picks.Add("50,50")
+        f.Button14.PerformClick()
+        Assert.That(f.Visible, [Is].True)
+        f.Hide()
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
+    End Sub
+
     ''' <summary>Label style "Grid" made on the Styles tab: design, natural and cut lines, 3 DP; leaves the Output tab shown.</summary>
     Private Shared Sub GridStyle()
         Dim f = frm_Outputs
