@@ -219,6 +219,26 @@ Public Class OutputsLabelsTests
         Assert.That(Dialogs.Unanswered, [Is].Empty)
     End Sub
 
+    ''' <summary>A point group name not in the drawing does not matter while UsePG is off.</summary>
+    <Test>
+    Public Sub Apply_labels_without_point_groups_ignores_the_point_group_name()
+        Dim doc = TestDrawing.Open(Ground)
+        Dialogs.Reset()
+        Dialogs.Answer()
+        BehindCheck.BayOutputs()
+        TestDrawing.Grade("B1", "100.6", "1", "40,20")
+        BehindCheck.BayOutputs()
+        Dim f = frm_Outputs
+        GridStyle()
+        f.Label_Style_List.Text = "Grid"
+        f.CommandButton35.PerformClick()
+        f.Point_Group_List.Text = "Old group"
+        f.CommandButton17.PerformClick()
+        f.Hide()
+        Assert.That(doc.ModelSpace.Cast(Of Object).OfType(Of AcadMText)().Count(), [Is].GreaterThan(0))
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
+    End Sub
+
     <Test>
     Public Sub Labels_at_picked_points()
         Dim doc = TestDrawing.Open(Ground)
