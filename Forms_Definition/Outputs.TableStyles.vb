@@ -92,7 +92,7 @@ Partial Class Outputs
                 If LForm_Table_Styles(LX).Table_Name = "" And LFree_Found = False Then LFree_Slot = LX : LFree_Found = True
                 LX = LX + 1
             Loop While LX <= 122
-            LSlot = LFree_Slot
+            If LFree_Found Then LSlot = LFree_Slot
             For LX = 0 To Table_List.Items.Count - 1
                 ' A new style goes into the free slot found above. If the typed name is already in
                 ' Table_List, the user must confirm, and declining leaves every slot unchanged.
@@ -109,9 +109,13 @@ Partial Class Outputs
                     End If
                 End If
             Next
+            If LSlot = 9999 Then
+                MsgBox("No free table style slot is left. Delete a style first.")
+                Exit Sub
+            End If
             ' The name, title and style are stored before the columns are converted. If a width or
-            ' DP below is not numeric, CShort throws and the empty catch ends the handler with
-            ' these fields already written.
+            ' DP below is not numeric, CShort throws and the catch reports it and reloads the
+            ' saved styles, so these fields are discarded.
             LForm_Table_Styles(LSlot).Table_Name = Table_List.Text
             LForm_Table_Styles(LSlot).Table_Title = Table_Title.Text
             LForm_Table_Styles(LSlot).ACAD_Style = ACAD_Styles.Text
@@ -149,7 +153,8 @@ Partial Class Outputs
             Load_Output_Form()
 
         Catch ex As Exception
-
+            MsgBox("The table style could not be saved: " & ex.Message)
+            Open_Table_Styles()
         End Try
     End Sub
 
@@ -333,10 +338,11 @@ Partial Class Outputs
             aUpdate.Text = "11"
             cINDEX.Text = aGrade_List.SelectedIndex
             frm_Create_Edit_Bay.Run_Batch_Report()
+        Catch ex As Exception
+            MsgBox("The batch report could not be completed: " & ex.Message)
+        Finally
             aUpdate.Text = "0"
             ProgressBar1.Value = 0
-        Catch ex As Exception
-
         End Try
 
     End Sub
