@@ -83,6 +83,9 @@ Partial Public Class Outputs
 
     Private Sub C2_Click(eventSender As System.Object, eventArgs As System.EventArgs) Handles C2.Click
         Dim Col As Colours
+        Forms_Definition.frm_Colour_Picker.xR.Text = COL_2R.Text
+        Forms_Definition.frm_Colour_Picker.xG.Text = COL_2G.Text
+        Forms_Definition.frm_Colour_Picker.xB.Text = COL_2B.Text
         Col = Pick_Colour()
         C2.BackColor = System.Drawing.ColorTranslator.FromOle(RGB(Col.xRed, Col.xGreen, Col.xBlue))
         COL_2R.Text = Col.xRed
@@ -142,7 +145,7 @@ Partial Public Class Outputs
         ELItem.SubItems(3).Text = DP.Text
         ELItem.SubItems(4).Text = Condition.Text
         ELItem.SubItems(5).Text = Factor.Text
-        ELItem.SubItems(6).Text = DV.CheckState
+        ELItem.SubItems(6).Text = IIf(DV.CheckState = "1", "True", "False")
         ELItem.SubItems(7).Text = COL_1R.Text
         ELItem.SubItems(8).Text = COL_1G.Text
         ELItem.SubItems(9).Text = COL_1B.Text
@@ -166,9 +169,9 @@ Partial Public Class Outputs
         Dim A As Object
 
         flag = True
-        ' Cancelling the prompt returns an empty string, and that is still written as the style's
-        ' new name.
+        ' Cancelling the prompt returns an empty string, and then nothing is renamed.
         Name = InputBox("Enter new name for style.")
+        If Name = "" Then Exit Sub
 
         ' Walks a fixed 123 styles. The flag lets only the first style with the selected name be
         ' renamed.
@@ -241,6 +244,7 @@ Partial Public Class Outputs
         Try
             Apply_Labels()
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
     End Sub
