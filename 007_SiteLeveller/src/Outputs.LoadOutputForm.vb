@@ -253,7 +253,6 @@ Partial Public Class Outputs
             COL_List.Items.Add("Topsoil Cut (Area)")
             COL_List.Items.Add("Topsoil Fill (Area)")
             COL_List.Items.Add("100mm Topsoil")
-            COL_List.Items.Add("Bay Width")
             COL_List.Items.Add("Application Rate (mm)")
             COL_List.Items.Add("Flow Rate (Ml/d)")
             COL_List.Items.Add("Hours (Hrs)")
