@@ -224,6 +224,10 @@ Public Class GradeBayTests
         ' Bay name at the bay centre, once.
         Dim bt = tagged("B1BTEXT").Single()
         Assert.That({bt.TextString, bt.InsertionPoint(0), bt.InsertionPoint(1), bt.Layer}, [Is].EqualTo({"B1", 200, 200, "0"}))
+        Assert.That(labels.Any(Function(t) t.InsertionPoint(0) = 100 And t.InsertionPoint(1) = 299.5), [Is].False, "no grid point past the 20 x 20")
+        ' Calculating again replaces the grid lines of the first run.
+        g.CommandButton4.PerformClick()
+        Assert.That(Count(doc, "AcDbLine"), [Is].EqualTo(39))
         g.Hide()
     End Sub
 
