@@ -198,7 +198,7 @@ Public Class OutputsLabelsTests
         CivilHost.DrawingFile.Write(doc, file)
         Dim back = CivilHost.DrawingFile.Read(file)
         Dim labels = back.ModelSpace.Cast(Of Object).OfType(Of AcadMText)().ToList()
-        Assert.That(labels.Count, [Is].EqualTo(30), "2 bays x 5 grid points x 3 lines; the first run's labels are gone")
+        Assert.That(labels.Count, [Is].EqualTo(24), "2 bays x 4 grid points x 3 lines; the first run's labels are gone")
         Dim natural = back.Surfaces.Cast(Of Object).First(Function(o) o.Name = "Natural")
         For i = 0 To labels.Count - 1 Step 3
             Dim at = CType(labels(i).InsertionPoint, Double())
@@ -214,8 +214,9 @@ Public Class OutputsLabelsTests
             labels(i).GetXData("", t, v)
             Assert.That(v(1), [Is].EqualTo(bay))
         Next
-        ' B1 by hand: hinge (20,20) at 100.6, 1 % falling towards (40,20): at (30,20) design 100.5, natural 100.7.
-        Assert.That(labels.Select(Function(l) l.TextString).Take(6), [Is].EqualTo({"D=100.6", "N=100.603", "C=0.003", "D=100.5", "N=100.7", "C=0.2"}))
+        ' B1 by hand: hinge (20,20) at 100.6, 1 % falling towards (40,20): the first point, taken at (20.1,20.1),
+        ' design 100.599, natural 100.603; at (30,20) design 100.5, natural 100.7.
+        Assert.That(labels.Select(Function(l) l.TextString).Take(6), [Is].EqualTo({"D=100.599", "N=100.603", "C=0.004", "D=100.5", "N=100.7", "C=0.2"}))
         Assert.That(Dialogs.Unanswered, [Is].Empty)
     End Sub
 
