@@ -475,7 +475,7 @@ Partial Public Class Grade_Feature_Line
 
         ' The mode is read from the label text, which must match exactly, spaces included.
         If Change_GS.Text = "Slope           -1:" Then
-            Slope = (1 / a_Slope1.Text) * 100
+            Slope = 1 / a_Slope1.Text
         Else
             ' a_Grade holds a percent, so a grade of 2 becomes 0.02 height per unit of distance.
             Slope = CDbl(a_Grade.Text) / 100
@@ -525,7 +525,7 @@ Partial Public Class Grade_Feature_Line
         Dim Slope As Double
 
         If Change_GS.Text = "Slope           -1:" Then
-            Slope = (1 / a_Slope1.Text) * 100
+            Slope = 1 / a_Slope1.Text
         Else
             Slope = CDbl(a_Grade.Text) / 100
         End If
