@@ -231,6 +231,29 @@ Public Class GradeBayTests
         g.Hide()
     End Sub
 
+    ''' <summary>An all-cut pad at 5 on 250..350: no fill, so both centroid markers stay on this bay, not on an earlier one.</summary>
+    <Test>
+    Public Sub Centroids_of_a_bay_with_no_fill()
+        Dim doc = OpenBay(bay:="250,250,0;350,250,0;350,350,0;250,350,0")
+        Dim g = frm_Grade_Feature_Line
+        g.Hinge_Point_Z.Text = "5"
+        g.a_Grade.Text = "0"
+        CivilHost.Picks.Add("250.5,250.5")
+        g.CommandButton3.PerformClick()
+        CivilHost.Picks.Add("350,250")
+        g.CommandButton10.PerformClick()
+        With Module1.Global_Settings
+            .CF_Centroid = True : .Cut_Block = "CUT" : .Fill_Block = "FILL"
+        End With
+        Module1.Save_Global_Settings()
+        g.CommandButton4.PerformClick()
+        Assert.That(CDbl(g.To_FILL.Text), [Is].EqualTo(0))
+        Dim cf = doc.ModelSpace.Cast(Of Object)().Where(Function(e) e.ObjectName = "AcDbBlockReference").ToList()
+        Assert.That(cf.Select(Function(e) e.Name), [Is].EquivalentTo({"CUT", "FILL"}))
+        Assert.That(cf.All(Function(e) e.InsertionPoint(0) >= 250 And e.InsertionPoint(0) <= 350 And e.InsertionPoint(1) >= 250 And e.InsertionPoint(1) <= 350))
+        g.Hide()
+    End Sub
+
     ''' <summary>
     ''' With both locks off, the grade comes from the natural surface along the grade
     ''' direction (2%) and the hinge elevation from the balance search, which leaves cut/fill
