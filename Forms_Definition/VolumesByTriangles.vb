@@ -85,7 +85,7 @@ Public Class VolumesByTriangles
         Dim Tri_Counter As Integer = 0
 
         Triangle_Count = UBound(aTriangles)
-        Triangle_Count2 = (Triangle_Count - 1) / 3
+        Triangle_Count2 = ((Triangle_Count + 1) \ 9) - 1
         Triangle_Count = Triangle_Count2
 
         Backup_Triangle_Count = Triangle_Count2
@@ -148,7 +148,7 @@ Public Class VolumesByTriangles
         Dim Tri_Counter As Integer = 0
 
         Triangle_Count = UBound(aTriangles)
-        Triangle_Count2 = (Triangle_Count - 1) / 3
+        Triangle_Count2 = ((Triangle_Count + 1) \ 9) - 1
         Triangle_Count = Triangle_Count2
 
         Backup_Triangle_Count = Triangle_Count2
@@ -254,7 +254,7 @@ Public Class VolumesByTriangles
         Dim Tri_Counter As Integer = 0
 
         Triangle_Count = UBound(aTriangles)
-        Triangle_Count2 = (Triangle_Count - 1) / 3
+        Triangle_Count2 = ((Triangle_Count + 1) \ 9) - 1
         Triangle_Count = Triangle_Count2
 
         Backup_Triangle_Count = Triangle_Count2
@@ -372,7 +372,7 @@ Public Class VolumesByTriangles
         Tri_Counter = 0
 
         Triangle_Count = UBound(aTriangles)
-        Triangle_Count2 = (Triangle_Count - 1) / 3
+        Triangle_Count2 = ((Triangle_Count + 1) \ 9) - 1
         Triangle_Count = Triangle_Count2
 
         Backup_Triangle_Count = Triangle_Count2
@@ -775,6 +775,7 @@ Public Class VolumesByTriangles
             sw = New System.IO.StreamWriter("c:\bestfitcheck.txt")
 
         End If
+        Try
 
 
         Best_CF_Ratio = 100
@@ -891,7 +892,9 @@ Public Class VolumesByTriangles
         If Result_Found = False Then
             Best_Increment = Lowest_Increment
         End If
+        Finally
         If System.IO.File.Exists("c:\bestfitcheck.txt") = True Then sw.Close()
+        End Try
     End Sub
     ''' <summary>
     ''' Searches grades rather than levels. It stops shortly after the first grade that meets the
