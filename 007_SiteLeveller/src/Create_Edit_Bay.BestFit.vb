@@ -154,16 +154,14 @@ Partial Public Class Create_Edit_Bay
 
                 Call frm_VolTri.Calculate_Volumes(aTotal_FILL_Balance, aTotal_CUT_Balance)
 
-                ' This row is written before the percentage is recomputed, so its percentage
-                ' column carries the previous trial's figure. The hinge and grade columns show the
-                ' best fit found so far, not this trial.
+                ' This row shows this trial's percentage, hinge and grade.
                 BFReport = frm_BestFit_Report.BF_Report.Items.Add(aOuterGradeLoop)
 
                 BFReport.SubItems.Add(FormatNumber(aTotal_CUT_Balance, Global_Settings.Decimal_Places))
                 BFReport.SubItems.Add(FormatNumber(aTotal_FILL_Balance, Global_Settings.Decimal_Places))
-                BFReport.SubItems.Add(FormatNumber(Math.Abs(aPercentage_Balance - 100), Global_Settings.Decimal_Places))
-                BFReport.SubItems.Add(FormatNumber((OldHinge_Point_Z + aMemz_Hinge_Offset), Global_Settings.Decimal_Places))
-                BFReport.SubItems.Add(FormatNumber(aBest_Grade, Global_Settings.Decimal_Places))
+                BFReport.SubItems.Add(FormatNumber(Math.Abs((Math.Min(Math.Abs(aTotal_CUT_Balance), Math.Abs(aTotal_FILL_Balance)) / Math.Max(Math.Abs(aTotal_CUT_Balance), Math.Abs(aTotal_FILL_Balance)) * 100) - 100), Global_Settings.Decimal_Places))
+                BFReport.SubItems.Add(FormatNumber((OldHinge_Point_Z + aMemz_Elevation), Global_Settings.Decimal_Places))
+                BFReport.SubItems.Add(FormatNumber(frm_Grade_Feature_Line.a_Grade.Text, Global_Settings.Decimal_Places))
                 BFReport.SubItems.Add(FormatNumber((aTotal_FILL_Balance + aTotal_CUT_Balance), Global_Settings.Decimal_Places))
 
                 If IsNumeric(frm_Grade_Feature_Line.Import_Export.Text) = False Then
