@@ -132,6 +132,12 @@ Public Class GradeBayTests
         For Each f In {"B1.dat", "B1.txt", "Calc_Settings.dat"}
             Assert.That(IO.File.Exists(TestDrawing.SL(doc, f)), f)
         Next
+        ' Label output removes only this bay's labels: MText of another application, with a single
+        ' XData value, stays.
+        Dim other = doc.ModelSpace.AddMText(New Double() {0, 0, 0}, 10, "other")
+        other.SetXData(New Short() {1001}, New Object() {"OTHER"})
+        g.CommandButton12.PerformClick()
+        Assert.That(doc.ModelSpace.Cast(Of Object)().Contains(other), "another application's MText kept")
         Dim cut = g.To_CUT.Text
         g.CommandButton5.PerformClick()
         Assert.That(g.Visible, [Is].False)
