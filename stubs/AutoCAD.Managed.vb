@@ -97,6 +97,10 @@ Namespace Autodesk.AutoCAD.EditorInput
         Public Function StartUserInteraction(window As IntPtr) As EditorUserInteraction
             Return New EditorUserInteraction
         End Function
+
+        Public Sub WriteMessage(message As String, ParamArray parameter As Object())
+            Console.Write(String.Format(message, parameter))
+        End Sub
     End Class
 
     Public Class EditorUserInteraction
