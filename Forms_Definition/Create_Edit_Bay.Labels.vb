@@ -209,6 +209,7 @@ ByRef Single_Point As Boolean, ByRef Apply_Extra_Labels As Boolean, ByVal Delete
                     Dim All_Control As Integer = -1 'This has been added because in cases where both k and k-1 equal zero unwanted labels were appearing.
 
                     Dim Last_Control As Integer = -1
+                    Write_Label_Flag = False
 
                     ' Names are compared exactly, case and spelling included, against the strings
                     ' held in the label style. A name matching none of them leaves Value as the
@@ -223,9 +224,8 @@ ByRef Single_Point As Boolean, ByRef Apply_Extra_Labels As Boolean, ByVal Delete
                             Volume0 = Design_Elevation - Natural_Elevation
                             Value = Volume0
 
-                            ' Write_Label_Flag is only ever set to True and never cleared. After
-                            ' the first cut or fill entry, every later entry and point also has
-                            ' its value made absolute.
+                            ' Write_Label_Flag is cleared at each entry, so only this cut or fill
+                            ' entry has its value made absolute.
                             Write_Label_Flag = True
 
                             If k = LForm_Label_Styles(LSI).Entry_NO Then
