@@ -13,8 +13,8 @@ Partial Public Class Create_Edit_Bay
     ''' <summary>
     ''' For each bay in BR_List this adds a Current row, an optional Best Fit row and one row per
     ''' alternate grade, then restores the bay's grade and hinge elevation. Any exception outside
-    ''' the per-row handlers ends the whole batch, but the report is still shown with the rows built
-    ''' so far.
+    ''' the per-row handlers ends the whole batch with a message, and the report is still shown with
+    ''' the rows built so far.
     ''' </summary>
     Public Function Run_Batch_Report()
 
@@ -71,8 +71,9 @@ Partial Public Class Create_Edit_Bay
                 Dim j As Integer
                 Dim oFeatureSS As Acad.AcadSelectionSet = Nothing
                 ' When several feature lines share the bay name, the last one found wins. When
-                ' none match, oFeature keeps the value it already had.
+                ' none match, the bay is skipped.
                 oFeatureSS = frm_Grade_Feature_Line.SetSelection("*FEATURE*")
+                frm_Grade_Feature_Line.oFeature = Nothing
                 Dim oObject
                 Dim ObjectName As String
                 For j = 0 To oFeatureSS.Count - 1
@@ -86,6 +87,10 @@ Partial Public Class Create_Edit_Bay
                         End If
                     End If
                 Next
+                If frm_Grade_Feature_Line.oFeature Is Nothing Then
+                    MsgBox("No feature line found for bay " & frm_Outputs.BR_List.Items(i).Text & ".")
+                    Continue For
+                End If
 
 
                 frm_Grade_Feature_Line.Load_Bay(frm_Outputs.BR_List.Items(i).Text)
@@ -217,8 +222,6 @@ Partial Public Class Create_Edit_Bay
                     frm_Grade_Feature_Line.Create_Surface.CheckState = CheckState.Unchecked
                     Volume_Current = frm_Grade_Feature_Line.Calculate_Volumes(frm_Grade_Feature_Line.Design_Surface.Text, frm_Grade_Feature_Line.Natural_Surface.Text)
 
-                    Base_Grade = frm_Grade_Feature_Line.a_Grade.Text
-
                     Current = CStr(1 / frm_Grade_Feature_Line.a_Grade.Text * 100.0#)
                     Current = Round(Current, 0, MidpointRounding.AwayFromZero)
                     ' A failure here skips only this alternate. A row that was already added may
@@ -267,7 +270,7 @@ Partial Public Class Create_Edit_Bay
             Next
 
         Catch ex As Exception
-
+            MsgBox("Batch report stopped at bay " & (i + 1) & ", the report is incomplete: " & ex.Message)
         End Try
 
         ' This runs even after an error, so the report always opens.
