@@ -218,4 +218,16 @@ Public Class BatchReportTests
         r.Hide()
         frm_Outputs.Hide()
     End Sub
+
+    ''' <summary>A bay whose feature line is gone is left out with a message, not graded on the previous bay's feature line.</summary>
+    <Test>
+    Public Sub A_bay_without_its_feature_line_is_skipped()
+        Dim doc = GradedBays()
+        doc.ModelSpace.Cast(Of Object)().First(Function(e) e.ObjectName = "AeccDbFeatureLine" AndAlso e.Name = "B2").Delete()
+        Dim r = RunBatch()
+        Assert.That(Enumerable.Range(0, r.Batch_Output.Items.Count).Select(Function(i) Row(r, i)(0)), [Is].EqualTo({"B1", "B1", "B1", "B1"}))
+        Assert.That(Dialogs.Unanswered.Count, [Is].EqualTo(1), String.Join("|", Dialogs.Unanswered))
+        r.Hide()
+        frm_Outputs.Hide()
+    End Sub
 End Class
