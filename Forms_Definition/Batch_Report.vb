@@ -51,6 +51,7 @@ Partial Public Class Batch_Report
         Dim c As AeccLandFeatureLine
         Dim oObj As Object
         Dim oEntity As Object
+        Dim Surface_State As System.Windows.Forms.CheckState = frm_Grade_Feature_Line.Create_Surface.CheckState
 
         oAcadApp = ThisDrawing.Application
 
@@ -82,18 +83,23 @@ Partial Public Class Batch_Report
                 Dim n As Integer
 
                 objs = frm_Grade_Feature_Line.SetSelection("*FEATURE*")
+                frm_Grade_Feature_Line.oFeature = Nothing
                 For n = 0 To objs.Count - 1
                     oEntity = objs.Item(n)
                     Obj_Name = oEntity.ObjectName
                     If Obj_Name = "AeccDbFeatureLine" Then
                         c = oEntity
                         ' If several feature lines share the bay name, the last one found wins. If
-                        ' none does, oFeature keeps its previous value.
+                        ' none does, the row is skipped.
                         If c.Name = Batch_Output.Items(i).Text Then
                             frm_Grade_Feature_Line.oFeature = c
                         End If
                     End If
                 Next n
+                If frm_Grade_Feature_Line.oFeature Is Nothing Then
+                    MsgBox("No feature line found for bay " & Batch_Output.Items(i).Text & ".")
+                    Continue For
+                End If
 
                 frm_Grade_Feature_Line.Load_Bay(Batch_Output.Items(i).Text)
                 frm_Grade_Feature_Line.Create_Surface.CheckState = System.Windows.Forms.CheckState.Checked
@@ -124,7 +130,7 @@ Partial Public Class Batch_Report
                 frm_Grade_Feature_Line.Save_Grade_Form()
             End If
         Next
-        frm_Grade_Feature_Line.Create_Surface.CheckState = System.Windows.Forms.CheckState.Checked
+        frm_Grade_Feature_Line.Create_Surface.CheckState = Surface_State
         Me.Text = "Batch Report"
     End Sub
 
@@ -207,14 +213,12 @@ Partial Public Class Batch_Report
         Dim Z As Double
         Dim Best_Line As Integer
 
-        Best_Bay = Batch_Output.Items(2).Text
-        Best_Z = Batch_Output.Items(2).SubItems(12).Text
-        Batch_Output.Items(2).Checked = True
-        Best_Line = 2
-        For i = 3 To Batch_Output.Items.Count - 1
+        Best_Bay = ""
+        Best_Line = -1
+        For i = 0 To Batch_Output.Items.Count - 1
             b = True
             If Batch_Output.Items(i).SubItems(13).Text = "Best Fit" Or Batch_Output.Items(i).SubItems(13).Text = "Current" Then b = False
-            If Batch_Output.Items(i).Text = Best_Bay And b = True Then
+            If Best_Line >= 0 And Batch_Output.Items(i).Text = Best_Bay And b = True Then
                 ' The column 12 text is converted to Double implicitly, so a non-numeric value
                 ' throws here.
                 Z = Batch_Output.Items(i).SubItems(12).Text
