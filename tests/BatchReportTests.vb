@@ -230,4 +230,25 @@ Public Class BatchReportTests
         r.Hide()
         frm_Outputs.Hide()
     End Sub
+
+    ''' <summary>Best Alternative with Include Best Fit off and one alternate grade (rows Current, 1 % per bay) ticks each bay's 1 % row.</summary>
+    <Test>
+    Public Sub Best_alternative_without_best_fit_rows()
+        GradedBays()
+        BehindCheck.BayOutputs()
+        Dim o = frm_Outputs
+        o.TabControl1.SelectedTab = o.TabPage4
+        o.Alternate_Grades_List.Items.Clear()
+        o.Alternate_Grade.Text = "1" : o.CommandButton60.PerformClick()
+        o.IncludeBF.Checked = False
+        o.CommandButton57.PerformClick()
+        o.CommandButton56.PerformClick()
+        Dim r = frm_Batch_Report
+        r.Bay_Select.SelectedItem = "Current"
+        r.Bay_Select.SelectedItem = "Best Alternative"
+        Assert.That(r.Batch_Output.CheckedIndices.Cast(Of Integer)().Select(Function(i) Row(r, i)(0) & " " & Row(r, i)(13)), [Is].EqualTo({"B1 1%", "B2 1%"}))
+        o.IncludeBF.Checked = True
+        r.Hide()
+        o.Hide()
+    End Sub
 End Class
