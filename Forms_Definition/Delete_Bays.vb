@@ -369,8 +369,8 @@ Partial Public Class Delete_Bays
     End Sub
 
     ''' <summary>
-    ''' Fills the site list and selects the first site. AeccXSites.Item(0) raises an error when the
-    ''' drawing has no sites.
+    ''' Fills the site list and selects the first site; with no site in the drawing the list stays
+    ''' empty.
     ''' </summary>
     Function Init()
 
@@ -393,7 +393,7 @@ Partial Public Class Delete_Bays
         For Each AeccXSite In AeccXSites
             Site_List.Items.Add(AeccXSite.Name)
         Next
-        Site_List.Text = AeccXSites.Item(0).Name
+        If AeccXSites.Count > 0 Then Site_List.Text = AeccXSites.Item(0).Name
 
     End Function
 

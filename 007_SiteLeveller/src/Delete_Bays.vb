@@ -340,7 +340,7 @@ Partial Public Class Delete_Bays
 
     End Sub
     ''' <summary>
-    ''' Fills Site_List with every site name. Sites.Item(0) throws when the drawing has no sites.
+    ''' Fills Site_List with every site name; with no site in the drawing the list stays empty.
     ''' </summary>
     Public Function Init()
         Dim Acadapp As Autodesk.AutoCAD.Interop.AcadApplication = ThisDrawing.Application
@@ -364,7 +364,7 @@ Partial Public Class Delete_Bays
         Next
         ' Setting Text to a listed name selects that entry. This raises SelectedIndexChanged,
         ' which fills ListBox1.
-        Site_List.Text = Sites.Item(0).Name
+        If Sites.Count > 0 Then Site_List.Text = Sites.Item(0).Name
 
     End Function
 
