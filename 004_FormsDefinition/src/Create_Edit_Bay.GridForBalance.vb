@@ -113,7 +113,7 @@ Partial Public Class Create_Edit_Bay
                 Temp_Boundary(Next_Grid_Index) = Vertex(0)
                 Temp_Boundary(Next_Grid_Index + 1) = Vertex(1)
                 Next_Grid_Index = Next_Grid_Index + 2
-                If j = 1 Then
+                If j = 0 Then
                     XMAX = Vertex(0)
                     XMIN = Vertex(0)
                     YMAX = Vertex(1)
