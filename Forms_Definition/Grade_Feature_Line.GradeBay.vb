@@ -118,6 +118,11 @@ Partial Public Class Grade_Feature_Line
             End If
         Next
 
+        If Not Found_Feature_Line Then
+            MsgBox("Feature line " & aFeature_Line_Name & " not found, exit.")
+            Exit Function
+        End If
+
         If Hinge_Point_Index = 0 Then
             Point_Index = 0
         Else
@@ -196,7 +201,7 @@ Partial Public Class Grade_Feature_Line
         Bearing_line_1.Delete()
 
         'Move from the hinge point along the gradient
-        If GX1 < GX2 And GY1 < GY2 Then
+        If GX1 <= GX2 And GY1 < GY2 Then
             FY = Feature_Line_Points(Point_Index + 1) - 5000
             FX = Feature_Line_Points(Point_Index) - 5000 / The_Gradient
         End If
@@ -211,7 +216,7 @@ Partial Public Class Grade_Feature_Line
             FX = Feature_Line_Points(Point_Index) + 5000 / The_Gradient
         End If
 
-        If GX1 < GX2 And GY1 > GY2 Then
+        If GX1 <= GX2 And GY1 > GY2 Then
             FY = Feature_Line_Points(Point_Index + 1) + 5000
             FX = Feature_Line_Points(Point_Index) + 5000 / The_Gradient
         End If
@@ -355,13 +360,13 @@ Partial Public Class Grade_Feature_Line
 
             oSurface.Update()
 
-            ' A single existing boundary is removed before the new outer boundary is added.
+            ' Existing boundaries are removed before the new outer boundary is added.
             If oSurface.Boundaries.Count > 0 Then
                 If oSurface.Boundaries.Count = 1 Then
                     oSurface.Boundaries.Remove(0, AeccDeleteDefinitionFromType.aeccDeleteFromSurface)
                 Else
                     For Boundary_Counter = 0 To oSurface.Boundaries.Count - 1
-                        oSurface.Boundaries.Remove(Index_Feat_Line, AeccDeleteDefinitionFromType.aeccDeleteFromDrawingAndSurface)
+                        oSurface.Boundaries.Remove(0, AeccDeleteDefinitionFromType.aeccDeleteFromDrawingAndSurface)
                     Next
                 End If
             End If
