@@ -102,6 +102,18 @@ Public Class GradeBayTests
         g.Hide()
     End Sub
 
+    ''' <summary>Grade_Bay with the direction point due north of the hinge (same X) grades along Y.</summary>
+    <Test>
+    Public Sub Grade_a_bay_due_north()
+        Dim doc = OpenBay()
+        Dim g = frm_Grade_Feature_Line
+        g.GA_X.Text = "300" : g.GA_Y.Text = "300"
+        g.Grade_Bay("B1", 1, 300, 300, 5, -2, 16, "B1")
+        ' Hinge (300,100) at 16, rising 2% towards the north: 20 at y = 300.
+        Assert.That(Z(g), [Is].EqualTo({16, 16, 20, 20, 16}).Within(0.01))
+        g.Hide()
+    End Sub
+
     ''' <summary>
     ''' A level pad at 14 typed on the form, with bay elevations switched on. Cut and fill by
     ''' hand: 200 * integral over x = 200..300 of (0.02x - 4) = 20000 each way; 4 ha.
