@@ -48,10 +48,12 @@ Partial Public Class Grade_Feature_Line
         End If
 
 
-        ' When the file is absent, Save_Grade_Form runs before the read. FileOpen in Input mode
-        ' fails if the file still does not exist afterwards.
+        ' When the file is absent, the current form is saved, then saved again under
+        ' Feature_Line1 so that the file read below exists.
         If PathExists(FULL_NAME, True) = True Then
         Else
+            Save_Grade_Form()
+            Feature_Line.Text = Feature_Line1
             Save_Grade_Form()
         End If
 
@@ -386,6 +388,7 @@ Partial Public Class Grade_Feature_Line
         To_CUT.Text = Store_To_CUT
         To_FILL.Text = Store_To_FILL
         Import_Export.Text = Store_Import_Export
+        aCenter_X.Text = Store_aCenter_X
         aCenter_Y.Text = Store_aCenter_Y
 
         Defined_BDY.Text = Store_Defined_BDY
@@ -436,9 +439,9 @@ Partial Public Class Grade_Feature_Line
             NV_Text.ForeColor = System.Drawing.ColorTranslator.FromOle(128)       '128 = red
         End If
 
-        ' The loaded backup is written out again before Feature_Line is set to Feature_Line1.
-        Save_Grade_Form()
+        ' The loaded backup is written out again to Feature_Line1's file.
         Feature_Line.Text = Feature_Line1
+        Save_Grade_Form()
 
 
     End Function
@@ -559,6 +562,7 @@ Partial Public Class Grade_Feature_Line
         If g_oCivilApp Is Nothing Then
             MsgBox("Error creating AeccXUiLand.AeccApplication.13.3, exit.")
             Civil_App_Ok = False
+            Exit Function
         End If
 
         g_oDocument = g_oCivilApp.ActiveDocument
@@ -679,7 +683,7 @@ Partial Public Class Grade_Feature_Line
     ''' <summary>
     ''' The order is: switch to grade mode, reload and save the settings, run Grade_Bay with a zero
     ''' height, save, build the grid, find the best fit, then save and calculate volumes. Any
-    ''' exception ends the run silently, leaving the caption at its last status.
+    ''' exception ends the run with its message and the caption reset.
     ''' </summary>
     Public Function Best_Fit_Grade()
 
@@ -762,7 +766,8 @@ Partial Public Class Grade_Feature_Line
             Temp4.Text = Hinge_Point_Ch.SelectedIndex
             Save_Grade_Form()
         Catch ex As Exception
-
+            Text = "Create/Edit Bay"
+            MsgBox(ex.Message)
         End Try
 
     End Function
