@@ -114,6 +114,20 @@ Public Class GradeBayTests
         g.Hide()
     End Sub
 
+    ''' <summary>Height_Via_Grade gives the same height for a slope of 1:50 as for a grade of 2%.</summary>
+    <Test>
+    Public Sub Height_via_grade_in_slope_mode()
+        OpenBay()
+        Dim g = frm_Grade_Feature_Line
+        g.Hinge_Point_Z.Text = "100" : g.a_Grade.Text = "2" : g.a_Slope1.Text = "50"
+        ' (0,0) is 7.071 from the line y = 10 - x along gradient 1: 100 + 0.02 * (7.071 - 1).
+        Assert.That(g.Height_Via_Grade(1, 10, 1, -1, 0, 0), [Is].EqualTo(100.12))
+        g.Change_GS.Text = "Slope           -1:"
+        Assert.That(g.Height_Via_Grade(1, 10, 1, -1, 0, 0), [Is].EqualTo(100.12))
+        Assert.That(g.Height_Via_Grade_NO_ADD(1, 10, 1, -1, 0, 0), [Is].EqualTo(100.1214).Within(0.0001))
+        g.Hide()
+    End Sub
+
     ''' <summary>
     ''' A level pad at 14 typed on the form, with bay elevations switched on. Cut and fill by
     ''' hand: 200 * integral over x = 200..300 of (0.02x - 4) = 20000 each way; 4 ha.
