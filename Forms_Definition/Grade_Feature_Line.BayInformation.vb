@@ -23,8 +23,8 @@ Partial Public Class Grade_Feature_Line
 
         ' File number 1 is also used by Save_Current_Bay_Information, so it must be closed before
         ' that method runs. The 26 Input calls read comma-delimited fields in the order WriteLine
-        ' writes them there. A file with fewer fields makes Input throw, and this method has no
-        ' handler.
+        ' writes them there. A file with fewer fields makes Input throw; file number 1 is then
+        ' closed and the error passed on.
         FileOpen(1, BaySettings_Path & System.IO.Path.DirectorySeparatorChar & Bay_Name & ".txt", OpenMode.Input)
         Dim aBay1_Design_Surface As String
         Dim aBay1_Max_Elevation As String
@@ -56,6 +56,7 @@ Partial Public Class Grade_Feature_Line
         ' This read order must match the WriteLine argument order in Save_Current_Bay_Information
         ' field for field. A field added to one method has to be added at the same position in the
         ' other.
+        Try
         Input(1, aBay1_Design_Surface)
         Input(1, aBay1_Max_Elevation)
         Input(1, aBay1_Min_Elevation)
@@ -85,6 +86,10 @@ Partial Public Class Grade_Feature_Line
         Input(1, aBay1_NoLabels)
 
         FileClose(1)
+        Catch ex As Exception
+            FileClose(1)
+            Throw
+        End Try
 
         ' Only slot 1 of Bays is filled, so loading a bay replaces whatever bay was held before.
         Bays(1).Design_Surface = aBay1_Design_Surface
@@ -166,9 +171,9 @@ Partial Public Class Grade_Feature_Line
 
             FileClose(1)
         Catch ex As Exception
-            ' Closing file number 1 on failure keeps the number free for the next FileOpen(1). The
-            ' error itself is dropped, so a failed save gives no message.
+            ' Closing file number 1 on failure keeps the number free for the next FileOpen(1).
             FileClose(1)
+            MsgBox(ex.Message)
         End Try
 
     End Function
@@ -220,8 +225,8 @@ Partial Public Class Grade_Feature_Line
 
 
             ' The steps run in order: grid, volume surface, output, deletion of the "<feature
-            ' line>_Volume" surface, then save. An error at any step skips all later ones
-            ' silently, including the deletion and the bay save.
+            ' line>_Volume" surface, then save. An error at any step skips all later ones; the
+            ' Catch deletes the volume surface and shows the error.
             Try
 
                 frm_Create_Edit_Bay.Test_Add = 0
@@ -234,7 +239,11 @@ Partial Public Class Grade_Feature_Line
                 Save_Current_Bay_Information()
 
             Catch ex As Exception
-
+                Try
+                    frm_Create_Edit_Bay.Delete_Volume_Surface(frm_Grade_Feature_Line.Feature_Line.Text & "_Volume")
+                Catch
+                End Try
+                MsgBox(ex.Message)
             End Try
         Else
             MsgBox("No Grade Angle has been set.", , "Create/Edit Bay")
@@ -281,6 +290,7 @@ Partial Public Class Grade_Feature_Line
         If System.IO.File.Exists(Settings_Path & System.IO.Path.DirectorySeparatorChar & "AlternateGrades.txt") Then
             Dim textFilePath As String = Settings_Path & System.IO.Path.DirectorySeparatorChar & "AlternateGrades.txt"
             StrmRd1 = New System.IO.StreamReader(textFilePath)
+            Try
 
             Do
                 A_GA = StrmRd1.ReadLine
@@ -298,6 +308,9 @@ Partial Public Class Grade_Feature_Line
                 End If
 
             Loop Until A_GA Is Nothing
+            Finally
+                StrmRd1.Close()
+            End Try
 
         Else
             ' Without the file, the grade is returned unchanged.
@@ -556,7 +569,12 @@ Partial Public Class Grade_Feature_Line
         Try
             Me.Hide()
 #Disable Warning BC42016 ' Conversion from 'Object' to 'Double()' is narrowing
-            aPoint = ThisDrawing.Utility.GetPoint(Type.Missing, "Pick Point Inside Bay: ")
+            Try
+                aPoint = ThisDrawing.Utility.GetPoint(Type.Missing, "Pick Point Inside Bay: ")
+            Catch ex As Exception
+                Me.Show()
+                Exit Sub
+            End Try
 #Enable Warning BC42016 ' Conversion from 'Object' to 'Double()' is narrowing
 
 
@@ -594,7 +612,7 @@ Partial Public Class Grade_Feature_Line
             End If
         End Try
 
-        ' When no bay contains the point, nothing is loaded and the form is not shown again here.
+        ' When no bay contains the point, nothing is loaded and the form is shown again.
         If aSurface = True Then
             EntitySS = Nothing
 
@@ -632,6 +650,8 @@ Partial Public Class Grade_Feature_Line
 
             End Try
 
+        Else
+            Me.Show()
         End If
 
 
