@@ -99,6 +99,13 @@ Public Class GradeBayTests
         CivilHost.Picks.Add("100.5,300.5")
         g.CommandButton3.PerformClick()
         Assert.That(g.Hinge_Point_Ch.Text, [Is].EqualTo("600.000"))
+        ' The bay picker: a cancelled pick, or a pick outside every bay, brings the form back.
+        CivilHost.Picks.Add("ESC")
+        g.Button1.PerformClick()
+        Assert.That(g.Visible, "grading form back after a cancelled bay pick")
+        CivilHost.Picks.Add("1000,1000")
+        g.Button1.PerformClick()
+        Assert.That(g.Visible, "grading form back after a pick outside every bay")
         g.Hide()
     End Sub
 
