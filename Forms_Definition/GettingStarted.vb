@@ -85,8 +85,7 @@ Public Class GettingStarted
         ' Check that the Label Style exists.
         For r = 0 To 122
             If Global_Settings.BA_Arrow = LForm_Bay_Arrow_Styles(r).Bay_Arrow_Name Then
-                ' If no style matches, this stays 0, so the block checks below use entry 0's block
-                ' names.
+                ' If no style matches, this stays 0, and the block checks below are skipped.
                 BayArrow_Num = r
                 LabelStyle_Found = True
             End If
@@ -97,8 +96,11 @@ Public Class GettingStarted
             Any_Missing = True
         End If
 
-        ' Reused as the found flag for aBlock.
-        LabelStyle_Found = False
+        ' Reused as the found flag for aBlock. A missing style has no blocks to report.
+        LabelStyle_Found = Any_Missing
+        aBlock2_Found = Any_Missing
+        aBlock3_Found = Any_Missing
+        aBlock4_Found = Any_Missing
         ' Check that the bay arrow blocks exist in the current drawing.
         For Each oBlock In AeccDoc.blocks
             If oBlock.name = LForm_Bay_Arrow_Styles(BayArrow_Num).aBlock Then
