@@ -155,9 +155,10 @@ Public Class FlowRate_Selection
                 WriteLine(1, Flow_Rate_List.Items(i).SubItems(1).Text)
             Next i
 
-            FileClose(1)
         Catch ex As Exception
             MsgBox("Error saving file." + vbNewLine + ex.Message, MsgBoxStyle.Critical)
+        Finally
+            FileClose(1)
         End Try
 
         ' This runs even after a failed save.
@@ -189,6 +190,7 @@ Public Class FlowRate_Selection
 
         End Try
 
+        Try
         FileOpen(1, foldername & System.IO.Path.DirectorySeparatorChar & "Flow_Rate.dat", OpenMode.Input)
         Input(1, nbays)
         For i = 0 To nbays - 1
@@ -201,7 +203,9 @@ Public Class FlowRate_Selection
 
         Next i
 
-        FileClose(1)
+        Finally
+            FileClose(1)
+        End Try
 
     End Function
 End Class
