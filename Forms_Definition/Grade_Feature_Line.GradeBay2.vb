@@ -249,9 +249,9 @@ Grade_Point_11_X:
 
                 ' The far point lies 5000 units in Y beyond the hinge, on the line towards the
                 ' grade point, with X offset 5000 / slope. Z_0 holds the hinge Y, not an
-                ' elevation. If the grade point matches the hinge X or Y, no branch runs and both
-                ' values stay 0.
-                If X_0 < Hinge_X And Y_0 < Z_0 Then
+                ' elevation. A grade point with the hinge X takes the side from Y alone; if Y_0
+                ' matches the hinge Y, no branch runs and both values stay 0.
+                If X_0 <= Hinge_X And Y_0 < Z_0 Then
                     Slave_End_Pt = Slave_Voids(Boundary_Number + 1) - 5000
                     Slave_Start_Pt = Slave_Voids(Boundary_Number) - (5000 / Feature_Line_Slope)
                 End If
@@ -263,7 +263,7 @@ Grade_Point_11_X:
                     Slave_End_Pt = Slave_Voids(Boundary_Number + 1) + 5000
                     Slave_Start_Pt = Slave_Voids(Boundary_Number) + (5000 / Feature_Line_Slope)
                 End If
-                If X_0 < Hinge_X And Y_0 > Z_0 Then
+                If X_0 <= Hinge_X And Y_0 > Z_0 Then
                     Slave_End_Pt = Slave_Voids(Boundary_Number + 1) + 5000
                     Slave_Start_Pt = Slave_Voids(Boundary_Number) + (5000 / Feature_Line_Slope)
                 End If
