@@ -175,8 +175,8 @@ Partial Public Class Grade_Feature_Line
 
             ' These four cases pick the far point 5000 units in Y past the hinge, toward GA, on
             ' the gradient line. With gradient 2 that is hinge + (2500, 5000). If GA X equals
-            ' hinge X, no case matches and FY1 and FnewZTmp stay 0.
-            If Fx3 < Fy3 And FnewY < FX1 Then
+            ' hinge X, the side is chosen from Y alone.
+            If Fx3 <= Fy3 And FnewY < FX1 Then
                 FnewZTmp = pts(Hinge_Pointx + 1) - 5000
                 FY1 = pts(Hinge_Pointx) - (5000 / Fnewgrad)
             End If
@@ -191,7 +191,7 @@ Partial Public Class Grade_Feature_Line
                 FY1 = pts(Hinge_Pointx) + (5000 / Fnewgrad)
             End If
 
-            If Fx3 < Fy3 And FnewY > FX1 Then
+            If Fx3 <= Fy3 And FnewY > FX1 Then
                 FnewZTmp = pts(Hinge_Pointx + 1) + 5000
                 FY1 = pts(Hinge_Pointx) + (5000 / Fnewgrad)
             End If
