@@ -121,6 +121,20 @@ Public Class GradeBayTests
         g.Hide()
     End Sub
 
+    ''' <summary>The direction point picked due north of the hinge: the form's calculate (Grade_Bay2) grades along Y too.</summary>
+    <Test>
+    Public Sub Grade_a_bay_due_north_from_the_form()
+        OpenBay()
+        Dim g = frm_Grade_Feature_Line
+        g.Hinge_Point_Z.Text = "16" : g.a_Grade.Text = "-2"
+        CivilHost.Picks.Add("300.5,100.5")
+        g.CommandButton3.PerformClick()
+        CivilHost.Picks.Add("300,300")
+        g.CommandButton10.PerformClick()
+        Assert.That(Z(g), [Is].EqualTo({16, 16, 20, 20, 16}).Within(0.01))
+        g.Hide()
+    End Sub
+
     ''' <summary>Height_Via_Grade gives the same height for a slope of 1:50 as for a grade of 2%.</summary>
     <Test>
     Public Sub Height_via_grade_in_slope_mode()
