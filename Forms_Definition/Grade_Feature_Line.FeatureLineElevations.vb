@@ -62,7 +62,7 @@ Partial Public Class Grade_Feature_Line
         Try
             If a_Slope1.Focused Then
                 Dim gradeValue As Double
-                gradeValue = a_Grade.Text
+                gradeValue = a_Slope1.Text
                 gradeValue = CStr(1 / a_Slope1.Text * 100)
                 a_Grade.Text = FormatNumber(gradeValue, 6, TriState.False)
             End If
@@ -75,13 +75,19 @@ Partial Public Class Grade_Feature_Line
         ' The toggle state is kept only in the button caption, so these strings, spaces included,
         ' must stay identical to the ones assigned below.
         If Change_GS.Text = "Grade            -" Then
-            a_Slope1.Text = 1 / a_Grade.Text * 100
-            a_Slope1.Text = FormatNumber(a_Slope1.Text, 4, TriState.False)
+            Dim gradeVal As Double
+            If Double.TryParse(a_Grade.Text, gradeVal) Then
+                a_Slope1.Text = 1 / gradeVal * 100
+                a_Slope1.Text = FormatNumber(a_Slope1.Text, 4, TriState.False)
+            End If
             Grade_Sign.Visible = False
             Change_GS.Text = "Slope           -1:"
         Else
-            a_Grade.Text = 1 / a_Slope1.Text * 100
-            a_Grade.Text = FormatNumber(a_Grade.Text, 4, TriState.False)
+            Dim slopeVal As Double
+            If Double.TryParse(a_Slope1.Text, slopeVal) Then
+                a_Grade.Text = 1 / slopeVal * 100
+                a_Grade.Text = FormatNumber(a_Grade.Text, 4, TriState.False)
+            End If
             Grade_Sign.Visible = True
             Change_GS.Text = "Grade            -"
         End If
