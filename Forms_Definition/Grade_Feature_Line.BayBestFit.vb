@@ -322,10 +322,12 @@ Partial Public Class Grade_Feature_Line
     Private Sub Hinge_Point_Ch_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Hinge_Point_Ch.TextChanged
         Dim i As Integer
         Dim bFound As Boolean
+        Dim hInd As Integer = 0
         bFound = False
         For i = 0 To Hinge_Point_Ch.Items.Count - 1
             If Hinge_Point_Ch.Text = Hinge_Point_Ch.Items.Item(i) Then
                 bFound = True
+                hInd = i
             End If
         Next i
         If bFound = False Then
@@ -333,8 +335,8 @@ Partial Public Class Grade_Feature_Line
             ' the value is found.
             Hinge_Point_Ch.Text = "0.000"
         End If
-        ' After the loop, i equals Items.Count, not the index of the matched item.
-        jHP.Text = i
+        ' hInd holds the index of the matched item, or 0 for the start point.
+        jHP.Text = hInd
     End Sub
     Private Sub L1_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles L1.CheckStateChanged
     End Sub
