@@ -62,7 +62,7 @@ Partial Public Class Grade_Feature_Line
         Try
             If a_Slope1.Focused Then
                 Dim gradeValue As Double
-                gradeValue = a_Grade.Text
+                gradeValue = a_Slope1.Text
                 gradeValue = CStr(1 / a_Slope1.Text * 100)
                 a_Grade.Text = FormatNumber(gradeValue, 6, TriState.False)
             End If
@@ -75,13 +75,19 @@ Partial Public Class Grade_Feature_Line
         ' The toggle state is kept only in the button caption, so these strings, spaces included,
         ' must stay identical to the ones assigned below.
         If Change_GS.Text = "Grade            -" Then
-            a_Slope1.Text = 1 / a_Grade.Text * 100
-            a_Slope1.Text = FormatNumber(a_Slope1.Text, 4, TriState.False)
+            Dim gradeVal As Double
+            If Double.TryParse(a_Grade.Text, gradeVal) Then
+                a_Slope1.Text = 1 / gradeVal * 100
+                a_Slope1.Text = FormatNumber(a_Slope1.Text, 4, TriState.False)
+            End If
             Grade_Sign.Visible = False
             Change_GS.Text = "Slope           -1:"
         Else
-            a_Grade.Text = 1 / a_Slope1.Text * 100
-            a_Grade.Text = FormatNumber(a_Grade.Text, 4, TriState.False)
+            Dim slopeVal As Double
+            If Double.TryParse(a_Slope1.Text, slopeVal) Then
+                a_Grade.Text = 1 / slopeVal * 100
+                a_Grade.Text = FormatNumber(a_Grade.Text, 4, TriState.False)
+            End If
             Grade_Sign.Visible = True
             Change_GS.Text = "Grade            -"
         End If
@@ -181,7 +187,12 @@ Partial Public Class Grade_Feature_Line
                 End If
             End If
         Next i
-        If Hinge_Point_Ch.SelectedIndex = 0 Then k = 0 Else k = (Hinge_Point_Ch.SelectedIndex + 1) * 3
+        If Points_To_Grade Is Nothing Then
+            MsgBox("No feature line named " & Feature_Line.Text & " was found in the selection.")
+            Me.Show()
+            Exit Sub
+        End If
+        If Hinge_Point_Ch.SelectedIndex = 0 Then k = 0 Else k = Hinge_Point_Ch.SelectedIndex * 3
         Point_1(0) = Points_To_Grade(k) ' This is used as the base point for the hinge point
         Point_1(1) = Points_To_Grade(k + 1)
         Point_1(2) = Points_To_Grade(k + 2)
@@ -235,6 +246,7 @@ Partial Public Class Grade_Feature_Line
         ReDim bEntityc(0)
         If Create_Surface.CheckState = CheckState.Checked Then
             On Error Resume Next
+            sName = Design_Surface.Text
             tsurfaces.Remove(sName)
             tsurface2 = tsurfaces.Item(sName)
             ' Avoid an error.

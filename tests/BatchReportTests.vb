@@ -218,4 +218,37 @@ Public Class BatchReportTests
         r.Hide()
         frm_Outputs.Hide()
     End Sub
+
+    ''' <summary>A bay whose feature line is gone is left out with a message, not graded on the previous bay's feature line.</summary>
+    <Test>
+    Public Sub A_bay_without_its_feature_line_is_skipped()
+        Dim doc = GradedBays()
+        doc.ModelSpace.Cast(Of Object)().First(Function(e) e.ObjectName = "AeccDbFeatureLine" AndAlso e.Name = "B2").Delete()
+        Dim r = RunBatch()
+        Assert.That(Enumerable.Range(0, r.Batch_Output.Items.Count).Select(Function(i) Row(r, i)(0)), [Is].EqualTo({"B1", "B1", "B1", "B1"}))
+        Assert.That(Dialogs.Unanswered.Count, [Is].EqualTo(1), String.Join("|", Dialogs.Unanswered))
+        r.Hide()
+        frm_Outputs.Hide()
+    End Sub
+
+    ''' <summary>Best Alternative with Include Best Fit off and one alternate grade (rows Current, 1 % per bay) ticks each bay's 1 % row.</summary>
+    <Test>
+    Public Sub Best_alternative_without_best_fit_rows()
+        GradedBays()
+        BehindCheck.BayOutputs()
+        Dim o = frm_Outputs
+        o.TabControl1.SelectedTab = o.TabPage4
+        o.Alternate_Grades_List.Items.Clear()
+        o.Alternate_Grade.Text = "1" : o.CommandButton60.PerformClick()
+        o.IncludeBF.Checked = False
+        o.CommandButton57.PerformClick()
+        o.CommandButton56.PerformClick()
+        Dim r = frm_Batch_Report
+        r.Bay_Select.SelectedItem = "Current"
+        r.Bay_Select.SelectedItem = "Best Alternative"
+        Assert.That(r.Batch_Output.CheckedIndices.Cast(Of Integer)().Select(Function(i) Row(r, i)(0) & " " & Row(r, i)(13)), [Is].EqualTo({"B1 1%", "B2 1%"}))
+        o.IncludeBF.Checked = True
+        r.Hide()
+        o.Hide()
+    End Sub
 End Class

@@ -99,6 +99,53 @@ Public Class GradeBayTests
         CivilHost.Picks.Add("100.5,300.5")
         g.CommandButton3.PerformClick()
         Assert.That(g.Hinge_Point_Ch.Text, [Is].EqualTo("600.000"))
+        ' The bay picker: a cancelled pick, or a pick outside every bay, brings the form back.
+        CivilHost.Picks.Add("ESC")
+        g.Button1.PerformClick()
+        Assert.That(g.Visible, "grading form back after a cancelled bay pick")
+        CivilHost.Picks.Add("1000,1000")
+        g.Button1.PerformClick()
+        Assert.That(g.Visible, "grading form back after a pick outside every bay")
+        g.Hide()
+    End Sub
+
+    ''' <summary>Grade_Bay with the direction point due north of the hinge (same X) grades along Y.</summary>
+    <Test>
+    Public Sub Grade_a_bay_due_north()
+        Dim doc = OpenBay()
+        Dim g = frm_Grade_Feature_Line
+        g.GA_X.Text = "300" : g.GA_Y.Text = "300"
+        g.Grade_Bay("B1", 1, 300, 300, 5, -2, 16, "B1")
+        ' Hinge (300,100) at 16, rising 2% towards the north: 20 at y = 300.
+        Assert.That(Z(g), [Is].EqualTo({16, 16, 20, 20, 16}).Within(0.01))
+        g.Hide()
+    End Sub
+
+    ''' <summary>The direction point picked due north of the hinge: the form's calculate (Grade_Bay2) grades along Y too.</summary>
+    <Test>
+    Public Sub Grade_a_bay_due_north_from_the_form()
+        OpenBay()
+        Dim g = frm_Grade_Feature_Line
+        g.Hinge_Point_Z.Text = "16" : g.a_Grade.Text = "-2"
+        CivilHost.Picks.Add("300.5,100.5")
+        g.CommandButton3.PerformClick()
+        CivilHost.Picks.Add("300,300")
+        g.CommandButton10.PerformClick()
+        Assert.That(Z(g), [Is].EqualTo({16, 16, 20, 20, 16}).Within(0.01))
+        g.Hide()
+    End Sub
+
+    ''' <summary>Height_Via_Grade gives the same height for a slope of 1:50 as for a grade of 2%.</summary>
+    <Test>
+    Public Sub Height_via_grade_in_slope_mode()
+        OpenBay()
+        Dim g = frm_Grade_Feature_Line
+        g.Hinge_Point_Z.Text = "100" : g.a_Grade.Text = "2" : g.a_Slope1.Text = "50"
+        ' (0,0) is 7.071 from the line y = 10 - x along gradient 1: 100 + 0.02 * (7.071 - 1).
+        Assert.That(g.Height_Via_Grade(1, 10, 1, -1, 0, 0), [Is].EqualTo(100.12))
+        g.Change_GS.Text = "Slope           -1:"
+        Assert.That(g.Height_Via_Grade(1, 10, 1, -1, 0, 0), [Is].EqualTo(100.12))
+        Assert.That(g.Height_Via_Grade_NO_ADD(1, 10, 1, -1, 0, 0), [Is].EqualTo(100.1214).Within(0.0001))
         g.Hide()
     End Sub
 
@@ -132,6 +179,12 @@ Public Class GradeBayTests
         For Each f In {"B1.dat", "B1.txt", "Calc_Settings.dat"}
             Assert.That(IO.File.Exists(TestDrawing.SL(doc, f)), f)
         Next
+        ' Label output removes only this bay's labels: MText of another application, with a single
+        ' XData value, stays.
+        Dim other = doc.ModelSpace.AddMText(New Double() {0, 0, 0}, 10, "other")
+        other.SetXData(New Short() {1001}, New Object() {"OTHER"})
+        g.CommandButton12.PerformClick()
+        Assert.That(doc.ModelSpace.Cast(Of Object)().Contains(other), "another application's MText kept")
         Dim cut = g.To_CUT.Text
         g.CommandButton5.PerformClick()
         Assert.That(g.Visible, [Is].False)
@@ -224,6 +277,33 @@ Public Class GradeBayTests
         ' Bay name at the bay centre, once.
         Dim bt = tagged("B1BTEXT").Single()
         Assert.That({bt.TextString, bt.InsertionPoint(0), bt.InsertionPoint(1), bt.Layer}, [Is].EqualTo({"B1", 200, 200, "0"}))
+        Assert.That(labels.Any(Function(t) t.InsertionPoint(0) = 100 And t.InsertionPoint(1) = 299.5), [Is].False, "no grid point past the 20 x 20")
+        ' Calculating again replaces the grid lines of the first run.
+        g.CommandButton4.PerformClick()
+        Assert.That(Count(doc, "AcDbLine"), [Is].EqualTo(39))
+        g.Hide()
+    End Sub
+
+    ''' <summary>An all-cut pad at 5 on 250..350: no fill, so both centroid markers stay on this bay, not on an earlier one.</summary>
+    <Test>
+    Public Sub Centroids_of_a_bay_with_no_fill()
+        Dim doc = OpenBay(bay:="250,250,0;350,250,0;350,350,0;250,350,0")
+        Dim g = frm_Grade_Feature_Line
+        g.Hinge_Point_Z.Text = "5"
+        g.a_Grade.Text = "0"
+        CivilHost.Picks.Add("250.5,250.5")
+        g.CommandButton3.PerformClick()
+        CivilHost.Picks.Add("350,250")
+        g.CommandButton10.PerformClick()
+        With Module1.Global_Settings
+            .CF_Centroid = True : .Cut_Block = "CUT" : .Fill_Block = "FILL"
+        End With
+        Module1.Save_Global_Settings()
+        g.CommandButton4.PerformClick()
+        Assert.That(CDbl(g.To_FILL.Text), [Is].EqualTo(0))
+        Dim cf = doc.ModelSpace.Cast(Of Object)().Where(Function(e) e.ObjectName = "AcDbBlockReference").ToList()
+        Assert.That(cf.Select(Function(e) e.Name), [Is].EquivalentTo({"CUT", "FILL"}))
+        Assert.That(cf.All(Function(e) e.InsertionPoint(0) >= 250 And e.InsertionPoint(0) <= 350 And e.InsertionPoint(1) >= 250 And e.InsertionPoint(1) <= 350))
         g.Hide()
     End Sub
 

@@ -131,6 +131,37 @@ Public Class OutputsLabelsTests
         Assert.That(Dialogs.Seen, [Is].Empty)
     End Sub
 
+    <Test>
+    Public Sub Cancelled_rename_keeps_the_style_name()
+        TestDrawing.Open(Drawing)
+        Dialogs.Reset()
+        Dialogs.Answer()
+        BehindCheck.BayOutputs()
+        GridStyle()
+        Dim f = frm_Outputs
+        f.TabControl2.SelectedTab = f.TabPage6
+        f.Object_List.Text = "Grid"
+        Dialogs.Answer(Dialogs.Click("Cancel"))
+        f.CommandButton14.PerformClick()
+        Assert.That(f.Object_List.Items.Cast(Of Object).Select(Function(o) o.ToString()), [Is].EqualTo({"Default", "Grid"}))
+        f.Hide()
+        Assert.That(Dialogs.Seen.Count & "|" & String.Join("|", Dialogs.Unanswered), [Is].EqualTo("1|"))
+    End Sub
+
+    <Test>
+    Public Sub Pick_in_no_bay_shows_the_outputs_form_again()
+        TestDrawing.Open(Drawing)
+        Dialogs.Reset()
+        Dialogs.Answer()
+        BehindCheck.BayOutputs()
+        Dim f = frm_Outputs
+        CivilHost.Picks.Add("50,50")
+        f.Button14.PerformClick()
+        Assert.That(f.Visible, [Is].True)
+        f.Hide()
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
+    End Sub
+
     ''' <summary>Label style "Grid" made on the Styles tab: design, natural and cut lines, 3 DP; leaves the Output tab shown.</summary>
     Private Shared Sub GridStyle()
         Dim f = frm_Outputs
@@ -167,7 +198,7 @@ Public Class OutputsLabelsTests
         CivilHost.DrawingFile.Write(doc, file)
         Dim back = CivilHost.DrawingFile.Read(file)
         Dim labels = back.ModelSpace.Cast(Of Object).OfType(Of AcadMText)().ToList()
-        Assert.That(labels.Count, [Is].EqualTo(30), "2 bays x 5 grid points x 3 lines; the first run's labels are gone")
+        Assert.That(labels.Count, [Is].EqualTo(24), "2 bays x 4 grid points x 3 lines; the first run's labels are gone")
         Dim natural = back.Surfaces.Cast(Of Object).First(Function(o) o.Name = "Natural")
         For i = 0 To labels.Count - 1 Step 3
             Dim at = CType(labels(i).InsertionPoint, Double())
@@ -183,8 +214,29 @@ Public Class OutputsLabelsTests
             labels(i).GetXData("", t, v)
             Assert.That(v(1), [Is].EqualTo(bay))
         Next
-        ' B1 by hand: hinge (20,20) at 100.6, 1 % falling towards (40,20): at (30,20) design 100.5, natural 100.7.
-        Assert.That(labels.Select(Function(l) l.TextString).Take(6), [Is].EqualTo({"D=100.6", "N=100.603", "C=0.003", "D=100.5", "N=100.7", "C=0.2"}))
+        ' B1 by hand: hinge (20,20) at 100.6, 1 % falling towards (40,20): the first point, taken at (20.1,20.1),
+        ' design 100.599, natural 100.603; at (30,20) design 100.5, natural 100.7.
+        Assert.That(labels.Select(Function(l) l.TextString).Take(6), [Is].EqualTo({"D=100.599", "N=100.603", "C=0.004", "D=100.5", "N=100.7", "C=0.2"}))
+        Assert.That(Dialogs.Unanswered, [Is].Empty)
+    End Sub
+
+    ''' <summary>A point group name not in the drawing does not matter while UsePG is off.</summary>
+    <Test>
+    Public Sub Apply_labels_without_point_groups_ignores_the_point_group_name()
+        Dim doc = TestDrawing.Open(Ground)
+        Dialogs.Reset()
+        Dialogs.Answer()
+        BehindCheck.BayOutputs()
+        TestDrawing.Grade("B1", "100.6", "1", "40,20")
+        BehindCheck.BayOutputs()
+        Dim f = frm_Outputs
+        GridStyle()
+        f.Label_Style_List.Text = "Grid"
+        f.CommandButton35.PerformClick()
+        f.Point_Group_List.Text = "Old group"
+        f.CommandButton17.PerformClick()
+        f.Hide()
+        Assert.That(doc.ModelSpace.Cast(Of Object).OfType(Of AcadMText)().Count(), [Is].GreaterThan(0))
         Assert.That(Dialogs.Unanswered, [Is].Empty)
     End Sub
 

@@ -15,7 +15,7 @@ Public Class ParcelTests
             "PARCEL	name=Lot 2	layer=0	site=Lots	corners=50,10,0;80,10,0;80,30,0;50,30,0",
             "PARCEL	name=Lot 3	layer=0	site=Lots	corners=10,50,0;30,50,0;30,90,0;10,90,0",
             "COGOPOINT	layer=0	number=1	x=25	y=20	z=0", "COGOPOINT	layer=0	number=2	x=20	y=70	z=0", "COGOPOINT	layer=0	number=3	x=90	y=90	z=0",
-            "POINTGROUP	handle=102	name=Labels	layer=0	points=1,2,3",
+            "POINTGROUP	handle=102	name=Labels	layer=0	points=1,3,2", ' the group's last point lies on a bay
             "BLOCK	handle=103	name=ARROW	attdef=BAY"}))
         ' The Default label style shows the design elevation.
         Dim ls = IO.Path.Combine(Module1.Settings_Path, "Label_Styles.dat")
@@ -73,6 +73,10 @@ Public Class ParcelTests
         Dim e = frm_Edit_Parcel_Entry
         Assert.That(e.Visible And e.aBay_Name.Text = "B (3)" And e.a_Grade.Text = "2.000")
         e.aBay_Name.Text = "Pad 3"
+        Dim bearing0 = e.Bearing.Text
+        CivilHost.Picks.Add("ESC") ' Esc at the first pick leaves the dialog as it was
+        e.CommandButton10.PerformClick()
+        Assert.That(e.Visible And e.Bearing.Text = bearing0)
         CivilHost.Picks.Add("30,90")
         CivilHost.Picks.Add("30,50")
         e.CommandButton10.PerformClick()
@@ -141,6 +145,16 @@ Public Class ParcelTests
         f.CommandButton4.PerformClick()
         frm_Events.CommandButton4.PerformClick()
     End Sub
+    ''' <summary>The outline's x,y,z array: clockwise gives a negative area, counter-clockwise a positive one.</summary>
+    <Test>
+    Public Sub Outline_area_sign_follows_its_direction()
+        Dim cw As Double() = {10, 10, 0, 10, 30, 0, 40, 30, 0, 40, 10, 0, 10, 10, 0}
+        Dim ccw As Double() = {10, 10, 0, 40, 10, 0, 40, 30, 0, 10, 30, 0, 10, 10, 0}
+        Dim f As New Convert_Parcel_To_Bay()
+        Assert.That({f.polyArea(cw), f.polyArea(ccw)}, [Is].EqualTo({-600, 600}))
+        f.Dispose()
+    End Sub
+
     ''' <summary>An empty Offset_Distance: CDbl fails before Parcel_To_Bay, the handler swallows it, nothing is made and the log shows only the start.</summary>
     <Test>
     Public Sub An_empty_offset_converts_nothing()

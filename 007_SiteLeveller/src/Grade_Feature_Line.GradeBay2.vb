@@ -175,8 +175,8 @@ Partial Public Class Grade_Feature_Line
 
             ' These four cases pick the far point 5000 units in Y past the hinge, toward GA, on
             ' the gradient line. With gradient 2 that is hinge + (2500, 5000). If GA X equals
-            ' hinge X, no case matches and FY1 and FnewZTmp stay 0.
-            If Fx3 < Fy3 And FnewY < FX1 Then
+            ' hinge X, the side is chosen from Y alone.
+            If Fx3 <= Fy3 And FnewY < FX1 Then
                 FnewZTmp = pts(Hinge_Pointx + 1) - 5000
                 FY1 = pts(Hinge_Pointx) - (5000 / Fnewgrad)
             End If
@@ -191,7 +191,7 @@ Partial Public Class Grade_Feature_Line
                 FY1 = pts(Hinge_Pointx) + (5000 / Fnewgrad)
             End If
 
-            If Fx3 < Fy3 And FnewY > FX1 Then
+            If Fx3 <= Fy3 And FnewY > FX1 Then
                 FnewZTmp = pts(Hinge_Pointx + 1) + 5000
                 FY1 = pts(Hinge_Pointx) + (5000 / Fnewgrad)
             End If
@@ -201,7 +201,8 @@ Partial Public Class Grade_Feature_Line
 
 
         Catch ex As Exception
-            ' VOID
+            MsgBox("Error grading feature line: " & ex.Message)
+            Exit Function
         End Try
 
         ' ************
@@ -398,14 +399,14 @@ Partial Public Class Grade_Feature_Line
             Try
 
                 ' Existing boundaries are removed so the new polyline becomes the only outer
-                ' boundary. Any failure here or in Add is swallowed.
+                ' boundary. Any failure here or in Add is reported to the user.
                 If Design_Surface.Boundaries.Count > 0 Then
 
                     If Design_Surface.Boundaries.Count = 1 Then
                         Design_Surface.Boundaries.Remove(0, AeccDeleteDefinitionFromType.aeccDeleteFromSurface)
                     Else
-                        For s = 0 To Design_Surface.Boundaries.Count - 1
-                            Design_Surface.Boundaries.Remove(i, AeccDeleteDefinitionFromType.aeccDeleteFromDrawingAndSurface) ' Remove outer border
+                        For s = Design_Surface.Boundaries.Count - 1 To 0 Step -1
+                            Design_Surface.Boundaries.Remove(s, AeccDeleteDefinitionFromType.aeccDeleteFromDrawingAndSurface) ' Remove outer border
 
                         Next
                     End If
@@ -414,7 +415,7 @@ Partial Public Class Grade_Feature_Line
 
                 boundary = Design_Surface.Boundaries.Add(en_des, "Outer", AeccBoundaryType.aeccBoundaryOuter, True, width) ' Add the new poly as the new outer poly
             Catch ex As Exception
-
+                MsgBox("Error updating surface boundary: " & ex.Message)
             End Try
 
             ' MAKE A BOUNDARY POLYLINE
