@@ -104,7 +104,7 @@ Partial Public Class Outputs
 		LItem.SubItems.Add(Factor.Text)
         ' With Option Strict Off, "1" converts to the Checked value; Indeterminate counts as False
         ' here.
-        If DV.CheckState = "1" Then
+        If DV.CheckState = CheckState.Checked Then
             LItem.SubItems.Add("True")
         Else
             LItem.SubItems.Add("False")
@@ -133,7 +133,7 @@ Partial Public Class Outputs
 		LItem.SubItems(3).Text = DP.Text
 		LItem.SubItems(4).Text = Condition.Text
 		LItem.SubItems(5).Text = Factor.Text
-        LItem.SubItems(6).Text = IIf(DV.CheckState = "1", "True", "False")
+        LItem.SubItems(6).Text = IIf(DV.CheckState = CheckState.Checked, "True", "False")
         LItem.SubItems(7).Text = COL_1R.Text
 		LItem.SubItems(8).Text = COL_1G.Text
         LItem.SubItems(9).Text = COL_1B.Text
