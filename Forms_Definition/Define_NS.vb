@@ -47,7 +47,7 @@ Partial Public Class Define_NS
 					.Description = "n-"
 				End With
 			Catch ex As Exception
-				MsgBox("No surface named """ & Surface_List.Text & """ could be found.", 48, "Site Leveller")
+				MsgBox("No surface named """ & Surface_List.Text & """ could be found.", MsgBoxStyle.Exclamation, "Site Leveller")
 				Exit Sub
 			End Try
 			Close()
