@@ -112,7 +112,7 @@ Public Class GradeBayTests
     ''' <summary>Grade_Bay with the direction point due north of the hinge (same X) grades along Y.</summary>
     <Test>
     Public Sub Grade_a_bay_due_north()
-        Dim doc = OpenBay()
+        OpenBay()
         Dim g = frm_Grade_Feature_Line
         g.GA_X.Text = "300" : g.GA_Y.Text = "300"
         g.Grade_Bay("B1", 1, 300, 300, 5, -2, 16, "B1")
