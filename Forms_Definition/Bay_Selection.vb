@@ -1323,7 +1323,7 @@ Partial Public Class Bay_Selection
 
                 Try
                     For i = 0 To acSur.Boundaries.Count - 1
-                        acSur.Boundaries.Remove(i, AeccDeleteDefinitionFromType.aeccDeleteFromSurface)
+                        acSur.Boundaries.Remove(0, AeccDeleteDefinitionFromType.aeccDeleteFromSurface)
                     Next
                 Catch ex As System.Exception
                     ' A failure here is shown with the prefix "1" and the split continues.
@@ -1343,7 +1343,7 @@ Partial Public Class Bay_Selection
 
                 Try
                     For i = 0 To acSur.Boundaries.Count - 1
-                        acSur.Boundaries.Remove(i, AeccDeleteDefinitionFromType.aeccDeleteFromSurface)
+                        acSur.Boundaries.Remove(0, AeccDeleteDefinitionFromType.aeccDeleteFromSurface)
                     Next
                 Catch ex As System.Exception
                     ' A failure here is shown with the prefix "2" and the split continues.

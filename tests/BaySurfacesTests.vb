@@ -182,14 +182,17 @@ Public Class BaySurfacesTests
     ''' <summary>
     ''' B2 (40..60) split by a closed polyline over 50..80: the part inside keeps the name B2
     ''' (50..60), the rest becomes B2a (40..50.01, the hide boundary lying 0.01 inside the polyline);
-    ''' both are graded and calculated.
+    ''' both are graded and calculated, with no message, though B2's surface has two boundaries.
     ''' </summary>
     <Test>
     Public Sub Split_bay_makes_two_bays()
-        Dim doc = OpenBays("LWPOLYLINE	handle=300	layer=0	closed=1	vertices=50,0,0;80,0,0;80,40,0;50,40,0")
+        Dim doc = OpenBays("LWPOLYLINE	handle=300	layer=0	closed=1	vertices=50,0,0;80,0,0;80,40,0;50,40,0",
+                           "LWPOLYLINE	handle=301	layer=0	closed=1	vertices=90,90,0;95,90,0;95,95,0;90,95,0")
         Dialogs.Reset()
         Dialogs.Answer()
         GradeBays("B2")
+        ' A second boundary on the bay's surface: the split removes both before its own.
+        doc.Surfaces.Item("B2").Boundaries.Add(doc.HandleToObject("301"), "Hide", Autodesk.AECC.Interop.Land.AeccBoundaryType.aeccBoundaryHide, True, 0)
         BehindCheck.BayVolumes()
         CivilHost.Picks.Add("45,20")
         CivilHost.Picks.Add("handle=300 at=80,20")
