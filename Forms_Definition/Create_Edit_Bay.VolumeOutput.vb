@@ -27,6 +27,11 @@ Partial Public Class Create_Edit_Bay
         Dim Mapfile As String = ThisDrawing.Path & "\LForm"
         Dim import_export As Double
 
+        ' A non-numeric Import_Export is reset to 0 so the reads below do not throw.
+        If Not IsNumeric(frm_Grade_Feature_Line.Import_Export.Text) Then
+            frm_Grade_Feature_Line.Import_Export.Text = 0
+        End If
+
         ' Each pass writes the running sums into the bay, so after the last pass the bay holds the
         ' full totals. With zero points the loop body never runs and the bay keeps its earlier
         ' totals.
@@ -58,11 +63,6 @@ Partial Public Class Create_Edit_Bay
             Bays(bay_index).Natural_Surface = frm_Grade_Feature_Line.Natural_Surface.Text
             Bays(bay_index).Import_Export = CDbl(frm_Grade_Feature_Line.Import_Export.Text)
         Next i
-
-        ' A non-numeric Import_Export is reset to 0 so the read below does not throw.
-        If Not IsNumeric(frm_Grade_Feature_Line.Import_Export.Text) Then
-            frm_Grade_Feature_Line.Import_Export.Text = 0
-        End If
 
         import_export = CDbl(frm_Grade_Feature_Line.Import_Export.Text)
 

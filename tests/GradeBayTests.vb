@@ -165,7 +165,9 @@ Public Class GradeBayTests
         g.CommandButton10.PerformClick()
         Module1.Global_Settings.Bay_Elevations = True
         Module1.Save_Global_Settings()
+        g.Import_Export.Text = ""
         g.CommandButton4.PerformClick()
+        Assert.That(g.Import_Export.Text, [Is].EqualTo("0"), "an empty import/export is read as 0")
         Assert.That(CDbl(g.To_CUT.Text), [Is].EqualTo(20000).Within(0.2).Percent)
         Assert.That(CDbl(g.To_FILL.Text), [Is].EqualTo(20000).Within(0.2).Percent)
         Assert.That(CDbl(g.Bay_Area.Text), [Is].EqualTo(4))

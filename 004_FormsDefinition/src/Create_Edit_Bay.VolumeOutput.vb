@@ -38,6 +38,8 @@ Partial Public Class Create_Edit_Bay
         Dim TVOL As Double = 0
         Dim SCT, SFT, TCT, TRT, NCT, STC, TTC, TTF, CT, FT As Double
         Dim MPath As String = ThisDrawing.Path & "\" & "LForm"
+        ' Non-numeric text is reset to 0 so the CDbl calls below do not throw.
+        If Not IsNumeric(frm_Grade_Feature_Line.Import_Export.Text) Then frm_Grade_Feature_Line.Import_Export.Text = 0
         ' Temp_Bay_Points must hold at least Total_Points entries for this bay, or the index is
         ' out of range. With zero points, every total stays 0.
         For n = 0 To Bays(bay_index).Total_Points - 1
@@ -85,8 +87,6 @@ Partial Public Class Create_Edit_Bay
         Next 'n
 
 
-        ' Non-numeric text is reset to 0 so the CDbl on the next line does not throw.
-        If Not IsNumeric(frm_Grade_Feature_Line.Import_Export.Text) Then frm_Grade_Feature_Line.Import_Export.Text = 0
         Dim Import_Export As Double = CDbl(frm_Grade_Feature_Line.Import_Export.Text)
 
         ' The volume surface name is the design surface name plus "_Volume", so "Pad1" gives

@@ -24,6 +24,8 @@ Partial Public Class Create_Edit_Bay
         Dim Total_TTC As Double
         Dim Sum_CUT As Double
         Dim Sum_FILL As Double
+        ' A non-numeric Import_Export entry is reset to 0 so the CDbl calls below cannot throw.
+        If IsNumeric(frm_Grade_Feature_Line.Import_Export.Text) = False Then frm_Grade_Feature_Line.Import_Export.Text = 0
         ' With zero points the loop body never runs. The totals stay 0, and the grade, surface and
         ' import/export fields in Bays are not written.
         For i As Short = 0 To Bays(bay_index).Total_Points - 1
@@ -58,8 +60,6 @@ Partial Public Class Create_Edit_Bay
 
         Next
 
-        ' A non-numeric Import_Export entry is reset to 0 so the following CDbl cannot throw.
-        If IsNumeric(frm_Grade_Feature_Line.Import_Export.Text) = False Then frm_Grade_Feature_Line.Import_Export.Text = 0
         Dim aImport_Export As Double = CDbl(frm_Grade_Feature_Line.Import_Export.Text)
 
         ' These volume passes work on the surface named after the design surface with "_Volume"
