@@ -13,23 +13,22 @@ Partial Public Class Grade_Feature_Line
     ''' again.
     ''' </summary>
     Private Sub Button4_Click_1(sender As Object, e As EventArgs) Handles Button4.Click
-        ' These are the values from before the change. They are read outside the Try, so
-        ' non-numeric text here is not caught by it.
-        Dim Grade_Value As Double = a_Grade.Text
-        Dim Hinge As Double = Hinge_Point_Z.Text
-        Dim To_cutting As Double = To_CUT.Text
-        Dim To_filling As Double = To_FILL.Text
-
-        L1.CheckState = CheckState.Checked
-        L2.CheckState = CheckState.Checked
-
-        Dim Instruction As String = "Enter proposed Bay elevation."
-        Dim Title As String = ""
-
-        ' Cancel returns an empty string, which CDbl rejects; the Catch shows that message.
-        Dim Option_Selected As String = InputBox(Instruction, Title)
-
         Try
+            ' These are the values from before the change. Non-numeric text here is shown by the
+            ' Catch, before anything changes.
+            Dim Grade_Value As Double = a_Grade.Text
+            Dim Hinge As Double = Hinge_Point_Z.Text
+            Dim To_cutting As Double = To_CUT.Text
+            Dim To_filling As Double = To_FILL.Text
+
+            L1.CheckState = CheckState.Checked
+            L2.CheckState = CheckState.Checked
+
+            Dim Instruction As String = "Enter proposed Bay elevation."
+            Dim Title As String = ""
+
+            ' Cancel returns an empty string, which CDbl rejects; the Catch shows that message.
+            Dim Option_Selected As String = InputBox(Instruction, Title)
 
             Hinge_Point_Z.Text = CDbl(Option_Selected)
             Dim NS As String = Design_Surface.Text

@@ -367,6 +367,12 @@ Public Class GradeBayTests
         CivilHost.Picks.Add("300,100")
         g.CommandButton10.PerformClick()
         g.L1.Checked = False : g.L2.Checked = False
+        Dim cut = g.To_CUT.Text
+        g.To_CUT.Text = ""
+        Dim seen = Dialogs.Seen.Count
+        Dialogs.Answer(Dialogs.Click("OK")) : g.Button4.PerformClick()
+        Assert.That(Dialogs.Seen.Count = seen + 1 And Not g.L1.Checked, "an empty cut box is reported, before any change")
+        g.To_CUT.Text = cut
         Dialogs.Answer(Dialogs.Type("13.5"), Dialogs.Click("Yes"))
         g.Button4.PerformClick()
         Assert.That(g.L1.Checked And g.L2.Checked)
