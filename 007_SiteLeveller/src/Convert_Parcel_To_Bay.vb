@@ -226,11 +226,9 @@ Partial Public Class Convert_Parcel_To_Bay
                                 obj = Me.ThisDrawing.ModelSpace.AddPolyline(arrPts)
 
                                 ' The sign of the area follows the vertex winding, and the offset
-                                ' sign is flipped on a negative area. aOffset is ByRef, so the
-                                ' flip also changes the caller's variable.
+                                ' sign is flipped on a negative area for this outline only.
                                 If aArea < 0 Then
-                                    aOffset = -aOffset
-                                    obj.Offset(aOffset)
+                                    obj.Offset(-aOffset)
                                 Else
                                     obj.Offset(aOffset)
                                 End If
@@ -748,8 +746,7 @@ Partial Public Class Convert_Parcel_To_Bay
                     aArea = polyArea(arrPts)
                     obj = Me.ThisDrawing.ModelSpace.AddPolyline(arrPts)
                     If aArea < 0 Then
-                        aOffset = -aOffset
-                        obj.Offset(aOffset)
+                        obj.Offset(-aOffset)
                     Else
                         obj.Offset(aOffset)
                     End If
