@@ -97,11 +97,12 @@ Partial Class Settings
 		For aLoop = 0 To aGrade_List.Items.Count - 1
 			If (aGrade_List.Text = aGrade_List.Items(aLoop)) Then
 				sResponse = MsgBox("Are you sure you want to replace Alternate Grade List: " & aGrade_List.Text & " ?", MsgBoxStyle.YesNo)
-				' Answering No leaves aReplace False, so the same name is added again as a new
-				' entry.
+				' Answering No cancels the save.
 				If sResponse = MsgBoxResult.Yes Then
 					aReplace = True
 					aDelete = aLoop
+				Else
+					Exit Sub
 				End If
 			End If
 		Next aLoop

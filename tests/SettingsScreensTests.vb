@@ -102,6 +102,9 @@ Public Class SettingsScreensTests
         f.Alternate_Grades_List.SelectedItem = "1.5"
         f.CommandButton62.PerformClick()
         f.CommandButton61.PerformClick()
+        Dialogs.Answer(Dialogs.Click("No"))         ' saved again, not replaced: nothing changes
+        f.CommandButton61.PerformClick()
+        Assert.That(f.aGrade_List.Items.Cast(Of Object).Count(Function(n) n = "Steep"), [Is].EqualTo(1))
         Dialogs.Answer(Dialogs.Click("Yes"), Dialogs.Type("Gentle"))
         f.CommandButton43.PerformClick()
         f.ESR.Text = "5"
