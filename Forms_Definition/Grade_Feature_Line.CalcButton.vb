@@ -90,8 +90,9 @@ Partial Public Class Grade_Feature_Line
                 Next
                 p_Groups = g_oDocument.PointGroups
 
-                ' The point group is found by the name currently chosen on the outputs form.
-                p_Group = p_Groups.Item(frm_Outputs.Point_Group_List.Text)
+                ' When point groups are used, the group is found by the name currently chosen on
+                ' the outputs form.
+                If frm_Outputs.UsePG.Checked = True Then p_Group = p_Groups.Item(frm_Outputs.Point_Group_List.Text)
 
 
                 ' The form caption doubles as a progress message for each stage.

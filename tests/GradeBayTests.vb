@@ -243,7 +243,7 @@ Public Class GradeBayTests
             .Extra_Labels = True : .aBayText = True
         End With
         Module1.Save_Global_Settings()
-        frm_Outputs.Point_Group_List.Text = "_All Points"
+        frm_Outputs.Point_Group_List.Text = "" ' no point group chosen: the labels do without one
         g.CommandButton4.PerformClick()
         Dim ents = doc.ModelSpace.Cast(Of Object)().ToList()
         Dim tagged = Function(tag As String) ents.Where(Function(e)
