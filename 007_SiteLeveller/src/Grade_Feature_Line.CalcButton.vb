@@ -386,9 +386,9 @@ Partial Public Class Grade_Feature_Line
                 Dim PointGrp As AeccPointGroup
                 Dim PointGrps As AeccPointGroups
                 PointGrps = g_oDocument.PointGroups
-                ' The point group is looked up even when UsePG is off. Any failure in this block
+                ' The point group is looked up only when UsePG is on. Any failure in this block
                 ' silently skips all bay labels.
-                PointGrp = PointGrps.Item(Forms_Definition.frm_Outputs.Point_Group_List.Text)
+                If Forms_Definition.frm_Outputs.UsePG.Checked = True Then PointGrp = PointGrps.Item(Forms_Definition.frm_Outputs.Point_Group_List.Text)
 
                 Text = "Applying Bay Labels..."
 
