@@ -87,8 +87,9 @@ Partial Public Class Grade_Feature_Line
 
             Else
                 ' Each entity has its own Try, so an entity without the expected XData, or any
-                ' other failure, skips only that entity.
-                For j = 0 To Points_Selection.Count - 1
+                ' other failure, skips only that entity. The set is read from its end, as a
+                ' deleted label leaves it and the later items move down.
+                For j = Points_Selection.Count - 1 To 0 Step -1
                     Entity_TYPE = Points_Selection.Item(j).ObjectName
                     k = Total_Output_Points
                     Try
