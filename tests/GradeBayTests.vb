@@ -286,6 +286,34 @@ Public Class GradeBayTests
         g.Hide()
     End Sub
 
+    ''' <summary>A single point label at (250,150), in cut by 1, is drawn again by an entry shown only when the cut trigger is true.</summary>
+    <Test>
+    Public Sub Single_point_label_on_the_cut_trigger()
+        Dim doc = OpenBay()
+        Dim g = frm_Grade_Feature_Line
+        g.Hinge_Point_Z.Text = "14"
+        g.a_Grade.Text = "0"
+        CivilHost.Picks.Add("100.5,100.5")
+        g.CommandButton3.PerformClick()
+        CivilHost.Picks.Add("300,100")
+        g.CommandButton10.PerformClick()
+        LForm_Label_Styles(0).Label_Entries(0).v_Variable = "Design Elevation"
+        LForm_Label_Styles(0).Label_Entries(0).Condition = "Display when cut trigger is true"
+        LForm_Label_Styles(0).Label_Entries(0).aLayer = "LBL" : LForm_Label_Styles(0).Label_Entries(0).Display_Label = True
+        Module1.Save_Label_Styles()
+        Module1.Global_Settings.Bay_Labels = True
+        Module1.Save_Global_Settings()
+        doc.ModelSpace.AddMText(New Double() {250, 150, 0}, 30, "old").SetXData(New Short() {1001, 1000}, New Object() {"Single Point", "B1"})
+        g.CommandButton4.PerformClick()
+        Dim labels = doc.ModelSpace.Cast(Of Object)().Where(Function(e)
+                                                                 Dim t As Object = Nothing, v As Object = Nothing
+                                                                 If e.ObjectName = "AcDbMText" Then e.GetXData("", t, v)
+                                                                 Return v IsNot Nothing AndAlso v(0) = "Single Point"
+                                                             End Function).ToList()
+        Assert.That(labels.Select(Function(t) t.TextString & " " & t.InsertionPoint(0) & "," & t.InsertionPoint(1)), [Is].EqualTo({"14 250,150"}))
+        g.Hide()
+    End Sub
+
     ''' <summary>An all-cut pad at 5 on 250..350: no fill, so both centroid markers stay on this bay, not on an earlier one.</summary>
     <Test>
     Public Sub Centroids_of_a_bay_with_no_fill()

@@ -185,6 +185,8 @@ Partial Public Class Grade_Feature_Line
                     Temp_Bay_Points_Balance(Total_Output_Points).Total_CUT_Volume = Calculated_Point.Total_CUT_Volume
                     Temp_Bay_Points_Balance(Total_Output_Points).Total_FILL_Volume = Calculated_Point.Total_FILL_Volume
                     Temp_Bay_Points_Balance(Total_Output_Points).Natural_Cut_Volume = Calculated_Point.Natural_Cut_Volume
+                    Temp_Bay_Points_Balance(Total_Output_Points).Cut_Trigger = Calculated_Point.Cut_Trigger
+                    Temp_Bay_Points_Balance(Total_Output_Points).Fill_Trigger = Calculated_Point.Fill_Trigger
                     'Label Point
                     Dim acadCol As Autodesk.AutoCAD.Interop.Common.AcadAcCmColor
                     Dim Check_Trigger1 As Boolean
@@ -455,8 +457,8 @@ Partial Public Class Grade_Feature_Line
                             End If
                         End If
                         If LForm_Label_Styles(LSI).Label_Entries(b_var).Condition = "Display when cut trigger is true" Then
-                            ' Cut_Trigger and Fill_Trigger are read here but not set in this
-                            ' method. They hold whatever the array slot already contains.
+                            ' Cut_Trigger and Fill_Trigger are copied from Calculated_Point when
+                            ' the point is stored above.
                             If Temp_Bay_Points_Balance(Bay_num).Cut_Trigger = True Then
                                 label_trigger_Cut = True
                             Else

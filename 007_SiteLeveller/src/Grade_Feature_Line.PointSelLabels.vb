@@ -137,6 +137,8 @@ Partial Public Class Grade_Feature_Line
                                             Module1.Temp_Bay_Points_Balance(Module1.Total_Output_Points).Total_CUT_Volume = Module1.Calculated_Point.Total_CUT_Volume
                                             Module1.Temp_Bay_Points_Balance(Module1.Total_Output_Points).Total_FILL_Volume = Module1.Calculated_Point.Total_FILL_Volume
                                             Module1.Temp_Bay_Points_Balance(Module1.Total_Output_Points).Natural_Cut_Volume = Module1.Calculated_Point.Natural_Cut_Volume
+                                            Module1.Temp_Bay_Points_Balance(Module1.Total_Output_Points).Cut_Trigger = Module1.Calculated_Point.Cut_Trigger
+                                            Module1.Temp_Bay_Points_Balance(Module1.Total_Output_Points).Fill_Trigger = Module1.Calculated_Point.Fill_Trigger
                                             Point_Values(Module1.Total_Output_Points) = 8000
                                         End If
                                     End If
