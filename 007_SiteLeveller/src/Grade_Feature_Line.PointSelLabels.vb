@@ -78,7 +78,8 @@ Partial Public Class Grade_Feature_Line
             ' the placement loop below runs zero times.
             If Forms_Definition.frm_Grade_Feature_Line.No_Labels.Checked Then
             Else
-                For Sel_Index = 0 To oSelection.Count - 1
+                ' The set is read from its end, as a deleted label leaves it and the later items move down.
+                For Sel_Index = oSelection.Count - 1 To 0 Step -1
                     Sel_Object = oSelection.Item(Sel_Index)
                     Object_Name = Sel_Object.ObjectName
                     Counter = Module1.Total_Output_Points
