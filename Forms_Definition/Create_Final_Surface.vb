@@ -168,9 +168,12 @@ Partial Public Class Create_Final_Surface
 					FL_Name = objSite.FeatureLines.Item(F_Lno).Name
 
 					Dim aeccSurf As AeccSurface
-					' Each feature line in the site must have a surface with the same name, or
-					' this lookup fails.
-					aeccSurf = objSurfaces.Item(FL_Name)
+					' A feature line with no surface of the same name is no bay and is skipped.
+					Try
+						aeccSurf = objSurfaces.Item(FL_Name)
+					Catch ex As Exception
+						Continue For
+					End Try
 
 					Dim Surface_type As String
 					' Only the first two characters are compared, ignoring case, so "b-North"

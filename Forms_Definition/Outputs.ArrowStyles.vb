@@ -332,7 +332,11 @@ Partial Public Class Outputs
                         str = aCS.FeatureLines.Item(m).Name
                         ' Each feature line is looked up as a surface of the same name, and its
                         ' description decides inclusion.
-                        [aS] = aSs.Item(str)
+                        Try
+                            [aS] = aSs.Item(str)
+                        Catch ex As Exception
+                            Continue For
+                        End Try
                         ' Only a description starting "B-" in either case qualifies; Mid returns
                         ' what there is when the description is shorter.
                         Desc_Prefix = Mid([aS].Description, 1, 2)
@@ -374,7 +378,11 @@ Partial Public Class Outputs
                 If aCS.Name = BR_Site_List.Text Then
                     For m = 0 To aCS.FeatureLines.Count - 1
                         str = aCS.FeatureLines.Item(m).Name
-                        [aS] = aSs.Item(str)
+                        Try
+                            [aS] = aSs.Item(str)
+                        Catch ex As Exception
+                            Continue For
+                        End Try
                         Desc_Prefix = Mid([aS].Description, 1, 2)
                         Desc_Prefix = UCase(Desc_Prefix)
                         If Desc_Prefix = "B-" Then

@@ -49,7 +49,11 @@ Partial Public Class Outputs
                         FEATURE = aeccSite.FeatureLines.Item(Object_List_Index).Name
 
                         Dim FeatureLine As Land.AeccSurface
-                        FeatureLine = aeccSurfaces.Item(FEATURE)
+                        Try
+                            FeatureLine = aeccSurfaces.Item(FEATURE)
+                        Catch ex As Exception
+                            Continue For
+                        End Try
                         ' Only the first two characters are taken and upper-cased, so "b-" and
                         ' "B-" both match. A description shorter than two characters cannot match.
                         DESCRIPTIONS = Mid(FeatureLine.Description, 1, 2)
@@ -108,7 +112,11 @@ Partial Public Class Outputs
                         FEATURE = aeccSite.FeatureLines.Item(Object_List_Index).Name
 
                         Dim FeatureLine As Land.AeccSurface
-                        FeatureLine = aeccSurfaces.Item(FEATURE)
+                        Try
+                            FeatureLine = aeccSurfaces.Item(FEATURE)
+                        Catch ex As Exception
+                            Continue For
+                        End Try
                         ' Only the first two characters are taken and upper-cased, so "b-" and
                         ' "B-" both match. A description shorter than two characters cannot match.
                         DESCRIPTIONS = Mid(FeatureLine.Description, 1, 2)

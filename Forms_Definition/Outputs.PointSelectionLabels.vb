@@ -257,10 +257,13 @@ exit_command:
 			If site.Name = Site_List.Text Then
 				For flcount = 0 To site.FeatureLines.Count - 1
 					surfacename = site.FeatureLines.Item(flcount).Name
-					oSurface = AeccSurfaces.Item(surfacename)
+					Try
+						oSurface = AeccSurfaces.Item(surfacename)
+					Catch ex As Exception
+						Continue For
+					End Try
 					' A surface counts as a bay only when its description starts with "B-", in any
-					' case. Each surface must share its feature line's name for the lookup to
-					' work.
+					' case. A feature line with no surface of its name is skipped.
 					type_string = Mid(oSurface.Description, 1, 2)
 					type_string = UCase(type_string)
 					If type_string = "B-" Then
@@ -302,7 +305,11 @@ exit_command:
 				If site.Name = Label_Site_List.Text Then
 					For flcount = 0 To site.FeatureLines.Count - 1
 						surfacename = site.FeatureLines.Item(flcount).Name
-						oSurface = AeccSurfaces.Item(surfacename)
+						Try
+							oSurface = AeccSurfaces.Item(surfacename)
+						Catch ex As Exception
+							Continue For
+						End Try
 						type_string = Mid(oSurface.Description, 1, 2)
 						type_string = UCase(type_string)
 						If type_string = "B-" Then

@@ -32,7 +32,11 @@ Partial Class Outputs
                         ' Each feature line is matched to the surface of the same name. The
                         ' surface's description, not the feature line's, decides whether it is a
                         ' bay.
-                        LSurface = LSurfaces.Item(LObject_Name)
+                        Try
+                            LSurface = LSurfaces.Item(LObject_Name)
+                        Catch ex As Exception
+                            Continue For
+                        End Try
                         Dim LTemp As String
                         ' Only surfaces whose description starts with "B-" (any case) are listed
                         ' as bays. Mid returns fewer characters when the description is shorter,

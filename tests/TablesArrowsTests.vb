@@ -237,6 +237,8 @@ Public Class TablesArrowsTests
                     """Slope"",""ARROW"",") AndAlso IO.File.ReadAllText(IO.Path.Combine(Module1.Settings_Path, "Bay_Arrow_Styles.dat")).Contains(
                     """GRADE"","""",""Grade %"",""%"",2" & vbCrLf & """BAY"",""Bay "",""Bay Name"","""",0"), "style saved")
         f.Bay_Arrow_List.Text = "Slope"
+        ' A feature line of the site with no surface of its name is no bay.
+        doc.Sites.Item("Site 1").FeatureLines.AddFromPolyline(doc.ModelSpace.AddLightWeightPolyline(New Double() {0, 0, 50, 0}).ObjectID, "Standard")
         f.BA_Site_List.Text = "Site 1" : Click(f.CommandButton62)   ' Add Site lists its bays; Add keeps each once
         Assert.That(f.BA_List.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & " " & i.SubItems(1).Text), [Is].EqualTo({"B1 Slope", "B2 Slope"}))
         f.BA_Bay_List.Text = "B1" : Click(f.CommandButton47)

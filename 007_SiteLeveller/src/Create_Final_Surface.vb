@@ -165,8 +165,12 @@ Public Class Create_Final_Surface
                 If ASite.Name = Site_List.Text Then
                     For i = 0 To ASite.FeatureLines.Count - 1
                         CouchetteName = ASite.FeatureLines.Item(i).Name
-                        ' Assumes each feature line in the site has a surface with the same name.
-                        ASurface = ASurfaces.Item(CouchetteName)
+                        ' A feature line with no surface of the same name is no bay and is skipped.
+                        Try
+                            ASurface = ASurfaces.Item(CouchetteName)
+                        Catch ex As Exception
+                            Continue For
+                        End Try
                         ' First two characters, uppercased, so "b-slab" matches; an empty
                         ' description never does.
                         Nom_Bay = Mid(ASurface.Description, 1, 2)

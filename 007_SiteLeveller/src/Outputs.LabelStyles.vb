@@ -44,7 +44,11 @@ Partial Public Class Outputs
             If AeccSite.Name = Site_List.Text Then
                 For FLN = 0 To AeccSite.FeatureLines.Count - 1
                     FLNAME = AeccSite.FeatureLines.Item(FLN).Name
-                    AeccSurface = AeccSurfaces.Item(FLNAME)
+                    Try
+                        AeccSurface = AeccSurfaces.Item(FLNAME)
+                    Catch ex As Exception
+                        Continue For
+                    End Try
                     ' Descriptions beginning with "B-" mark boundary surfaces; only those feature
                     ' lines are listed.
                     Cadastre = Mid(AeccSurface.Description, 1, 2)
@@ -98,8 +102,12 @@ Partial Public Class Outputs
                 For FLN = 0 To AeccSite.FeatureLines.Count - 1
                     FLNAME = AeccSite.FeatureLines.Item(FLN).Name
                     ' The surface is looked up by the feature line's name, so each listed feature
-                    ' line needs a surface with that exact name.
-                    AeccSurface = AeccSurfaces.Item(FLNAME)
+                    ' line needs a surface with that exact name; one without is skipped.
+                    Try
+                        AeccSurface = AeccSurfaces.Item(FLNAME)
+                    Catch ex As Exception
+                        Continue For
+                    End Try
                     ' Only the first two characters of the description are tested, without regard
                     ' to case. A shorter description gives a shorter string and does not match.
                     Cadastre = Mid(AeccSurface.Description, 1, 2)
@@ -151,7 +159,11 @@ Partial Public Class Outputs
             If AeccSite.Name = Site_List.Text Then
                 For FLN = 0 To AeccSite.FeatureLines.Count - 1
                     FLNAME = AeccSite.FeatureLines.Item(FLN).Name
-                    AeccSurface = AeccSurfaces.Item(FLNAME)
+                    Try
+                        AeccSurface = AeccSurfaces.Item(FLNAME)
+                    Catch ex As Exception
+                        Continue For
+                    End Try
                     Cadastre = Mid(AeccSurface.Description, 1, 2)
                     Cadastre = UCase(Cadastre)
                     If Cadastre = "B-" Then
@@ -194,7 +206,11 @@ Partial Public Class Outputs
             If AeccSite.Name = Site_List.Text Then
                 For FLN = 0 To AeccSite.FeatureLines.Count - 1
                     FLNAME = AeccSite.FeatureLines.Item(FLN).Name
-                    AeccSurface = AeccSurfaces.Item(FLNAME)
+                    Try
+                        AeccSurface = AeccSurfaces.Item(FLNAME)
+                    Catch ex As Exception
+                        Continue For
+                    End Try
                     Cadastre = Mid(AeccSurface.Description, 1, 2)
                     Cadastre = UCase(Cadastre)
                     If Cadastre = "B-" Then

@@ -73,8 +73,12 @@ Partial Public Class Outputs
                 If aSite.Name = TBSiteList.Text Then
                     For i = 0 To aSite.FeatureLines.Count - 1
                         aName = aSite.FeatureLines.Item(i).Name
-                        ' Each feature line of the site must have a surface with the same name.
-                        aSurface = aSurfaces.Item(aName)
+                        ' A feature line with no surface of the same name is skipped.
+                        Try
+                            aSurface = aSurfaces.Item(aName)
+                        Catch ex As Exception
+                            Continue For
+                        End Try
                         ' A feature line is listed only when its same-named surface has a
                         ' description starting with "B-" in either case. Descriptions shorter than
                         ' two characters never match.
