@@ -116,8 +116,12 @@ Partial Class Settings
 			Next aLoop
 		Else
 			' aDelete is the combo position of the matching name, so the entry is overwritten in
-			' place rather than appended.
+			' place rather than appended. Its old grades are blanked first, so a shorter list
+			' keeps none of them.
 			aAlternate_Grades(aDelete).aName = aGrade_List.Text
+			For aLoop = 0 To 18
+				aAlternate_Grades(aDelete).aGrades(aLoop) = ""
+			Next
 			For aLoop = 0 To Alternate_Grades_List.Items.Count - 1
 				aAlternate_Grades(aDelete).aGrades(aLoop) = Alternate_Grades_List.Items(aLoop)
 			Next

@@ -87,7 +87,7 @@ Public Class SettingsScreensTests
         Assert.That(f.GD_Layer.Items, Does.Contain("BAYS"))
         Assert.That(f.BL_Style.Items, Does.Contain("Default"))
         Assert.That(f.ESR.Text, [Is].EqualTo("4"))
-        ' A grade list "Steep" of 0.5 (1.5 added and removed again), then renamed "Gentle".
+        ' A grade list "Steep" of 0.5 and 1.5, replaced by 0.5 alone, then renamed "Gentle".
         ' The user opens the tab that holds the grade lists (a hidden button does not click).
         Dim page As Control = f.CommandButton60
         Do Until TypeOf page Is TabPage
@@ -99,10 +99,14 @@ Public Class SettingsScreensTests
             f.Alternate_Grade.Text = g
             f.CommandButton60.PerformClick()
         Next
+        f.CommandButton61.PerformClick()
+        f.aGrade_List.Text = "Stee"                 ' the save empties the grades shown: "Steep" is typed again
+        f.aGrade_List.Text = "Steep"
         f.Alternate_Grades_List.SelectedItem = "1.5"
         f.CommandButton62.PerformClick()
-        f.CommandButton61.PerformClick()
         Dialogs.Answer(Dialogs.Click("No"))         ' saved again, not replaced: nothing changes
+        f.CommandButton61.PerformClick()
+        Dialogs.Answer(Dialogs.Click("Yes"))        ' replaced by the shorter list
         f.CommandButton61.PerformClick()
         Assert.That(f.aGrade_List.Items.Cast(Of Object).Count(Function(n) n = "Steep"), [Is].EqualTo(1))
         Dialogs.Answer(Dialogs.Click("Yes"), Dialogs.Type("Gentle"))
