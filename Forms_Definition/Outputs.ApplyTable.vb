@@ -137,13 +137,14 @@ Partial Public Class Outputs
                 Ptr = Ptr + 1
                 frm_Grade_Feature_Line.Temp3.Text = TableOutput.Items(i).Text
                 ' Loads the bay into Bays(1). Every cell below reads Bays(1). If this call fails,
-                ' the error is only prompted and the row is still written from whatever Bays(1)
-                ' holds.
+                ' the error is prompted and Bays(1) is emptied, so the row shows none of the
+                ' previous bay's figures.
                 Call frm_Grade_Feature_Line.Read_Bay_Information(TableOutput.Items(i).Text)
 
                 Call frm_Create_Edit_Bay.Update_Grade_Form_Data()
             Catch ex As Exception
                 ThisDrawing.Utility.Prompt("Error: " & ex.Message)
+                Bays(1) = Nothing
             End Try
 
 
@@ -316,12 +317,17 @@ Partial Public Class Outputs
 
                     ' Hours to apply 50 mm over the bay: 50 mm on 1 ha is 0.5 Ml, and 0.5 / Q days
                     ' times 24 gives 12 / Q hours, the same as 50 × ha × 0.24 / Q. For example, 10
-                    ' ha at 20 Ml/d gives 50 × 10 × 0.24 / 20 = 6 hours.
-                    U_Sub = 50.0 * Bays(1).Total_ACRE * 0.24 / frm_FlowRate.Get_Flow_Rate(Bays(1).Design_Surface)
+                    ' ha at 20 Ml/d gives 50 × 10 × 0.24 / 20 = 6 hours. A zero or unset flow rate
+                    ' gives no hours, shown as "-".
+                    If Val(frm_FlowRate.Get_Flow_Rate(Bays(1).Design_Surface)) = 0 Then
+                        U_Sub = "-"
+                    Else
+                        U_Sub = 50.0 * Bays(1).Total_ACRE * 0.24 / frm_FlowRate.Get_Flow_Rate(Bays(1).Design_Surface)
 
-                    Dim myTwoPlaces As Decimal = 13.14769085D
-                    myTwoPlaces = U_Sub
-                    Dim myTimeSpan As System.TimeSpan = System.TimeSpan.FromHours(myTwoPlaces)
+                        Dim myTwoPlaces As Decimal = 13.14769085D
+                        myTwoPlaces = U_Sub
+                        Dim myTimeSpan As System.TimeSpan = System.TimeSpan.FromHours(myTwoPlaces)
+                    End If
 
                 End If
                 If LForm_Table_Styles(TableSTYLE_Index).COL_Entries(X - 1).Variable = "Import" Then

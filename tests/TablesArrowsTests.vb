@@ -220,6 +220,33 @@ Public Class TablesArrowsTests
         Assert.That(Dialogs.Unanswered, [Is].Empty)
     End Sub
 
+    ''' <summary>B1 flows at 0 Ml/d, and B2's saved volumes are gone: Hours shows "-", and B2's row holds none of B1's figures.</summary>
+    <Test>
+    Public Sub Bay_table_rows_without_saved_volumes_or_flow_rate()
+        Dim doc = OpenGraded()
+        IO.File.Delete(TestDrawing.SL(doc, "B2.txt"))
+        BehindCheck.BayOutputs()
+        Dim f = FD.frm_Outputs
+        Click(f.Button11)                           ' Flow Rate Settings
+        FD.frm_FlowRate.Flow_Rate_List.Items(0).Selected = True
+        FD.frm_FlowRate.txt_FlowRate.Text = "0"
+        FD.frm_FlowRate.Button8.PerformClick()
+        FD.frm_FlowRate.CommandButton5.PerformClick()
+        f.Table_List.Text = "Hours"
+        AddColumn(f, "Total Cut (VOL)", "Cut", f.Extra_None)
+        AddColumn(f, "Hours (Hrs)", "Hours", f.Extra_None)
+        Click(f.CommandButton27)
+        f.TStyle1.Text = "Hours"
+        f.TBBayList.Text = "B1" : Click(f.Button3)
+        f.TBBayList.Text = "B2" : Click(f.Button3)
+        f.Preview_Table.Checked = False
+        CivilHost.Picks.Add("200,100")
+        Click(f.Button1)                            ' Insert Table
+        Dim t = doc.ModelSpace.Cast(Of AcadObject).OfType(Of AcadTable).Single()
+        Assert.That({t.GetText(2, 0), t.GetText(2, 1), t.GetText(3, 0), t.GetText(3, 1)}, [Is].EqualTo({"0.5m3", "-m3", "0.0m3", "-m3"}))
+        f.Hide()
+    End Sub
+
     <Test>
     Public Sub Bay_arrows_from_a_new_style()
         Dim doc = OpenGraded()
