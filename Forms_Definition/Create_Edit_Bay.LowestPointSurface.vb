@@ -312,7 +312,6 @@ Partial Class Create_Edit_Bay
         End If
 
         oRect.Delete()
-        oLWPoly.Delete()
 
         On Error Resume Next
 

@@ -437,7 +437,6 @@ Partial Public Class Create_Edit_Bay
 
 
             poly.Delete()
-            lwboundary.Delete()
 
 
             On Error Resume Next

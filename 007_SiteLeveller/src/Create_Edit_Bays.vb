@@ -409,7 +409,6 @@ Partial Public Class Create_Edit_Bay
         End If
 
         Prim_Polyline.Delete()
-        Bay2d.Delete()
 
         On Error Resume Next
         'Close the text file
