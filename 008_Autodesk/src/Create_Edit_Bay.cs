@@ -25,6 +25,12 @@ public partial class Create_Edit_Bay : Form
         double totalTTF = 0;
         var frm = Forms_Definition.frm_Grade_Feature_Line;
 
+        // A non-numeric Import_Export is reset to 0 before the loop reads it.
+        if (!Versioned.IsNumeric(frm.Import_Export.Text))
+        {
+            frm.Import_Export.Text = Conversions.ToString(0);
+        }
+
         // Total_Points comes from Bays, but the points are read from Temp_Bay_Points, so that
         // array needs at least Total_Points entries. A count of zero skips the loop and leaves the
         // bay totals unchanged. A count above short.MaxValue + 1 throws OverflowException under
@@ -56,17 +62,11 @@ public partial class Create_Edit_Bay : Form
             Module1.Bays[bay_index].Total_TTF = totalTTF;
             Module1.Bays[bay_index].Total_Cut = totalCut;
             Module1.Bays[bay_index].Total_Fill = totalFill;
-            // These are read from the grading form on every pass, so they throw when a_Grade or
-            // Import_Export is not numeric. That happens before the IsNumeric reset below, so the
-            // reset cannot prevent it.
+            // These are read from the grading form on every pass, so they throw when a_Grade is
+            // not numeric.
             Module1.Bays[bay_index].aGrade = Conversions.ToDouble(frm.a_Grade.Text);
             Module1.Bays[bay_index].Natural_Surface = frm.Natural_Surface.Text;
             Module1.Bays[bay_index].Import_Export = Conversions.ToDouble(frm.Import_Export.Text);
-        }
-
-        if (!Versioned.IsNumeric(frm.Import_Export.Text))
-        {
-            frm.Import_Export.Text = Conversions.ToString(0);
         }
 
         // The volume routines run after the bay totals are written and before the topsoil factors
