@@ -110,7 +110,7 @@ Partial Public Class Outputs
     Private Sub CommandButton43_Click() Handles CommandButton43.Click
         Dim ANSWER As Object
         Dim x As Short
-        Dim aName As Object
+        Dim aName As Object = Bay_Arrows_List
         Dim i As Boolean
 
         ' i limits the rename to the first slot with a matching name. An empty answer blanks the
