@@ -175,8 +175,8 @@ Partial Public Class Outputs
 
     End Sub
     Private Sub CommandButton65_Click() Handles CommandButton65.Click
-        Dim Output_List As Object
-        Dim Site_List As Object
+        Dim Output_List As Object = BR_List
+        Dim Site_List As Object = BR_Site_List
         Dim oDSwg As AcadApplication
         Dim AeccApp As Object
         Dim aa As Object
@@ -214,7 +214,7 @@ Partial Public Class Outputs
                     Cadastre = Mid(AeccSurface.Description, 1, 2)
                     Cadastre = UCase(Cadastre)
                     If Cadastre = "B-" Then
-                        Output_List.ListItems.Add(Output_List.ListItems.Count + 1, , FLNAME)
+                        Output_List.Items.Add(FLNAME)
                     End If
                 Next
             End If
