@@ -319,10 +319,11 @@ Partial Public Class Outputs
                     ' times 24 gives 12 / Q hours, the same as 50 × ha × 0.24 / Q. For example, 10
                     ' ha at 20 Ml/d gives 50 × 10 × 0.24 / 20 = 6 hours. A zero or unset flow rate
                     ' gives no hours, shown as "-".
-                    If Val(frm_FlowRate.Get_Flow_Rate(Bays(1).Design_Surface)) = 0 Then
+                    Dim Flow_Rate As String = frm_FlowRate.Get_Flow_Rate(Bays(1).Design_Surface)
+                    If Val(Flow_Rate) = 0 Then
                         U_Sub = "-"
                     Else
-                        U_Sub = 50.0 * Bays(1).Total_ACRE * 0.24 / frm_FlowRate.Get_Flow_Rate(Bays(1).Design_Surface)
+                        U_Sub = 50.0 * Bays(1).Total_ACRE * 0.24 / Flow_Rate
 
                         Dim myTwoPlaces As Decimal = 13.14769085D
                         myTwoPlaces = U_Sub
