@@ -49,6 +49,16 @@ Public Class GradeBayTests
         Return {p(2), p(5), p(8), p(11), p(14)}
     End Function
 
+    ''' <summary>Grades the open bay level at z from the form: hinge picked, grade 0, then the direction picked.</summary>
+    Private Shared Sub GradeLevel(g As Grade_Feature_Line, z As String, hinge As String, direction As String)
+        g.Hinge_Point_Z.Text = z
+        g.a_Grade.Text = "0"
+        CivilHost.Picks.Add(hinge)
+        g.CommandButton3.PerformClick()
+        CivilHost.Picks.Add(direction)
+        g.CommandButton10.PerformClick()
+    End Sub
+
     Private Shared Function Count(doc As AcadDocument, objectName As String) As Integer
         Return doc.ModelSpace.Cast(Of Object)().Count(Function(e) e.ObjectName = objectName)
     End Function
@@ -157,12 +167,7 @@ Public Class GradeBayTests
     Public Sub Calculate_bay_volumes()
         Dim doc = OpenBay()
         Dim g = frm_Grade_Feature_Line
-        g.Hinge_Point_Z.Text = "14"
-        g.a_Grade.Text = "0"
-        CivilHost.Picks.Add("100.5,100.5")
-        g.CommandButton3.PerformClick()
-        CivilHost.Picks.Add("300,100")
-        g.CommandButton10.PerformClick()
+        GradeLevel(g, "14", "100.5,100.5", "300,100")
         Module1.Global_Settings.Bay_Elevations = True
         Module1.Save_Global_Settings()
         g.Import_Export.Text = ""
@@ -202,12 +207,7 @@ Public Class GradeBayTests
     Public Sub Calculate_bay_volumes_on_a_slope()
         OpenBay(ground:=Function(x, y) 50 + 0.04 * x + 0.02 * y, bay:="40,40,0;140,40,0;140,100,0;40,100,0")
         Dim g = frm_Grade_Feature_Line
-        g.Hinge_Point_Z.Text = "54.5"
-        g.a_Grade.Text = "0"
-        CivilHost.Picks.Add("40.5,40.5")
-        g.CommandButton3.PerformClick()
-        CivilHost.Picks.Add("140,40")
-        g.CommandButton10.PerformClick()
+        GradeLevel(g, "54.5", "40.5,40.5", "140,40")
         g.CommandButton4.PerformClick()
         Assert.That(CDbl(g.To_CUT.Text), [Is].EqualTo(4777.5).Within(0.5).Percent)
         Assert.That(CDbl(g.To_FILL.Text), [Is].EqualTo(1777.5).Within(0.5).Percent)
@@ -223,12 +223,7 @@ Public Class GradeBayTests
     Public Sub Annotations()
         Dim doc = OpenBay()
         Dim g = frm_Grade_Feature_Line
-        g.Hinge_Point_Z.Text = "14"
-        g.a_Grade.Text = "0"
-        CivilHost.Picks.Add("100.5,100.5")
-        g.CommandButton3.PerformClick()
-        CivilHost.Picks.Add("300,100")
-        g.CommandButton10.PerformClick()
+        GradeLevel(g, "14", "100.5,100.5", "300,100")
         LForm_Label_Styles(0).Label_Entries(0).v_Variable = "Design Elevation"
         LForm_Label_Styles(0).Label_Entries(0).Condition = "Display always"
         LForm_Label_Styles(0).Label_Entries(0).aLayer = "LBL" : LForm_Label_Styles(0).Label_Entries(0).Display_Label = True
@@ -291,12 +286,7 @@ Public Class GradeBayTests
     Public Sub Single_point_label_on_the_cut_trigger()
         Dim doc = OpenBay()
         Dim g = frm_Grade_Feature_Line
-        g.Hinge_Point_Z.Text = "14"
-        g.a_Grade.Text = "0"
-        CivilHost.Picks.Add("100.5,100.5")
-        g.CommandButton3.PerformClick()
-        CivilHost.Picks.Add("300,100")
-        g.CommandButton10.PerformClick()
+        GradeLevel(g, "14", "100.5,100.5", "300,100")
         LForm_Label_Styles(0).Label_Entries(0).v_Variable = "Design Elevation"
         LForm_Label_Styles(0).Label_Entries(0).Condition = "Display when cut trigger is true"
         LForm_Label_Styles(0).Label_Entries(0).aLayer = "LBL" : LForm_Label_Styles(0).Label_Entries(0).Display_Label = True
@@ -319,12 +309,7 @@ Public Class GradeBayTests
     Public Sub Centroids_of_a_bay_with_no_fill()
         Dim doc = OpenBay(bay:="250,250,0;350,250,0;350,350,0;250,350,0")
         Dim g = frm_Grade_Feature_Line
-        g.Hinge_Point_Z.Text = "5"
-        g.a_Grade.Text = "0"
-        CivilHost.Picks.Add("250.5,250.5")
-        g.CommandButton3.PerformClick()
-        CivilHost.Picks.Add("350,250")
-        g.CommandButton10.PerformClick()
+        GradeLevel(g, "5", "250.5,250.5", "350,250")
         With Module1.Global_Settings
             .CF_Centroid = True : .Cut_Block = "CUT" : .Fill_Block = "FILL"
         End With
@@ -388,12 +373,7 @@ Public Class GradeBayTests
     Public Sub Trial_elevation()
         Dim doc = OpenBay()
         Dim g = frm_Grade_Feature_Line
-        g.Hinge_Point_Z.Text = "14"
-        g.a_Grade.Text = "0"
-        CivilHost.Picks.Add("100.5,100.5")
-        g.CommandButton3.PerformClick()
-        CivilHost.Picks.Add("300,100")
-        g.CommandButton10.PerformClick()
+        GradeLevel(g, "14", "100.5,100.5", "300,100")
         g.L1.Checked = False : g.L2.Checked = False
         Dim cut = g.To_CUT.Text
         g.To_CUT.Text = ""
